@@ -1,0 +1,55 @@
+Partial Class frmSample
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents txtRings As System.Windows.Forms.TextBox
+    Friend WithEvents pBox As WindowsControlLibraryCybis1.pictureBoxGetKey
+    Friend WithEvents timPainter As System.Windows.Forms.Timer
+    Public WithEvents txtOffset As System.Windows.Forms.TextBox
+    Friend WithEvents rdSeasonFull As System.Windows.Forms.RadioButton
+    Friend WithEvents rdSeasonLate As System.Windows.Forms.RadioButton
+    Friend WithEvents rdSeasonEarly As System.Windows.Forms.RadioButton
+    Friend WithEvents txtBlockDist As System.Windows.Forms.TextBox
+    Friend WithEvents txtBlockLng As System.Windows.Forms.TextBox
+    Friend WithEvents txtBlockStart As System.Windows.Forms.TextBox
+    Friend WithEvents lblOffsetWithinRef As System.Windows.Forms.Label
+    Friend WithEvents lblOffset As System.Windows.Forms.Label
+    Friend WithEvents trbCurveHeight As System.Windows.Forms.TrackBar
+    Friend WithEvents trbCurveSeparator As System.Windows.Forms.TrackBar
+    Friend WithEvents lblMaximizedCaption As System.Windows.Forms.Label
+    Public WithEvents chkSkeletonPlot As System.Windows.Forms.CheckBox
+    Friend WithEvents fraSkeleton As System.Windows.Forms.GroupBox
+    Friend WithEvents Label7 As System.Windows.Forms.Label
+    Friend WithEvents txtSkeletonFilterFrameWidth As System.Windows.Forms.TextBox
+    Friend WithEvents Label9 As System.Windows.Forms.Label
+    Friend WithEvents Label10 As System.Windows.Forms.Label
+    Friend WithEvents txtSkeletonCriticalLevelPercentNarrow As System.Windows.Forms.TextBox
+    Friend WithEvents txtSkeletonNeighboursFrameWidth As System.Windows.Forms.TextBox
+    Public WithEvents btnSkeletonDefault As System.Windows.Forms.Button
+    Public WithEvents btnSkeletonUpdate As System.Windows.Forms.Button
+    Public WithEvents chkNoNormCurves As System.Windows.Forms.CheckBox
+    Friend WithEvents txtSkeletonCriticalLevelPercentWide As System.Windows.Forms.TextBox
+    Public WithEvents chkVerticalRulers As System.Windows.Forms.CheckBox
+    Public WithEvents chkAnchorInRef As System.Windows.Forms.CheckBox
+    Public WithEvents chkUseParamForReference As System.Windows.Forms.CheckBox
+    Public WithEvents btnSaveCorr As System.Windows.Forms.Button
+    Public WithEvents chkSkeletonCurve As System.Windows.Forms.CheckBox
+    Public WithEvents chkShowAllPiles As System.Windows.Forms.CheckBox
+    Public WithEvents chkPiled As System.Windows.Forms.CheckBox
+    Public WithEvents chkIndividualNormScaling As System.Windows.Forms.CheckBox
+    Public WithEvents lblBlockHd3 As System.Windows.Forms.Label
+    Friend WithEvents grpDetrendRWDisplay As System.Windows.Forms.GroupBox
+    Friend WithEvents btnRWDisplay As System.Windows.Forms.Button
+    Friend WithEvents grpNormDetrend As System.Windows.Forms.GroupBox
+    Friend WithEvents lblDetrendingNameNorm As System.Windows.Forms.Label
+    Friend WithEvents GroupBox2 As System.Windows.Forms.GroupBox
+    Friend WithEvents lblDetrendingNameRW As System.Windows.Forms.Label
+    Public WithEvents lblRWCorrCoff As System.Windows.Forms.Label
+    Public WithEvents lblRWCorrCoffHd As System.Windows.Forms.Label
+    Public WithEvents chkShowWidths As System.Windows.Forms.CheckBox
+    Public WithEvents txt2BlockOverlap As System.Windows.Forms.TextBox
+    Public WithEvents txt2BlockEnd As System.Windows.Forms.TextBox
+    Public WithEvents txt2StartAtYear As System.Windows.Forms.TextBox
+    Public WithEvents txt2BlockCorr As System.Windows.Forms.TextBox
+    Friend WithEvents txtBlockDistCurve As System.Windows.Forms.TextBox
+    Friend WithEvents txtBlockLngCurve As System.Windows.Forms.TextBox
+End Class

@@ -1,0 +1,51 @@
+Partial Class mdiDendro
+    Inherits System.Windows.Forms.Form
+
+    Friend WithEvents mnuMakeSortedVersionOfLastTestTowardsReport As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuSaveSampleInHeidelberg As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuOpenTabularFileAsACollection As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents HowToInsertOrRemoveAZeroRingToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents ToolStripSeparator1 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents mnuSkeletonPlotAndPointerYearsSettings As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents UncheckOnNotFullOverlapOnReferenceToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuSetNoReference As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator2 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents mnuUncheckMembersMarkedAsSameStem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CalculateTTestValueToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ShowCurveNormalizationSelectorToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolboxForNormalizationAlgorithmsToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuMakeSampleFromCurrentCorridorData As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents mnuEnableBesancontxtFileLookup As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuCloseAllSamples As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents TechnicalSettingsToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents WindowsListToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents SetNoSecondaryReferenceSelectedToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents OpenAGroupOfCollectionFilesToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuSaveCollGrp As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents latencyTimer As System.Windows.Forms.Timer
+    Friend WithEvents mnuRenumberAllMembers As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuSaveSampleInChronology As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuCoordOpenYoungest As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator3 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents mnuCheckMembersWithSameStemAlreadyInTargetCollection As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuCommentCopyMemberIdents As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuSaveWidthAndPointLabels As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuEnableSaveRingWidthAndPointLabelsData As System.Windows.Forms.ToolStripMenuItem
+    Public WithEvents ToolStripSeparator4 As System.Windows.Forms.ToolStripSeparator
+    Public WithEvents ToolStripSeparator5 As System.Windows.Forms.ToolStripSeparator
+    Public WithEvents ToolStripSeparator6 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents mnuLateAndEarlyWoodMenu As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuWriteDecadalAlike As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuWriteLateWoodAsDecadal As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuWriteEarlyWoodAsDecadal As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuTransformCollection As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuAlignTheHeartsOfAllMembers As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuWriteRWLCompressed As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuMenuAddToThisCollection As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuSelectSingleDirectoryToAddFrom As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuOpenSingleSampleFiles As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents OpenSingleSampleFilesToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuOpenPosFile As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuOpenWidFile As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuOpenTucsonChronologyFile As System.Windows.Forms.ToolStripMenuItem
+End Class

@@ -1,0 +1,26 @@
+Option Explicit On 
+
+''' <summary>
+''' Holds the instruction text for X-ray ladder calibration.
+''' </summary>
+Module calibrationForXRay
+    ''' <summary>
+    ''' Chr(13) &amp; Chr(10) is a line break, and two of them give a blank line. Doubled quotes
+    ''' inside the literal give one quote character. The menu and option names quoted here are plain
+    ''' text, so if those captions change this text must be changed to match.
+    ''' </summary>
+    Public calibrationInfo As String = "A .pos file for X-ray calibration consists of a starting point and a number of double-points like 2:1, 2:2, 3:1, 3:2," & Chr(13) & Chr(10) & _
+        "where each double-point should be set around a rectangular area which should be used for calibration." & Chr(13) & Chr(10) & Chr(13) & Chr(10) & _
+        "An attached point-label for the double-point tells the appropriate calibrated value (density) to be used for that area." & Chr(13) & Chr(10) & Chr(13) & Chr(10) & _
+        "E.g. when a gray area from an X-ray scan should be understood as (calibrated to) the scaled density value 314," & Chr(13) & Chr(10) & _
+        "then the point-label should be set to 314" & Chr(13) & Chr(10) & Chr(13) & Chr(10) & _
+        "After saving this as a .pos file, it is time to create the ""calibration curve""." & Chr(13) & Chr(10) & Chr(13) & Chr(10) & _
+        "You should now issue the command ""CI-measurements /Create or load calibration curve"" and then within the new window that pops up" & Chr(13) & Chr(10) & """Calibration CURVES/Create(X-Ray) calibration curve from ladder image .pos file"" and then after inspection save that calibration curve." & Chr(13) & Chr(10) & _
+        "(You have to load that calibration curve file the next time you want to apply this calibration!)" & Chr(13) & Chr(10) & Chr(13) & Chr(10) & _
+        "To use calibration, first see that ""Enable color intensity (CI) measurements"" and ""Enable calibration"" are checked (enabled)." & Chr(13) & Chr(10) & _
+        "Then enable and set up those CI collectors you want to use for CI measurements." & Chr(13) & Chr(10) & _
+        "This setup is done at ""Settings/Settings for color intensity (CI) measurements"" (or right-click on the blue lb button when enabled)" & Chr(13) & Chr(10) & Chr(13) & Chr(10) & _
+        "Then open an image or an already existing .pos file for which you want to generate density data out of color intensity data." & Chr(13) & Chr(10) & Chr(13) & Chr(10) & _
+        "To actually generate that data, click the blue lb button and see that data is generated." & Chr(13) & Chr(10) & _
+        "To make this density data saved in .wid-files according to your CI collectors setup, use the command" & Chr(13) & Chr(10) & """File/Save CI measurement .wid files AND .pos file if unsaved"""
+End Module

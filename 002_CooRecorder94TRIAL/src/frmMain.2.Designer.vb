@@ -1,0 +1,54 @@
+Partial Class frmMain
+    Inherits frmImgDisplay
+
+    Friend WithEvents HelpToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents Timer1 As System.Windows.Forms.Timer
+    Friend WithEvents mnuSaveAsXML As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuSaveAsposWithOrigoAdjustment As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuOpenXML As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuReload As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripStatusLabel2 As System.Windows.Forms.ToolStripStatusLabel
+    Friend WithEvents tsBtnCalcBlue As System.Windows.Forms.ToolStripButton
+    Friend WithEvents RunToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents StartRingWidthCurveConverterProgramToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents grpVerticalLines As System.Windows.Forms.GroupBox
+    Friend WithEvents chkWithVerticalLines As System.Windows.Forms.CheckBox
+    Friend WithEvents btnGetVerticalLinePosition As System.Windows.Forms.Button
+    Friend WithEvents Label1 As System.Windows.Forms.Label
+    Friend WithEvents txtVerticalLinesDist As System.Windows.Forms.TextBox
+    Friend WithEvents tsCrackMarker As System.Windows.Forms.ToolStripButton
+    Friend WithEvents tsBtn_helP_Line As System.Windows.Forms.ToolStripButton
+    Friend WithEvents mnuSetDate As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator4 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents chkConnectPoints As System.Windows.Forms.CheckBox
+    Friend WithEvents mnuSaveAswidFileForDebug As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparatorSaveXML As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents mnuEnableRingWidthCurveDisplay As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuSelectReferencewidfile As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuRemoveReference As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ts_Btn_DistToPith As System.Windows.Forms.ToolStripButton
+    Friend WithEvents tsBtn_ToCDendro As System.Windows.Forms.ToolStripButton
+    Friend WithEvents ToolStripSeparator6 As System.Windows.Forms.ToolStripSeparator
+    Friend WithEvents TopVScroll As System.Windows.Forms.VScrollBar
+    Friend WithEvents topHScroll As System.Windows.Forms.HScrollBar
+    Friend WithEvents chkTopScroll As System.Windows.Forms.CheckBox
+    Friend WithEvents mnuReloadImage As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuOpenposFileButREPLACEImage As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents CICalibrationToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuBlueChannelSettings As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuChangeNumberOfColorIntensityCICollectors As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuSaveCIWidFiles As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuRemindMeAboutCalibration As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuSaveCurrentCICollectorsInAFile As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuLoadOldCICollectorsFromFile As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents tsBtn_Densitometer As System.Windows.Forms.ToolStripButton
+    Friend WithEvents mnuShowCalibrationCurve As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuDensitometer As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents OpenSRGBLinearRGBCalculatorToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents TryRetrieveSettingsFromAnOldCooRecorderVersionParameterFileToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuReadIT8CalibrationFile As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuCICalibrationHeader As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuSaveCurrentImage As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents mnuTransformImageByCalibration As System.Windows.Forms.ToolStripMenuItem
+    Friend WithEvents ToolStripSeparator7 As System.Windows.Forms.ToolStripSeparator
+End Class
