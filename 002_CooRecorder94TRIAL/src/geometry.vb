@@ -1,20 +1,5 @@
 Module geometry
     ''' <summary>
-    ''' Compares squared distances. Returns True when the trial point is closer to each end than the
-    ''' ends are to each other. E.g. ends (0,0) and (10,0) give 100, and (5,8) gives 89 to both, so
-    ''' it counts although it lies off the segment.
-    ''' </summary>
-    Public Function isTrialPointBetweenTwoOthers(ByRef x1 As Integer, ByRef y1 As Integer, ByRef x2 As Integer, ByRef y2 As Integer, ByRef xTry As Integer, ByRef yTry As Integer) As Boolean
-        'vulgar distance of the two limit points:
-        Static ei As Single
-        ei = (x1 - x2) * (x1 - x2) + (y1 - y2) * (y1 - y2)
-        'vulgar distance of xTry-from the limtpoints
-        Dim el As Single = (xTry - x1) * (xTry - x1) + (yTry - y1) * (yTry - y1)
-        Dim es As Single = (xTry - x2) * (xTry - x2) + (yTry - y2) * (yTry - y2)
-        '...s: es < ei = not necessarely sufficient condition for point xTry to be within the (rectangular) zoom area!
-        Return (el < ei) And (es < ei)
-    End Function
-    ''' <summary>
     ''' Draws a rectangle of width h centred on segment p1-p2, with its short sides through p1 and
     ''' p2; h = 0 makes it square. E.g. p1 (0,0), p2 (10,0), h 4 gives corners (0,-2), (0,2),
     ''' (10,2), (10,-2).

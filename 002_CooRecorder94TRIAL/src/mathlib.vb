@@ -1574,18 +1574,6 @@ Err_:
     End Function
 
 
-    Public Function min(ByVal x1 As Double, ByVal x2 As Double, ByVal x3 As Double) As Double
-        If x1 <= x2 And x1 <= x3 Then Return x1
-        If x2 <= x3 Then Return x2
-        Return x3
-    End Function
-
-    Public Function max(ByVal x1 As Double, ByVal x2 As Double, ByVal x3 As Double) As Double
-        If x1 >= x2 And x1 >= x3 Then Return x1
-        If x2 >= x3 Then Return x2
-        Return x3
-    End Function
-
     Public Function properFormHeight(f As Form, customHeight As Integer) As Integer
         Dim b As Integer
         Dim c As Integer
