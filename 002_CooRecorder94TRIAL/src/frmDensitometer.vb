@@ -295,9 +295,7 @@ L0:
     Public Sub calculateHistogramData()
         On Error GoTo L0
         Static inHere As Boolean
-        With DataBox
-            If (Not .DENSITOMETERMODE) And Not (DataBox.STARTDENSITOMETERMODE And DataBox.specialPoints > 0) Then Exit Sub
-        End With
+        If (Not DataBox.DENSITOMETERMODE) And Not (DataBox.STARTDENSITOMETERMODE And DataBox.specialPoints > 0) Then Exit Sub
 
         If inHere Then Exit Sub
         inHere = True
@@ -321,7 +319,7 @@ L0:
             frmMain.reloadDestroyedImage()
         End If
         If Not colorPath Is Nothing Then colorPath.clear()
-        colorPathAndExtremePointInfo(colorPath, frmMain.thisBitmap, p1, p3, densitoMeterFrameWidth, , myCICollector)
+        colorPathAndExtremePointInfo(colorPath, frmMain.thisBitmap, p1, p3, densitoMeterFrameWidth, Nothing, myCICollector)
         If chkSpatialDistribution.Checked Then
             cVal = findColorShadeAroundExtremePoint(myCICollector, colorPath)
             Call getSpatialRectangleCornerPoints(frmMain.thisBitmap, p1, p3, colorPath, cornerPoints)

@@ -493,6 +493,13 @@ errHand:
         repaint()
     End Sub
 
+    ''' <summary>
+    ''' Form without an enclosing pair, for the menu commands that treat all rings.
+    ''' </summary>
+    Private Function addOrMarkLateWoodPoints(ByRef pointType As ePointTypeT, ByRef forAll As Boolean) As Boolean
+        Return addOrMarkLateWoodPoints(pointType, forAll, New DataBox.aPairT)
+    End Function
+
     Private Function addOrMarkLateWoodPoints(ByRef pointType As ePointTypeT, ByRef forAll As Boolean, ByRef enclosingPair As DataBox.aPairT) As Boolean
         Dim newXSeasonWoodRetrieved As Boolean
         Dim enclosingPairs(0) As DataBox.aPairT

@@ -16,7 +16,7 @@ Partial Public Class frmMain
     ''' </summary>
     Public Sub setlblFilenames(ByVal newImgName As String, _
                                ByVal newDataName As String, _
-                               ByVal newRefName As String, _
+                               Optional ByVal newRefName As String = "", _
                                Optional ByVal datedInfo As String = "", Optional ByVal newCalibrationFilename As String = "")
 
         Dim PathName As String = ""
@@ -160,7 +160,7 @@ Partial Public Class frmMain
         Else
             clearAll()
             imageClosedDown = True
-            resetYearsAndWidths()
+            sampleTree.resetYearsAndWidths()
 
             If all Then
                 clearImgHandler()
@@ -184,7 +184,7 @@ Again:
             Else
                 clearAll()
                 imageClosedDown = True
-                resetYearsAndWidths()
+                sampleTree.resetYearsAndWidths()
                 If all Then
                     clearImgHandler()
                     doneAllCloses = True
@@ -197,7 +197,7 @@ Again:
             End If
             clearAll()
             imageClosedDown = True
-            resetYearsAndWidths()
+            sampleTree.resetYearsAndWidths()
         Else
             stop1 = True
             GoTo NoGo

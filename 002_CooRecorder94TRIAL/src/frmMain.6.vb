@@ -14,7 +14,7 @@ Partial Public Class frmMain : Inherits frmImgDisplay
     Private Function specialModeSetup(ByRef specialSelect As specialModeT) As Boolean
 
         '20170419
-        If specialModeCancel() Then
+        If specialModeCancel(True) Then
             ' When specialModeCancel reports True, setup stops here, and no mode data, caption or
             ' menus are changed.
             specialModeSetup = False
@@ -216,7 +216,7 @@ err_:
 
             disablePanpictpaint()
 
-            sortOrderedData(dummy)
+            sortOrderedData(dummy, False)
 
             '20130822
             If p_enableRingWidthCurveDisplay AndAlso refTree.years > 0 AndAlso Not dated Then
@@ -272,7 +272,7 @@ err_:
 
 
         ' If closeDown refuses, nothing is loaded and no message is shown.
-        If Not closeDown() Then Exit Sub
+        If Not closeDown(False) Then Exit Sub
 
 
         disablePanpictpaint()
@@ -302,7 +302,7 @@ err_:
 
         calculateSampleTreeWidths()
 
-        sortOrderedData(dummy2)
+        sortOrderedData(dummy2, False)
 
         ' Painting resumes before the correlation step, so any message box appears over a
         ' repainted form.
@@ -387,7 +387,7 @@ err_:
         If posFileName <> "" Then '20120119
 
             ' If closeDown refuses, the current file stays open and False is returned.
-            If closeDown() = False Then
+            If closeDown(False) = False Then
                 GoTo err_
             End If
 

@@ -356,7 +356,7 @@ EndError:
             .collectorEnabled = chkCICollectorEnable.Checked
 
             .comment = Trim(txtComment.Text)
-            CICindex = .collectorNumber()
+            CICindex = .collectorNumber
             ToolTip1.SetToolTip(rdButtons(CICindex), .comment)
             .channel = colorChannelSetting()
             .colorIx = calibrationLookup.colorIndex(.channel)
@@ -420,7 +420,7 @@ Private Sub displayCICollectorDataInForm(ByVal thisCICollector As CICollector)
 
 		grpCIData.Text = "CI collector " & .collectorNumber.ToString()
 		txtComment.Text = Trim(.comment)
-		aaInteger = .collectorNumber()
+		aaInteger = .collectorNumber
 		ToolTip1.SetToolTip(rdButtons(aaInteger), .comment)
 		If (.channel.StartsWith("R")) Then
 			rdRed.Checked = True

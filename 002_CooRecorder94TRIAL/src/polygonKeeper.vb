@@ -175,7 +175,7 @@ XMLde: On Error Resume Next
             For i = 0 To curPolygon.points - 1
                 ' Only the first point carries the polygon name as its comment.
                 If i = 0 Then comment = curPolygon.name Else comment = ""
-                DataBox.saveData(curPolygon(i), curPolygon.pY(i), False, comment, False, CooRparameters.ePointTypeT.normal, -1, n, False)
+                DataBox.saveData(curPolygon(i), curPolygon.pY(i), False, comment, False, CooRparameters.ePointTypeT.eSTDPNT, -1, n, False)
             Next
             ' Closing after each polygon keeps the groups apart in DataBox.
             DataBox.closeGroup()

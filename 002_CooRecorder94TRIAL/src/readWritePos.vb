@@ -9,7 +9,14 @@ Module readWritePos
     ''' </summary>
     Function loadDataFile(ByVal posfileName As String, ByRef aNew As Boolean, ByRef newImageFileName As String, ByRef requestAnotherImage As Boolean) As Boolean
         Dim dummy As String = ""
-        loadDataFile(posfileName, aNew, newImageFileName, requestAnotherImage, dummy)
+        Return loadDataFile(posfileName, aNew, newImageFileName, requestAnotherImage, dummy)
+    End Function
+
+    ''' <summary>
+    ''' Older form, for reloads that keep the current image: no other image is requested.
+    ''' </summary>
+    Function loadDataFile(ByVal posfileName As String, ByRef aNew As Boolean, ByRef newImageFileName As String) As Boolean
+        Return loadDataFile(posfileName, aNew, newImageFileName, False)
     End Function
 
     Function loadDataFile(ByVal posfileName As String, ByRef aNew As Boolean, ByRef newImageFileName As String, ByRef requestAnotherImage As Boolean, ByRef delayedMessage As String) As Boolean
@@ -418,6 +425,13 @@ incomprehensibleLine:
 incomprehensibleLine:
         MsgBox("Bad data: " & d)
         Return CInt(0)
+    End Function
+
+    ''' <summary>
+    ''' Older forms without msg (and without xmlFile and origo): the result is shown in a box.
+    ''' </summary>
+    Function coordSave(ByVal Filename As String, Optional ByVal xmlFile As Boolean = False, Optional ByVal origo As Point = Nothing) As Boolean
+        Return coordSave(Filename, xmlFile, origo, Nothing)
     End Function
 
     ' saves either .pos or .xml-files.
