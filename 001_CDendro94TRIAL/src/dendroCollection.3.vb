@@ -10,7 +10,7 @@ Partial Class dendroCollection
     ''' ever sets doCancel and saidYesToAll to True, so they carry over between calls. Once
     ''' saidYesToAll is set, later duplicates are replaced without asking.
     ''' </summary>
-    Public Function legalToAdd2(ByVal collectionFileName As String, ByVal sampleId As String, ByRef atOffset As Integer, ByRef doCancel As Boolean, _
+    Public Overloads Function legalToAdd2(ByVal collectionFileName As String, ByVal sampleId As String, ByRef atOffset As Integer, ByRef doCancel As Boolean, _
                                 ByVal askYesToAll As Boolean, ByRef saidYesToAll As Boolean, ByRef operatorAnsweredYesNo As Boolean) As Boolean
         'answers "yes" if sample not already in collection
         Dim i As Integer

@@ -504,7 +504,4 @@ l:
 ' updated.
 L:
     End Sub
-    Private Sub cmdEdit_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdEdit.Click
-        cmdEdit_Click()
-    End Sub
 End Class

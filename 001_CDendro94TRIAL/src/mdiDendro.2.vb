@@ -96,7 +96,7 @@ Partial Class mdiDendro
     Dim mainBorderWidth As Integer = 1
     Dim mainTitleBarHeight As Integer = 32
 
-    Dim allowKillAllWindows As Boolean = False
+    Friend allowKillAllWindows As Boolean = False
 
     ''' <summary>
     ''' A file-dialog filter is made of display text and pattern pairs separated by "|", with
@@ -110,13 +110,13 @@ Partial Class mdiDendro
 
     Dim dendroDBPathToStore As String = ""
     Dim lastPosFilePath As String = ""
-    Dim BS As BuildPostString = New BuildPostString()
+    Private WithEvents BS As BuildPostString = New BuildPostString()
     ''' <summary>
     ''' Field initializers run in declaration order, so BS must stay declared above this line; moved
     ''' below, it would still be Nothing when handed to this constructor. Both objects exist before
     ''' the constructor body runs.
     ''' </summary>
     Dim CooRecorderCommunication As _CooRecorderCommunication = New _CooRecorderCommunication("CooRecorderTRIAL", "CDendroTRIAL", BS)
-    Dim p_CooRecorderExeFileName As String = ""
+    Friend p_CooRecorderExeFileName As String = ""
 
 End Class

@@ -5,13 +5,6 @@ Partial Friend Class mdiDendro
 
 #Region "Variable declarations"
 
-    ''' <summary>
-    ''' Every decadal-format write handler shows this same message instead of writing a file.
-    ''' </summary>
-    Const noDecadalWriteMsg As String = _
-"This TRIAL version of CDendro cannot write .rwl or .fh files (decadal files)!"
-
-    Public Property windowsCascading As Boolean
 #End Region
     Private Sub mdiDendro_Activated(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles Me.Activated
         If Not IAmLoaded Then Exit Sub

@@ -2,7 +2,6 @@ Partial Friend Class mdiDendro
     Inherits System.Windows.Forms.Form
 
     'This is a workaround which avoids a stupid delay after window activation for the first time:
-    Public Property windowsCascading As Boolean
     'The window on top corresponds to the frmProperty class depending on it probably is a window with a frmSample or a
     'frmCollection to which frmProperty is connected.
     ''' <summary>
@@ -221,7 +220,6 @@ fail:
         End If
 
     End Function
-    Public Property NoWindowsCascading As Boolean
 
     Public Sub tellFormActivated(ByVal w As formInfoClass, goneNormal As Boolean)
 

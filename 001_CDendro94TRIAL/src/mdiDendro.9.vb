@@ -138,8 +138,6 @@ ErrorHandler:
 #End Region
 
 #Region "twin Program (CooRecorder) Communication"
-    Public WithEvents BS As BuildPostString
-
     ''' <summary>
     ''' Message 1024 is handled here and never passed to the base WndProc. Each such message carries
     ''' one byte in WParam and one in LParam, so both must lie in 0 to 255 or CByte raises an
