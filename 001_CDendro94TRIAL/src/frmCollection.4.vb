@@ -10,7 +10,7 @@ Partial Friend Class frmCollection
 
 	Private Sub cmdEdit_Click() Handles cmdEdit.Click
 		' The Static flag blocks re-entry, for example from a second click handled while
-		' cybis_DoEvents pumps messages. Every exit path has to clear it, or the button stops
+		' syrenia_DoEvents pumps messages. Every exit path has to clear it, or the button stops
 		' working.
 		Static computing As Boolean
 		If operating() Then Exit Sub
@@ -22,7 +22,7 @@ Partial Friend Class frmCollection
 			If lstVSamples.FocusedItem Is Nothing Then
 				MsgBox("There is no member selected!")
 			Else
-				Dim memberFile As treelib.memberFile = lstVSamples.FocusedItem.Tag
+				Dim memberFile As memberFile = lstVSamples.FocusedItem.Tag
 				If myCollection.editMember(memberFile) Then
 					formInfo.unSaved = True
 					mdiDendro.enableMenues()
@@ -103,7 +103,7 @@ exitSub:
 			If OldColor = Nothing Then OldColor = btnCancelOrCloseReport.BackColor
 			btnCancelOrCloseReport.BackColor = System.Drawing.Color.White
 			btnCancelOrCloseReport.Visible = True
-			cybis_DoEvents(0)
+			syrenia_DoEvents(0)
 		Else
 			btnCancelOrCloseReport.Text = closeReportTxt
 			If Not OldColor = Nothing Then btnCancelOrCloseReport.BackColor = OldColor
@@ -263,7 +263,7 @@ badExit:
 		End If
 
 		stopReport = False
-		cybis_DoEvents(0)
+		syrenia_DoEvents(0)
 		showWeb()
 		setOperating()
 
@@ -688,7 +688,7 @@ badExit:
 			MsgBox("There is no member selected!")
 			Exit Sub
 		End If
-		Dim mF As treelib.memberFile = lstVSamples.FocusedItem.Tag
+		Dim mF As memberFile = lstVSamples.FocusedItem.Tag
 		Dim cOldMemb As Integer = mF(myCollection)
 		Dim tC As String = InputBox("Name for new target collection", , "COL_" & mF.memberIdent)
 		Dim newCollection As dendroCollection = Nothing
@@ -696,7 +696,7 @@ badExit:
 		If tC <> "" Then newCollection = mdiDendro.mnuNewCollection_Click(tC)
 
 		If Not newCollection Is Nothing Then
-			Dim newMember As treelib.memberFile = newCollection.acceptNextMemberOfMine(mF, 0)
+			Dim newMember As memberFile = newCollection.acceptNextMemberOfMine(mF, 0)
 			newMember.dated = True
 			' The value from mF(myCollection) becomes the new collection's dating year.
 			newCollection.yearDated = cOldMemb

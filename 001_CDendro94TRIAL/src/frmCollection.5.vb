@@ -122,13 +122,13 @@ L1:
                 MsgBox("Not necessary to do when this box is not checked!")
                 Exit Sub
             End If
-            ' cybis_DoEvents lets queued clicks run in the middle of this handler; the static flag
+            ' syrenia_DoEvents lets queued clicks run in the middle of this handler; the static flag
             ' makes such a nested call beep and return.
             Static busy As Boolean = False
             If busy = True Then Beep() : Exit Sub 'not reentrant!
             busy = True
             useWaitCursorSet()
-            cybis_DoEvents(0)
+            syrenia_DoEvents(0)
             myCollection.updateSameStemInfo()
             myCollection.updateWholeSameStemColumn()
             useWaitCursorReset()
@@ -493,7 +493,7 @@ L0:
             End If
         End With
 l1:
-        cybis_DoEvents(0)
+        syrenia_DoEvents(0)
         Call setRefreshCancelAndSaveCloseReportCmd(False)
         resetOperating()
         Exit Sub
@@ -561,7 +561,7 @@ L0: MsgBox("cmdShowCrossCorr_Click: " & Err.Description)
     End Sub
     Public Sub doShowTimeLines()
         If Not _timeLinesRequest Is Nothing And Not myFrmTimeLines Is Nothing Then
-            _timeLinesRequest.collectionName = myCollection.fileNameNoPath()
+            _timeLinesRequest.collectionName = myCollection.fileNameNoPath
             myFrmTimeLines.doShowTimeLines(_timeLinesRequest)
         End If
     End Sub
@@ -570,7 +570,7 @@ L0: MsgBox("cmdShowCrossCorr_Click: " & Err.Description)
             ' Unlike doShowTimeLines, this redraws only a window that is already loaded and never
             ' opens a new one.
             If myFrmTimeLines.IAmLoaded Then
-                _timeLinesRequest.collectionName = myCollection.fileNameNoPath()
+                _timeLinesRequest.collectionName = myCollection.fileNameNoPath
                 myFrmTimeLines.doShowTimeLines(_timeLinesRequest)
             End If
         End If
@@ -601,7 +601,7 @@ L0: MsgBox("cmdShowCrossCorr_Click: " & Err.Description)
         ' reset along with the box at the end.
         chkSumByStem.Checked = Not displayAllRadii
         cmdDoNormalize(False, False, _timeLinesRequest)
-        _timeLinesRequest.collectionName = myCollection.fileNameNoPath()
+        _timeLinesRequest.collectionName = myCollection.fileNameNoPath
         If _timeLinesRequest.getTimeLinesGif(fullGifFileName) Then gifCreated = True
 L0:
         myCollection.myRingchain = collectionBackup

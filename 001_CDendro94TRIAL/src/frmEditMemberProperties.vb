@@ -670,7 +670,7 @@ leave:
             Dim s1 As String = UCase(CStr(x)), s2 As String = UCase(CStr(y))
             ' sortOrder is +1 or -1 and flips every result, so one comparer gives both directions.
             ' With sortOrder 1, "Age" against "Site" returns 1, putting Site first.
-            If isCybisTag(s1) And Not isCybisTag(s2) Then Return -1 * thisForm.sortOrder
+            If isSyreniaTag(s1) And Not isSyreniaTag(s2) Then Return -1 * thisForm.sortOrder
             If s1 < s2 Then Return 1 * thisForm.sortOrder
             If s1 = s2 Then Return 0
             Return -1 * thisForm.sortOrder

@@ -80,7 +80,7 @@ Partial Class frmSample
 		Me.fraSkeleton = New System.Windows.Forms.GroupBox()
 		Me.lblOffset = New System.Windows.Forms.Label()
 		Me.lblOffsetWithinRef = New System.Windows.Forms.Label()
-		Me.pBox = New WindowsControlLibraryCybis1.pictureBoxGetKey()
+		Me.pBox = New WindowsControlLibrarySyrenia1.pictureBoxGetKey()
 		Me.lblScaleInfo = New System.Windows.Forms.Label()
 		Me.lbl_isOffset = New System.Windows.Forms.Label()
 		Me.lblReference = New System.Windows.Forms.Label()

@@ -2,7 +2,7 @@ Partial Class frmSample
     Inherits System.Windows.Forms.Form
 
     Friend WithEvents txtRings As System.Windows.Forms.TextBox
-    Friend WithEvents pBox As WindowsControlLibraryCybis1.pictureBoxGetKey
+    Friend WithEvents pBox As WindowsControlLibrarySyrenia1.pictureBoxGetKey
     Friend WithEvents timPainter As System.Windows.Forms.Timer
     Public WithEvents txtOffset As System.Windows.Forms.TextBox
     Friend WithEvents rdSeasonFull As System.Windows.Forms.RadioButton
