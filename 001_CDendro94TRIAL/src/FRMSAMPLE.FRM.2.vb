@@ -50,11 +50,11 @@ Partial Friend Class frmSample
             If myRingchain.plotCollectionMembers Then
                 ' Right-aligned tabs take 20 more pixels. Collection members also need room for
                 ' the vertical scroller placed just right of pBox.
-                pBox.Width = SSTab1.Width - IIf(frmPlotWinSet.p_TabAlignment = TabAlignmentConstants.vbAlignRight, 55, 35)
+                pBox.Width = SSTab1.Width - IIf(frmPlotWinSet.p_TabAlignment = TabAlignment.Right, 55, 35)
                 VScroller.Left = pBox.Left + pBox.Width
                 VScroller.Top = pBox.Top
             Else
-                pBox.Width = SSTab1.Width - IIf(frmPlotWinSet.p_TabAlignment = TabAlignmentConstants.vbAlignRight, 40, 20)
+                pBox.Width = SSTab1.Width - IIf(frmPlotWinSet.p_TabAlignment = TabAlignment.Right, 40, 20)
             End If
             HScroller.Width = pBox.Width
             lblReference.Width = SSTab1.Width - lblReference.Left - 7

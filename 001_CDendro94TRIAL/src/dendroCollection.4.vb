@@ -162,7 +162,7 @@ err_Renamed:
                 ' Only checked members with an existing header are cleared. changed is set even
                 ' when the comment was already empty.
                 If Not (members(iMember).decHeader Is Nothing) Then
-                    members(iMember).decHeader.set_comment(False, "")
+                    members(iMember).decHeader.comment(False) = ""
                     changed = True
                 End If
             End If
@@ -224,14 +224,14 @@ err_Renamed:
                     If .decHeader Is Nothing Then
                         .decHeader = newMemberDecHeader()
                     End If
-                    oldDecHeader = .decHeader.get_comment(False)
+                    oldDecHeader = .decHeader.comment(False)
                     ' The name is prepended with a space only when it is not already contained in
                     ' the comment.
                     If oldDecHeader = "" Then
-                        .decHeader.set_comment(False, myName)
+                        .decHeader.comment(False) = myName
                         added = True
                     ElseIf InStr(oldDecHeader, myName) = 0 Then
-                        .decHeader.set_comment(False, myName & " " & oldDecHeader)
+                        .decHeader.comment(False) = myName & " " & oldDecHeader
                         added = True
                     End If
                     If added Then
@@ -268,7 +268,7 @@ err_Renamed:
                     changed = True
                     If .decHeader Is Nothing Then .decHeader = newMemberDecHeader()
 
-                    oldComment = .decHeader.get_comment(False)
+                    oldComment = .decHeader.comment(False)
                     separator2 = ""
                     ' The line break is used only when both old comment and t are non-empty.
                     ' Otherwise the texts are joined directly: "oak" and "bark" become "oakbark".
@@ -276,9 +276,9 @@ err_Renamed:
                         separator2 = vbCrLf
                     End If
                     If inFront = True Then
-                        .decHeader.set_comment(False, t & separator2 & oldComment)
+                        .decHeader.comment(False) = t & separator2 & oldComment
                     Else
-                        .decHeader.set_comment(False, oldComment & separator2 & t)
+                        .decHeader.comment(False) = oldComment & separator2 & t
                     End If
 
                 End If
@@ -718,7 +718,7 @@ err_Renamed:
             myRingchain.transformInfo = myRingchain.selectors(treelib.p_sortBy).algorithmDescript
             transformInfo = myRingchain.transformInfo
 
-            myRingchain.timeStamp = Timer 'time stamp
+            myRingchain.timeStamp = Microsoft.VisualBasic.Timer 'time stamp
 
             zeroDwCtr = 0
             ' Zero values are counted in dW when there is any dW, otherwise in rW.

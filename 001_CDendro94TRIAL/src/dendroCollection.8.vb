@@ -342,7 +342,7 @@ eh:
                     memberB = memberSort(memberA)
                     If memberB >= 0 Then
                         With members(memberB)
-                            textBlok = textBlok & "<td align=""center"">" & .year(Me).ToString & "</td>"
+                            textBlok = textBlok & "<td align=""center"">" & .yearDated(Me).ToString & "</td>"
                         End With
                     End If 'member is present
                 Next
@@ -426,7 +426,7 @@ eh:
                             If memberA = 0 Then
                                 addN = addN & Space(.columnWidth)
                             Else
-                                addN = addN & frontFill(.year(Me).ToString, .columnWidth)
+                                addN = addN & frontFill(.yearDated(Me).ToString, .columnWidth)
                             End If
                         End With
                     End If 'member is present

@@ -318,7 +318,7 @@ Class formInfoCollection
         Dim firstLineOnly As Boolean = False
         If Not coll Is Nothing Then
             ' Only the first line of the header comment is returned.
-            commentLine = line1Of(coll.decHeader._comment)
+            commentLine = line1Of(coll.decHeader.comment)
         End If
         Return commentLine
     End Function
@@ -360,7 +360,7 @@ Class formInfoSample
         ' Returns "" when the ring chain or its header is missing.
         If Not ringChain Is Nothing AndAlso
            Not ringChain.decHeader Is Nothing Then
-            commentLine = line1Of(ringChain.decHeader._comment)
+            commentLine = line1Of(ringChain.decHeader.comment)
         End If
         Return commentLine
     End Function

@@ -11,7 +11,7 @@ Friend Class frmCondReportSetting
 
     Private Sub frmCondReportSetting_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         ' AndAlso skips dated() when there is no reference chain, which counts as not dated.
-        Dim referenceIsDated As Boolean = Not (mdiDendro.refChain Is Nothing) AndAlso mdiDendro.refChain.dated()
+        Dim referenceIsDated As Boolean = Not (mdiDendro.refChain Is Nothing) AndAlso mdiDendro.refChain.dated
         Me.lblDatingWarning.Visible = Not referenceIsDated
         ' With the warning label hidden, every row moves up 25 px into the space it would take.
         If referenceIsDated Then

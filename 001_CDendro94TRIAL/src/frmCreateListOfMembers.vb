@@ -266,8 +266,8 @@ Public Class frmCreateListOfMembers
                     memberCount += 1
                     ' Start year = end year - rings + 1. For example, an end year of 1700 with 50
                     ' rings gives 1651.
-                    yearFrom = Math.Min(yearFrom, (.Xdate(myFrmCollection.myCollection) - .years + 1))
-                    yearTo = Math.Max(yearTo, .Xdate(myFrmCollection.myCollection))
+                    yearFrom = Math.Min(yearFrom, (.yearDated(myFrmCollection.myCollection) - .years + 1))
+                    yearTo = Math.Max(yearTo, .yearDated(myFrmCollection.myCollection))
                 End If
             End With
         Next
@@ -331,7 +331,7 @@ Public Class frmCreateListOfMembers
                     If Not .disabled And Not .disConnected Then
                         report &= "<tr><td>" & .memberIdent & "</td>"
                         report &= "<td align=""right"">" & .years.ToString & "</td>"
-                        X = .Xdate(myFrmCollection.myCollection)
+                        X = .yearDated(myFrmCollection.myCollection)
                         report &= "<td align=""center"">" & (X - .years + 1).ToString & "</td>"
                         report &= "<td align=""center"">" & X.ToString & "</td></tr>" & vbCrLf
                     End If

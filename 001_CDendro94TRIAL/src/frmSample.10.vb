@@ -396,7 +396,7 @@ L1:
 
         RoriginalSDev = 0#
 
-        RoriginalMean = meanValue(myRingchain.Rwidth, 1, myRingchain.rings, RoriginalSDev)
+        RoriginalMean = treelib.meanValue(myRingchain.Rwidth, 1, myRingchain.rings, RoriginalSDev)
         RdetrMean = 0#
         normDetrMean = 0#
         RDetrSDev = 0#
@@ -407,7 +407,7 @@ L1:
             tempDetrWidth(it2) = myRingchain.isRWidthDetrended()(it2)
         Next
 
-        RdetrMean = meanValue(tempDetrWidth, 1, myRingchain.rings, RDetrSDev)
+        RdetrMean = treelib.meanValue(tempDetrWidth, 1, myRingchain.rings, RDetrSDev)
 
         corr1 = autoCorr1(myRingchain.Rwidth, myRingchain.rings)
 
@@ -422,7 +422,7 @@ L1:
         ' When the sort selector has no points, the normalized mean, deviation, autocorrelation
         ' and sensitivity are all reported as 0.
         If nCorCpdbh > 0 Then
-            normDetrMean = meanValue(myRingchain.selectors(p_sortBy).dW, 1, nCorCpdbh, normDetrSDev)
+            normDetrMean = treelib.meanValue(myRingchain.selectors(p_sortBy).dW, 1, nCorCpdbh, normDetrSDev)
             corr1ncr = autoCorr1(myRingchain.selectors(p_sortBy).dW, nCorCpdbh)
             sensitivityNorm = treelib.sensitivity(myRingchain.selectors(p_sortBy).dW, 1, nCorCpdbh)
         End If

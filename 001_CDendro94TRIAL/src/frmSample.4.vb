@@ -234,7 +234,7 @@ getValidBlockData_Error:
             Dim nRingsText$
             nRingsText = " (of " & myRingchain.rings & ")"
             ' The comment uses the zero-based limits, for example "Block 10-49 (of 120) of name".
-            chgRing.decHeader.set_comment(True, "Block " & BlockStart(index) & "-" & BlockEnd & (nRingsText & " of " & myRingchain.niceShortName()))
+            chgRing.decHeader.comment(True) = "Block " & BlockStart(index) & "-" & BlockEnd & (nRingsText & " of " & myRingchain.niceShortName())
             chgRing.frm.setHeader(chgRing.decHeader, False)
 
             ' Marks the new form as an unsaved block.
@@ -316,7 +316,7 @@ getValidBlockData_Error:
                 chgRing.frm.storedInFile = False
                 '--- copy headerinfo
                 chgRing.decHeader = myRingchain.decHeader.getcopy()
-                chgRing.decHeader.set_comment(True, "Corridor data of " & myRingchain.niceShortName())
+                chgRing.decHeader.comment(True) = "Corridor data of " & myRingchain.niceShortName()
                 chgRing.frm.setHeader(chgRing.decHeader, False)
                 chgRing.transformInfo = myRingchain.transformInfo
 

@@ -153,7 +153,7 @@ Partial Friend Class frmSample
                                     ' Sample skeleton bars rise from mid-height and their labels
                                     ' sit 10 pixels above it. Reference bars at the same x hang
                                     ' downward, so both can be read together.
-                                    g.DrawLine(penSkeleton, xOnDisplay(sX), ywidth / 2, xOnDisplay(sX), ywidth / 2 - skLenThis * ywidth / 2)
+                                    g.DrawLine(penSkeleton, xOnDisplay(sX), CSng(ywidth / 2), xOnDisplay(sX), CSng(ywidth / 2 - skLenThis * ywidth / 2))
                                 ElseIf skLenThis = parameters.p_skeletonWide Then
                                     myS = myTrans(parameters.p_skeletonSmallIdentString)
                                 ElseIf skLenThis = parameters.p_skeletonNoData Then
@@ -345,7 +345,7 @@ Partial Friend Class frmSample
                                 myS = ""
 
                                 If skLenThis > 0 Then
-                                    g.DrawLine(penSkeletonREF, xOnDisplay(sX), ywidth / 2, xOnDisplay(sX), ywidth / 2 + skLenThis * ywidth / 2)
+                                    g.DrawLine(penSkeletonREF, xOnDisplay(sX), CSng(ywidth / 2), xOnDisplay(sX), CSng(ywidth / 2 + skLenThis * ywidth / 2))
                                 ElseIf skLenThis = parameters.p_skeletonWide Then
                                     myS = myTrans(parameters.p_skeletonSmallIdentString)
                                 ElseIf skLenThis = parameters.p_skeletonNoData Then

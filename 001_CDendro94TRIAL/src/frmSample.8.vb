@@ -128,10 +128,10 @@ Partial Friend Class frmSample
             ' The label is padded to the header text length plus 6, and each value is
             ' right-aligned to its column width, so the figures line up under the columns of
             ' the first row.
-            outText = "Std deviations:".trailFill(hd1.Length + 6, " "c)
+            outText = trailFill("Std deviations:", hd1.Length + 6, " "c)
             For ix = 0 To columns - 1
                 stdDev = calcCorrStdDev(ix)
-                outText &= CRound(stdDev, 2).frontFill(columnWidth(ix), " "c)
+                outText &= frontFill(CRound(stdDev, 2), columnWidth(ix), " "c)
             Next
             PrintLine(fnum, outText)
 

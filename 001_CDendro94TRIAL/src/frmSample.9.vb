@@ -335,8 +335,8 @@ errHand:
                          (pbf / 2), (67 / yearsPerLngBlockwise), pbf / 2, leftYear, 0)
 
 
-                pBoxG.DrawLine(penCCNorm, CSng(xOnDisplay(0)), pbf / 2, _
-                    CSng(xOnDisplay(Me.pBox.Width)), pbf / 2)
+                pBoxG.DrawLine(penCCNorm, CSng(xOnDisplay(0)), CSng(pbf / 2), _
+                    CSng(xOnDisplay(Me.pBox.Width)), CSng(pbf / 2))
 
                 ' The t-test uses yScale pbf/20 from baseline pbf, so t 0..20 spans the full
                 ' height.

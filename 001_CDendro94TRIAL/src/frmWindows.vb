@@ -192,7 +192,7 @@ Friend Class frmWindows
                     itm.SubItems.Item(6).Text = .comment
                     itm.SubItems.Item(7).Text = altSpec
                     If .isFrmCollection Then
-                        If CType(.frm, frmCollection).isTargetCollection Then
+                        If .isTargetCollection Then
                             ' A target collection shows "TARGET" instead of its length. That text
                             ' is not an integer, so the comparer falls back to text for such rows.
                             itm.SubItems.Item(3).Text = "TARGET"

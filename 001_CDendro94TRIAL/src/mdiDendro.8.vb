@@ -20,7 +20,7 @@ Partial Friend Class mdiDendro
         collectionsToFirstSave = ""
         getCWindows(theWin)
         Do While nextCWindow(theInfo, theWin)
-            If (theInfo.isFrmCollection And Not theInfo.nowClosing()) Then
+            If (theInfo.isFrmCollection And Not theInfo.nowClosing) Then
                 If (theInfo.unSaved Or Not theInfo.asReadFromOriginalRwlOrFhFile) Then
                     If collectionsToFirstSave <> "" Then collectionsToFirstSave &= vbCrLf
                     collectionsToFirstSave &= theInfo.fileNameNoPath()

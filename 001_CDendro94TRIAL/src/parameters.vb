@@ -633,7 +633,7 @@ Failed:
             If l > 0 Then
                 If scanback(fullFilename, l, "\"c) Then
                     thePath = Mid(fullFilename, 1, l - 1)
-                    If (mdiDendro.frmMoreSettings.p_rememberDECPaths _
+                    If (frmMoreSettings.p_rememberDECPaths _
                         And (fType = fileTypeT.DECTYPE Or fType = fileTypeT.rwlType)) Then
                         setParameter(pNameT.DECPATHP, thePath, False)
                     ElseIf (fType = fileTypeT.fGROUPFILE) Then

@@ -2429,7 +2429,7 @@ ender:
 
 
         Dim res As Single = b.quality(treelib.p_sortBy, 0)
-        Dim corrAsString As String = CRound(res, treelib.selectorsGlobal(treelib.p_sortBy).get_decimals(0))
+        Dim corrAsString As String = CRound(res, treelib.selectorsGlobal(treelib.p_sortBy).decimals(0))
         Return Mathlib.frontFill(Mathlib.frontFill(CStr(b.offsetInRef), 5, " "c) & Mathlib.frontFill(corrAsString, 5, " "c), fill, " "c)
 
     End Function
@@ -2453,7 +2453,7 @@ ender:
     Public Function CorrInfoAndYearOfMatch(ByRef best As selectorDef.qualityOfPosExtendedT) As String
         Dim tmp As String
         tmp = Mathlib.frontFill(CStr(best.offsetInRef), 5, " "c) & _
-                   Mathlib.frontFill(CRound(best.qualityFound, sortBy_Selector().get_decimals(0)), 5, " "c)
+                   Mathlib.frontFill(CRound(best.qualityFound, sortBy_Selector().decimals(0)), 5, " "c)
         If Not (mdiDendro.refChain Is Nothing) Then
             If (mdiDendro.refChain.dated) Then
                 tmp = tmp & " (" & CStr(mdiDendro.refChain.yearDated - best.offsetInRef) & ")"

@@ -628,7 +628,7 @@ FalseAtError:
             Exit Function
         End If
         If w.isFrmSample Then
-            fName = myRingchain.fullFileName()
+            fName = myRingchain.fullFileName
             coreId = myRingchain.coreId
             decHeader = myRingchain.decHeader.memberInfo()
         Else
@@ -686,7 +686,7 @@ erh:
             zeroValues = .zeroValues
             isDated = .dated
             atYear = .yearDated
-            Comment = .decHeader.get_comment(False)
+            Comment = .decHeader.comment(False)
         End With
 
         getDatingInfo = True
@@ -752,12 +752,12 @@ ErrorExit:
             If c_zeroValues = 0 Then c_zeroValues = rC.zeroValues
             dated = rC.dated
             dateYear = rC.yearDated
-            comment = rC.decHeader.get_comment(False)
+            comment = rC.decHeader.comment(False)
         End If
 
         ' Both statements after Then run only when the condition holds.
         If sampleAdding = sampleAddingT.eFROMSAMPLE And Not frmMoreSettings.p_copySampleCommentsToCollections Then _
-            comment = "" : rC.decHeader.set_comment(False, comment)
+            comment = "" : rC.decHeader.comment(False) = comment
 
         'Perform the adding
 
@@ -1243,7 +1243,7 @@ ErrorExit:
     ''' Returns the text before the first CRLF. A comment starting with CRLF is returned whole, with
     ''' isMultiLine False.
     ''' </summary>
-    Public Function line1Of(ByVal longComment As String, ByRef isMultiLine As Boolean) As String
+    Public Function line1Of(ByVal longComment As String, Optional ByRef isMultiLine As Boolean = False) As String
         On Error GoTo FirstLineAtErr
         Dim firstLinefeedLoc As Int32 = InStr(longComment, vbCrLf)
         If firstLinefeedLoc > 1 Then
