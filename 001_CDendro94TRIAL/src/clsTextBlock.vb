@@ -110,50 +110,74 @@ finish:
         ' trims and crops a text string to the needed maximum length.
     End Function
     ' The below properties are mostly there to save on indexed access (speed)
-    Public ReadOnly Property siteId() As String
+    Public Property siteId() As String
         Get
             Return (propertyValue(RWLKey(rwlKeyT.eSiteId)))
         End Get
+        Set(ByVal Value As String)
+            propertyValue(RWLKey(rwlKeyT.eSiteId)) = Value
+        End Set
     End Property
-    Public ReadOnly Property siteName() As String
+    Public Property siteName() As String
         Get
             Return (propertyValue(RWLKey(rwlKeyT.eLocation)))
         End Get
+        Set(ByVal Value As String)
+            propertyValue(RWLKey(rwlKeyT.eLocation)) = Value
+        End Set
     End Property
 
-    Public ReadOnly Property speciesCode() As String
+    Public Property speciesCode() As String
         Get
             Return (propertyValue(RWLKey(rwlKeyT.eSpeciesCode)))
         End Get
+        Set(ByVal Value As String)
+            propertyValue(RWLKey(rwlKeyT.eSpeciesCode)) = Value
+        End Set
     End Property
-    Public ReadOnly Property country() As String
+    Public Property country() As String
         Get
             Return (propertyValue(RWLKey(rwlKeyT.eCountry)))
         End Get
+        Set(ByVal Value As String)
+            propertyValue(RWLKey(rwlKeyT.eCountry)) = Value
+        End Set
     End Property
-    Public ReadOnly Property speciesName() As String
+    Public Property speciesName() As String
         Get
             Return (propertyValue(RWLKey(rwlKeyT.eSpeciesName)))
         End Get
+        Set(ByVal Value As String)
+            propertyValue(RWLKey(rwlKeyT.eSpeciesName)) = Value
+        End Set
     End Property
 
-    Public ReadOnly Property elevation() As String
+    Public Property elevation() As String
 
         Get
             Return (propertyValue(RWLKey(rwlKeyT.eElev)))
         End Get
+        Set(ByVal Value As String)
+            propertyValue(RWLKey(rwlKeyT.eElev)) = Value
+        End Set
     End Property
 
-    Public ReadOnly Property LatLong() As String
+    Public Property LatLong() As String
         Get
             Return (propertyValue(RWLKey(rwlKeyT.eLatLong)))
         End Get
+        Set(ByVal Value As String)
+            propertyValue(RWLKey(rwlKeyT.eLatLong)) = Value
+        End Set
     End Property
 
-    Public ReadOnly Property leadInvestigator() As String
+    Public Property leadInvestigator() As String
         Get
             Return (propertyValue(RWLKey(rwlKeyT.eName)))
         End Get
+        Set(ByVal Value As String)
+            propertyValue(RWLKey(rwlKeyT.eName)) = Value
+        End Set
     End Property
     Public ReadOnly Property distanceToPith() As String
         Get
@@ -196,6 +220,86 @@ finish:
         For i = 0 To Math.Min(propertyKeys(), _propertyValue.Length) - 1
             _propertyValue(i) = ""
         Next i
+    End Sub
+    Public Sub clearRWLPropertyvalues()
+        Dim i As rwlKeyT
+        ' Only the RWL header fields are cleared; the comment and the other keys stay.
+        For i = rwlKeyT.eSiteId To rwlKeyT.eName
+            propertyValue(RWLKey(i)) = ""
+        Next i
+    End Sub
+    ''' <summary>
+    ''' Adds another header to this one: keys without a value here take the other's value, and the
+    ''' other's comment is appended to this comment.
+    ''' </summary>
+    Public Sub addTextBlock(ByVal other As clsTextBlock)
+        Dim i As Integer
+        Dim key, v As String
+        For i = 1 To other.propertyKeys()
+            key = other.propertyKey(i)
+            v = other.propertyValue(key, False)
+            If v <> "" Then
+                If UCase(key) = RWLKey(rwlKeyT.eComment) Then
+                    comment(True) = v
+                ElseIf propertyValue(key, False) = "" Then
+                    propertyValue(key) = v
+                End If
+            End If
+        Next i
+    End Sub
+    ''' <summary>
+    ''' Marks the header with this program's version and licensee before it is written to a file.
+    ''' CDendroAndLicenseInfo reads them back.
+    ''' </summary>
+    Public Sub setOutputlicenseInfo()
+        propertyValue(CDendroTag) = frmAbout.CDendroVersion()
+        propertyValue(licenseTag) = frmRegister.regUserId
+    End Sub
+    Public Sub resetOutputlicenseInfo()
+        propertyValue(CDendroTag) = ""
+        propertyValue(licenseTag) = ""
+    End Sub
+    ''' <summary>
+    ''' The inverse of encodeAsKeyedInfo, also used for header lines read from files. Each row of
+    ''' "Key=Value" pairs separated by ";" sets those keys. A row starting with "COMMENT=", or
+    ''' holding anything else, is appended to the comment as a line of its own.
+    ''' </summary>
+    Public Sub decodeKeyedInfoAndComments(ByVal s As String)
+        Dim rows() As String = New String() {}
+        Dim nRows As Integer = 0
+        Dim pairs() As String
+        Dim t, key, v As String
+        Dim r, i, p As Integer
+        Dim keyed As Boolean
+        getRowsFromMultiRowString(s, rows, nRows)
+        For r = 1 To nRows
+            t = Trim(rows(r))
+            pairs = Split(t, ";")
+            keyed = t <> "" AndAlso UCase(Mid(t, 1, 8)) <> "COMMENT="
+            ' A key is one word before the first "="; one part that is no such pair makes the
+            ' whole row free text.
+            For i = 0 To pairs.Length - 1
+                p = InStr(pairs(i), "=")
+                If Trim(pairs(i)) <> "" AndAlso (p < 2 OrElse Trim(Mid(pairs(i), 1, p - 1)).Contains(" ")) Then keyed = False
+            Next i
+            If keyed Then
+                For i = 0 To pairs.Length - 1
+                    p = InStr(pairs(i), "=")
+                    If p > 1 Then
+                        key = Trim(Mid(pairs(i), 1, p - 1))
+                        v = Trim(Mid(pairs(i), p + 1))
+                        If UCase(key) = RWLKey(rwlKeyT.eComment) Then
+                            If v <> "" Then comment(True) = removeCommentTagsFromValue(v)
+                        Else
+                            propertyValue(key) = v
+                        End If
+                    End If
+                Next i
+            Else
+                t = removeCommentTagsFromValue(t)
+                If t <> "" And UCase(t) <> "COMMENT=" Then comment(True) = t
+            End If
+        Next r
     End Sub
     Public Sub takeCareOfRWLComment(ByVal intext As String, ByVal headerLines As Integer)
         Dim s As String = intext

@@ -23,6 +23,7 @@ Partial Friend Class frmSample
         Call Form_Initialize_Renamed()
     End Sub
 
+    Private cm As Boolean 'set once Form_Terminate_Renamed has run
     'Form overrides dispose to clean up the component list.
     <System.Diagnostics.DebuggerNonUserCode()>
     Protected Overloads Overrides Sub Dispose(ByVal Disposing As Boolean)

@@ -608,4 +608,12 @@ mistake:
 
 
 
+    ''' <summary>
+    ''' The text drawn for a skeleton marker. The program has one language, so a marker is shown as
+    ''' set, trimmed; Nothing gives "".
+    ''' </summary>
+    Private Function myTrans(ByVal s As String) As String
+        Return Trim(s)
+    End Function
+
 End Class

@@ -157,6 +157,9 @@ Friend Module parameters
     Public p_skeletonOrdinary As Single = -0.2
     Public p_skeletonWide As Single = -0.6
     Public p_skeletonNoData As Single = 0
+    'texts drawn at skeleton points coded p_skeletonWide and p_skeletonNoData
+    Public p_skeletonSmallIdentString As String = "B"
+    Public p_skeletonUnknownDataIdentString As String = "?"
     '
     Public Const d_corrStdDevEnable As Boolean = False
     Public p_corrStdDevEnable As Boolean = False

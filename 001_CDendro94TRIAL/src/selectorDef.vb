@@ -840,6 +840,15 @@ Module selectorDef
             End Set
         End Property
 
+        ''' <summary>
+        ''' Default property: selector(ix) tells whether field ix (0 Corr, 1 TTest) is displayed.
+        ''' </summary>
+        Default Public ReadOnly Property displayField(ByVal ix As Integer) As Boolean
+            Get
+                Return display(ix)
+            End Get
+        End Property
+
         Public ReadOnly Property display() As Boolean
             Get
                 If disabled Then Return False

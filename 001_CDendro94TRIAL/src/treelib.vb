@@ -107,13 +107,15 @@ isSyreniaTagExit:
         eElev
         eLatLong
         eName
+        eComment
     End Enum
     ''' <summary>
     ''' The order must follow rwlKeyT, since RWLKey indexes by its value. eLatLong maps to
-    ''' "EarthCoord".
+    ''' "EarthCoord". The comment key is written in capitals, as the header writers compare it
+    ''' with UCase of a key; it is no field of the RWL header rows, so isRWLKey stops at eName.
     ''' </summary>
     Private RWLKeyTxt() As String = {"SiteId", "Location", "SpeciesCode", _
-        "Country", "SpeciesName", "Elev", "EarthCoord", "Name"}
+        "Country", "SpeciesName", "Elev", "EarthCoord", "Name", "COMMENT"}
     Public Function RWLKey(ByVal keyNo As rwlKeyT) As String
         Return RWLKeyTxt(keyNo)
     End Function
@@ -124,7 +126,7 @@ isSyreniaTagExit:
         Dim i As Integer = 0
         On Error GoTo FalseAtError
         key = UCase(key)
-        For i = 0 To RWLKeyTxt.Length - 1
+        For i = 0 To rwlKeyT.eName
             If key = UCase(RWLKeyTxt(i)) Then Return True
         Next i
 FalseAtError:
@@ -327,6 +329,7 @@ FalseAtError:
         eCOLNotUsed = 0
         eCOLFirstUsed = 1
         eCOLMemberId = 1
+        colText = 1 'the item's own text; the columns after it are its subitems
         eCOLSameStem = 2
         eCOLOffset = 3
         eCOLEndYear = 4
@@ -432,6 +435,11 @@ FalseAtError:
         eSORTBYMEANSF
         eSORTBYPROP2YRSLIMITED
         eMAXSORTBY = 12
+    End Enum
+    'The corridor method: its detrender in ringChain.deTrenders and its selector in selectorsGlobal
+    Public Enum tsirkelIx As Integer
+        corridor = eDETRENDED.eCORRIDORDETREND
+        Detrend = sortByT.eSORTBYCORRIDOR
     End Enum
     Private _allowTabWarnings As Boolean = True
 
@@ -1879,4 +1887,11 @@ ErrorExit: 'Normal exit works also...
 ErrorExit:
     End Function
 
+    ''' <summary>
+    ''' Reports an error caught by an error handler, with Err's description, in the error reports
+    ''' window.
+    ''' </summary>
+    Public Sub WriteErr(ByVal msg As String, ByVal source As String)
+        mdiDendro.publishErrorReport(source & ": " & msg & Err.Description)
+    End Sub
 End Module
