@@ -61,6 +61,44 @@ badExit:
 		cmdDoNormalize(rightClick, allowFocus, Nothing)
 	End Sub
 
+	''' <summary>
+	''' Builds the mean value sample of the checked members. A right click puts it into a new
+	''' window and then asks for names of the previous and the new mean value sample windows. With
+	''' a time lines request only that request is filled.
+	''' </summary>
+	Private Sub cmdDoNormalize(ByVal rightClick As Boolean, ByVal allowFocus As Boolean, ByVal tmReq As timeLinesRequest)
+		Static computing As Boolean
+		Dim previousChain As ringChain = Nothing
+		If operating() Then Exit Sub
+		If computing Then Exit Sub
+		computing = True
+
+		On Error GoTo badExit
+		myCollection.updateFromListView()
+		If myCollection.actualMembers = 0 Or checkedMembers = 0 Then
+			If tmReq Is Nothing Then MsgBox("No members checked!")
+			GoTo exitSub
+		End If
+		If rightClick Then
+			previousChain = myCollection.myRingchain
+			myCollection.myRingchain = Nothing
+		End If
+		myCollection.normalizeSonOfCollection(False, rightClick, False, tmReq)
+		If tmReq Is Nothing And Not myCollection.myRingchain Is Nothing Then
+			myCollection.myRingchain.frm.setCurveDisplay()
+			myCollection.myRingchain.frm.doRefreshCmd(allowFocus)
+			If rightClick Then
+				frmSet2AliasName.setNamesToSampleWindows(If(previousChain Is Nothing, Nothing, previousChain.frm), myCollection.myRingchain.frm)
+			End If
+		End If
+
+badExit:
+		' A failed new-window run gives the collection its previous mean value sample back.
+		If myCollection.myRingchain Is Nothing Then myCollection.myRingchain = previousChain
+exitSub:
+		computing = False
+	End Sub
+
 	Private Sub cmdPlotParallel_Click(ByVal eventSender As Object, ByVal eventArgs As System.EventArgs) Handles cmdPlotParallel.Click
 
 		Static computing As Boolean

@@ -34,6 +34,11 @@ Partial Friend Class frmCollection
     Public header As String
     Public myCollection As dendroCollection
     Private formLoading As Boolean
+    Private resizing As Boolean 're-entry guards of Form_Resize and adaptSize
+    Private adapting As Boolean
+    Private myOldState As System.Windows.Forms.FormWindowState
+    Private lastShouldRefreshTime As Date 'SHOULDREFRESH report updates wait until then
+    Private Shared minOverlapWarningAlreadyGiven As Boolean
 
     Private takeDown_frSetdate As Boolean
     Private oldWinState As Short
