@@ -672,6 +672,22 @@ L0:
 L0:
     End Function
 
+    ''' <summary>
+    ''' The inverse of importSelectorDisplaySettings: sets display Corr, display TTest and sort by
+    ''' TTest of the global selectors from the three T/F runs of s. A missing character reads as F.
+    ''' </summary>
+    Private Sub exportSelectorDisplaySettings(ByVal s As String)
+        Dim ix As Integer = 1
+        Dim s1 As String = getword(s, ix)
+        Dim s2 As String = getword(s, ix)
+        Dim s3 As String = getword(s, ix)
+        For ix = 0 To p_maxSelectorIndex
+            selectorsGlobal(ix).display(0) = (Mid(s1, ix + 1, 1) = "T")
+            selectorsGlobal(ix).display(1) = (Mid(s2, ix + 1, 1) = "T")
+            selectorsGlobal(ix).doSortByTTest = (Mid(s3, ix + 1, 1) = "T")
+        Next
+    End Sub
+
     Private Function toBeDefaultDisplayCorrSelector(ByVal selectorIx As Integer, ByVal small As Boolean) As Boolean
         If small Then
             Select Case selectorIx

@@ -79,6 +79,26 @@ Friend Class frmOffset
 
     End Sub
 
+    ''' <summary>
+    ''' Sets the dialog up for the request stored by getOffsetForOneSample or getOffsetForMembers:
+    ''' what is added, the offset, the placements the candidates allow and the date-target box.
+    ''' </summary>
+    Private Sub frmOffset_Load(ByVal sender As System.Object, ByVal e As System.EventArgs)
+        grpBoxSize = grpBox.Size
+        grpBox.Text = whomToAdd
+        txt_Offset.Text = newOffset.ToString
+        ' Placing by dating needs dated candidates; a single sample has no youngest candidate.
+        rdb1.Checked = True
+        rdb2.Enabled = offsetForMembers And _allCandidatesDated
+        rdb3.Enabled = _allCandidatesDated
+        ' Only an undated target can take its dating from a dated candidate.
+        chkDateTarget.Enabled = _allCandidatesDated And targetCollection IsNot Nothing AndAlso Not targetCollection.dated
+        dateTargetChkPosition_Proposed = chkDateTarget.Enabled
+        chkDateTarget.Checked = IIf(dateTargetChkPosition_DoRemember, dateTargetChkPosition_ToRemember, dateTargetChkPosition_Proposed)
+        txt_Offset_Calculus()
+        doResize()
+    End Sub
+
     Private Sub frmOffset_FormClosed(sender As Object, e As System.Windows.Forms.FormClosedEventArgs) Handles Me.FormClosed
         checkTerminateSuccessiveAdditionMode()
     End Sub
@@ -239,7 +259,7 @@ L0:
 
     End Sub
 
-    Private Sub txtOffset_KeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs)
+    Private Sub txtOffset_KeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles txt_Offset.KeyDown
         Dim KeyCode As Int32 = e.KeyCode
         Select Case KeyCode
             Case System.Windows.Forms.Keys.Enter

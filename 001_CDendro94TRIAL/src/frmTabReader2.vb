@@ -419,7 +419,7 @@ err_:
 err_:
     End Function
 
-    Private Sub cmdCopyColumn_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub cmdCopyColumn_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdCopyColumn.Click
         On Error GoTo err_
         Dim aColumn() As String = Nothing
         Dim colIx As Integer = -1
@@ -443,7 +443,7 @@ err_:
     End Sub
 
 
-    Private Sub cmdCopyColTo_hd_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub cmdCopyColTo_hd_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdCopyColTo_hd.Click
         On Error GoTo err_
         Dim ColIx As Integer = -1
         Dim aHdColumn As String

@@ -239,7 +239,6 @@ endAddData:
         Dim startDir As String
 
         Dim expectedTimeDisp As String
-        Dim tff As dendroFileIO.clsTheFilter
         Dim theFilter As String
 
         'open only one kind of files to add from a selected directory
@@ -465,7 +464,6 @@ errHandler:
             adding = False
             Dim startDir As String
 
-            Dim tff As dendroFileIO.clsTheFilter
 
             Dim dendrochronologyDates As ringChain
 
