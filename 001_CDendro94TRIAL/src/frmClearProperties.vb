@@ -91,6 +91,51 @@ Friend Class frmClearProperties
     End Sub
 
 
+    ''' <summary>
+    ''' The keys that hold a value in the header of a checked member (of any member when
+    ''' onlyChecked is False), each once, from index 1 on; index 0 is unused.
+    ''' </summary>
+    Public Shared Function keysUsed(ByVal c As dendroCollection, Optional ByVal onlyChecked As Boolean = True) As String()
+        Dim keys As New List(Of String)
+        Dim key As String
+        keys.Add("")
+        For i As Integer = 1 To c.actualMembers
+            With c.members(i)
+                If .decHeader IsNot Nothing And (Not onlyChecked Or (Not .disabled And Not .disConnected)) Then
+                    For k As Integer = 1 To .decHeader.propertyKeys()
+                        key = .decHeader.propertyKey(k)
+                        If .decHeader.propertyValue(key, False) <> "" And Not keys.Exists(Function(s) UCase(s) = UCase(key)) Then keys.Add(key)
+                    Next k
+                End If
+            End With
+        Next i
+        Return keys.ToArray()
+    End Function
+
+    ''' <summary>
+    ''' Clears the values of the ticked keys in the headers of the checked members.
+    ''' </summary>
+    Private Sub clearSomeProperties(ByVal c As dendroCollection, ByVal chk() As Windows.Forms.CheckBox)
+        Dim changed As Boolean
+        For i As Integer = 1 To c.actualMembers
+            With c.members(i)
+                If .decHeader IsNot Nothing And Not .disabled And Not .disConnected Then
+                    For k As Integer = 1 To chk.Length - 1
+                        If chk(k).Checked AndAlso .decHeader.knownKey(chk(k).Text) Then
+                            .decHeader.propertyValue(chk(k).Text) = ""
+                            changed = True
+                        End If
+                    Next k
+                End If
+            End With
+        Next i
+        If changed And c.frm IsNot Nothing Then
+            c.frm.formInfo.unSaved = True
+            mdiDendro.enableMenues()
+            c.updateListView()
+        End If
+    End Sub
+
     Private Sub frmClearProperties2_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles MyBase.FormClosed
         IAmLoaded = False
     End Sub

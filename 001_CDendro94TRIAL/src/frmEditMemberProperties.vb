@@ -747,4 +747,51 @@ leave:
         Dim txt As String = "CDendro properties:" & vbCrLf & decHeader.HeidelbergInfoToWrite(False, "", True)
         My.Computer.Clipboard.SetText(CStr(txt))
     End Sub
+
+    ''' <summary>
+    ''' The counterpart of Copy: takes "CDendro properties:" followed by Key=Value lines from the
+    ''' clipboard into the header, the COMMENT lines together as the comment, and reloads the text
+    ''' boxes.
+    ''' </summary>
+    Private Sub cmdPaste_Click(sender As System.Object, e As System.EventArgs) Handles cmdPaste.Click
+        Dim rows() As String = New String() {}, nRows As Integer = 0
+        Dim p As Integer, key As String, pastedComment As String = Nothing
+        Dim txt As String = My.Computer.Clipboard.GetText()
+        If Not txt.StartsWith("CDendro properties:") Then
+            MsgBox("The clipboard holds no CDendro properties!", , "Paste")
+            Exit Sub
+        End If
+        ' Edits not yet in the header are kept; pasted keys overwrite them.
+        saveTextBoxData()
+        getRowsFromMultiRowString(txt, rows, nRows)
+        For i As Integer = 2 To nRows
+            p = InStr(rows(i), "=")
+            If p > 1 Then
+                key = Trim(Mid(rows(i), 1, p - 1))
+                If UCase(key) = "COMMENT" Then
+                    pastedComment = If(pastedComment Is Nothing, "", pastedComment & vbCrLf) & Mid(rows(i), p + 1)
+                Else
+                    decHeader(key) = Mid(rows(i), p + 1)
+                End If
+            End If
+        Next i
+        If pastedComment IsNot Nothing Then decHeader.comment(False) = pastedComment
+        ' New keys get their own fields.
+        getCurrentKeys()
+        makeUpInputFields(targetPanel)
+        doResize()
+        sortValues()
+    End Sub
+
+    ''' <summary>
+    ''' The inverse of loadDataToTextboxes: each text box value goes back to its key in the header.
+    ''' </summary>
+    Private Sub saveTextBoxData()
+        Dim i As Integer
+        For i = 1 To tagNames
+            With myTextbox(i)
+                decHeader(.Tag.ToString) = .Text
+            End With
+        Next
+    End Sub
 End Class

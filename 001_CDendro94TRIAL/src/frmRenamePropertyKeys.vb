@@ -116,6 +116,47 @@ Partial Friend Class frmRenamePropertyKeys
 
     End Sub
 
+    Private Function keysUsed() As String()
+        Return frmClearProperties.keysUsed(myCollection, False)
+    End Function
+
+    ''' <summary>
+    ''' Renames each key whose box holds a new name, in the key set of every member header. A new
+    ''' name that is already a key is refused. True when a key was renamed; False keeps the dialog
+    ''' open.
+    ''' </summary>
+    Private Function renameSomePropertyKeys() As Boolean
+        Dim i, m As Integer
+        Dim newKey(lbl.Length - 1) As String
+        Dim h As clsTextBlockKeys
+        For i = 1 To lbl.Length - 1
+            If txt(i).Enabled Then newKey(i) = filterSingleLineKeyString(Trim(txt(i).Text))
+            If newKey(i) <> "" And UCase(newKey(i)) <> UCase(lbl(i).Text) Then
+                For m = 1 To myCollection.actualMembers
+                    If myCollection.members(m).decHeader IsNot Nothing AndAlso myCollection.members(m).decHeader.knownKey(newKey(i)) Then
+                        MsgBox("""" & newKey(i) & """ is already a property key!", , "Rename property keys")
+                        Return False
+                    End If
+                Next m
+            End If
+        Next i
+        For i = 1 To lbl.Length - 1
+            If newKey(i) <> "" Then
+                For m = 1 To myCollection.actualMembers
+                    If myCollection.members(m).decHeader IsNot Nothing Then
+                        h = myCollection.members(m).decHeader.propertyKeysHolder()
+                        ' Members sharing one key set find the old key only the first time.
+                        If h.knownKey(lbl(i).Text) Then
+                            h(h.keyNumber(lbl(i).Text)) = newKey(i)
+                            renameSomePropertyKeys = True
+                        End If
+                    End If
+                Next m
+            End If
+        Next i
+        If Not renameSomePropertyKeys Then MsgBox("Type a new name for a key to rename it, or Cancel.", , "Rename property keys")
+    End Function
+
     Private Sub cmdOK_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles cmdOK.Click
         If renameSomePropertyKeys() Then
             myCollection.frm.formInfo.unSaved = True
