@@ -414,7 +414,36 @@ bad:
         End Set
     End Property
 
+    ''' <summary>
+    ''' The colour of ring ix; the same as the default CIData(ix).
+    ''' </summary>
+    Public ReadOnly Property colorArray(ByVal ix As Integer) As CColor
+        Get
+            Return CIData(ix)
+        End Get
+    End Property
+
+    ''' <summary>
+    ''' The colour of ring ix; the same as the default CIData(ix).
+    ''' </summary>
+    Public ReadOnly Property item(ByVal ix As Integer) As CColor
+        Get
+            Return CIData(ix)
+        End Get
+    End Property
+
+    ''' <summary>
+    ''' Sets the calibrated value of ring ix; -1 makes it be looked up again from the current
+    ''' calibration. Unset or out-of-range indexes are left alone.
+    ''' </summary>
+    Public Sub setCalibratedColor(ByVal ix As Integer, ByVal value As Double)
+        If ix >= 0 AndAlso ix < _CIData.Length AndAlso _CIData(ix) IsNot Nothing Then _CIData(ix).calibratedColor = value
+    End Sub
+
     Public Sub clearLastDataIfNegative()
+        ' A last value that was never set, or is still -1, is dropped so no trailing missing value
+        ' is written.
+        If _CIDatas > 0 AndAlso (_CIData(_CIDatas - 1) Is Nothing OrElse _CIData(_CIDatas - 1).origColor < 0) Then _CIDatas -= 1
     End Sub
 
     Public Function createFakedWidthsFromCIData(ByVal posFileName As String, ByRef outputName As String) As Boolean
@@ -622,4 +651,15 @@ bad:    FileClose(aWidFile) : Return False
             If Not value Then _CIDataPointsMaxIx = -1
         End Set
     End Property
+End Class
+
+''' <summary>
+''' Codes for how a pixel of a pickup frame was used, as blueTracer.usageColorFromCode paints them:
+''' the light colour marks pixels of the frame, the strong colour the pixels the value is made of.
+''' </summary>
+Public Class CICollData
+    Public Enum usageT As Byte
+        eCALIBRATING = 1
+        eBORDERFRAME = 2
+    End Enum
 End Class

@@ -194,7 +194,7 @@ errHand:
             propertyvalue(RWLKey(rwlKeyT.eName)) = value
         End Set
     End Property
-    Public ReadOnly Property distanceToPith As Double
+    Public Property distanceToPith As Double
         ' returns the distance to pith
         Get
             Dim s As String = propertyvalue("DistanceToPith")
@@ -205,7 +205,10 @@ errHand:
                 distanceToPith = 0 ' default 
             End If
         End Get
-
+        Set(ByVal value As Double)
+            ' Kept with 2 decimals, e.g. 12.3456 is stored as "12.35".
+            propertyvalue("DistanceToPith") = CRound(value, 2)
+        End Set
     End Property
     Public ReadOnly Property yearsToPith As Integer
         ' returns the number of years to pith
