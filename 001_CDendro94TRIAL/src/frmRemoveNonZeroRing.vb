@@ -25,6 +25,36 @@ Friend Class frmRemoveNonZeroRing
 
     Dim IAmLoaded As Boolean = False
 
+    ''' <summary>
+    ''' Removes ring ringIndex (Rwidth(ringIndex + 1)) of rc, shown at once, and lets the user
+    ''' change the ring or what happens to its width. OK keeps the change and adds the comment to
+    ''' the sample's comment; Cancel puts the original widths back and returns False.
+    ''' </summary>
+    Public Function removeNonZeroRing(ByVal rc As ringChain, ByVal ringIndex As Integer) As Boolean
+        _myRingChain = rc
+        If tellBadRingNumber(ringIndex) Then
+            releaseAllData()
+            Return False
+        End If
+        removeAt_Orig = ringIndex
+        removeAt = ringIndex
+        wasCancelled = False
+        saveOrigRingWidths()
+        Me.txtRingNumber.Text = CStr(ringIndex)
+        doUpdate()
+        Me.ShowDialog()
+        If wasCancelled Then
+            restoreRingWidths()
+            requestUpdate(_myRingChain)
+            _myRingChain.timeStamp = CSng(DateAndTime.Timer)
+            refreshCurveDisplay()
+        ElseIf Trim(Me.txtComment.Text) <> "" Then
+            _myRingChain.decHeader.comment(True) = Trim(Me.txtComment.Text)
+        End If
+        releaseAllData()
+        Return Not wasCancelled
+    End Function
+
     Private Sub frmRemoveNonZeroRing_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
 
         With _myRingChain.frm

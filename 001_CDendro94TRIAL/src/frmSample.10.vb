@@ -289,6 +289,50 @@ L1:
         End With
     End Sub
 
+    ''' <summary>
+    ''' Applies a detrending chosen in frmDeTrend, the counterpart of getCurrentDeTrend: to the
+    ''' normalization basis when msg.selectForNormalization, otherwise to the ring-width display and
+    ''' the detrending curve shown, and then also to the normalization with
+    ''' sameDeTrendForNormalization. A changed order is kept in the header's DeTrend property, where
+    ''' getCurrentDeTrend reads it. The curves and correlations are then recalculated.
+    ''' </summary>
+    Public Sub takeCareOfDeTrendApplyCommand(ByVal msg As deTrendingMessage)
+        Dim curveText As String = ""
+        With msg
+            If Not .selectForNormalization Then
+                myRingchain.selectDeTrendForRW(.detrendMethodForRW)
+                myRingchain.detrendShow = .detrendCurveToShow
+                If myRingchain.deTrenders(.detrendMethodForRW).deTrendOrderUsed Then myRingchain.deTrenders(.detrendMethodForRW).setOrder(.orderToUse, .useOldCorridorMethod)
+                If .detrendCurveToShow <> eDETRENDED.eNODETREND Then
+                    If myRingchain.deTrenders(.detrendCurveToShow).deTrendOrderUsed Then myRingchain.deTrenders(.detrendCurveToShow).setOrder(.orderToUse, .useOldCorridorMethod)
+                    curveText = "(curve: " & myRingchain.deTrenders(.detrendCurveToShow).name & ")"
+                End If
+                lblDetrendingNameRW.Text = myRingchain.deTrenders(.detrendMethodForRW).name & vbCrLf & curveText
+                selectorDef.requestUpdate(myRingchain)
+            End If
+            If .selectForNormalization Or .sameDeTrendForNormalization Then selectDetrendForNormalization(msg)
+            If .orderToUse >= 0 AndAlso .orderToUse <> myRingchain.getDeTrendOrderFromComment(deTrendTag) Then
+                myRingchain.decHeader(deTrendTag) = .orderToUse.ToString
+            End If
+        End With
+        doRefreshCurves(False)
+        Calc_Display_CorrCoff(False)
+    End Sub
+
+    ''' <summary>
+    ''' Opens the detrending dialog for the ring-width display or the normalization basis of this
+    ''' sample; the choices come back through takeCareOfDeTrendApplyCommand. "Save in parent" also
+    ''' keeps the order in the header of the collection member the sample was opened from.
+    ''' </summary>
+    Private Sub openDeTrendDialog(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnRWDisplay.Click, grpDetrendRWDisplay.Click, grpNormDetrend.Click, lblDetrendingNameNorm.Click, lblDetrendingNameRW.Click
+        Dim saveInParent As Boolean
+        If frmDeTrend.getDetrendingData(myRingchain, saveInParent) AndAlso saveInParent AndAlso myRingchain.openedFromMember.decHeader IsNot Nothing Then
+            myRingchain.openedFromMember.decHeader(deTrendTag) = myRingchain.decHeader(deTrendTag, False)
+            myRingchain.openedFromCollection.frm.formInfo.unSaved = True
+            mdiDendro.enableMenues()
+        End If
+    End Sub
+
     Private Sub txtBlockCurve_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtBlockLngCurve.KeyPress, txtBlockDistCurve.KeyPress
         ' Enter (13) is swallowed and replaced by a Tab, so focus leaves the box and the Leave
         ' validation runs.
