@@ -138,7 +138,7 @@ Partial Module DataBox
                         If colorPathAndExtremePointInfo(colorPath, bmp, p1, p2, w, cracks, c) Then
                             cc = findColorShadeAroundExtremePoint(c, colorPath)
                             Dim corners(7) As Point
-                            If getSpatialRectangleCornerPoints(bmp, p1, p2, colorPath, corners) Then
+                            If p(a).ringNumber >= 0 AndAlso getSpatialRectangleCornerPoints(bmp, p1, p2, colorPath, corners) Then
                                 ' frmMain draws the frames of collector 0.
                                 For k As Integer = 0 To 7
                                     p_CICollector(0).CIDataPoint(k, p(a).ringNumber) = corners(k)
@@ -148,7 +148,7 @@ Partial Module DataBox
                     Else
                         cc = getCalibratedMinOrMaxColorBetweenPoints(c, bmp, p1, p2, seasonPnt, ringPx, cracks, Nothing, Nothing, Nothing)
                     End If
-                    If cc IsNot Nothing Then c(p(a).ringNumber) = cc
+                    If cc IsNot Nothing AndAlso p(a).ringNumber >= 0 Then c(p(a).ringNumber) = cc
                 End If
                 a = ix
                 seasonPnt = New Point

@@ -23,4 +23,58 @@ Module calibrationForXRay
         "Then open an image or an already existing .pos file for which you want to generate density data out of color intensity data." & Chr(13) & Chr(10) & Chr(13) & Chr(10) & _
         "To actually generate that data, click the blue lb button and see that data is generated." & Chr(13) & Chr(10) & _
         "To make this density data saved in .wid-files according to your CI collectors setup, use the command" & Chr(13) & Chr(10) & """File/Save CI measurement .wid files AND .pos file if unsaved"""
+
+    ''' <summary>
+    ''' Builds calibration curves for all four channels from the loaded ladder .pos file. Each
+    ''' double-point (a group of two points) with a number as its label gives one calibration
+    ''' point: the shade measured between its two points, as a full ring, maps to that number.
+    ''' The curve is a polynomial fit without the black and white end points. At least two such
+    ''' double-points are needed.
+    ''' </summary>
+    Public Function tryToCalibrate(ByVal holder As calibrationLookup.clsCalibrationHolder) As Boolean
+        Dim msg As String = ""
+        Dim ix, prevIx, areas As Integer
+        Dim lastMember As Boolean
+        Dim c As CICollector
+        Dim lbl As String
+        If frmMain.thisBitmap Is Nothing OrElse Not DataBox.dataExist() Then
+            MsgBox("First open the .pos file of the ladder image!")
+            Return False
+        End If
+        If DataBox.imageDestroyed Then frmMain.reloadDestroyedImage()
+        calibrationPoints.emptyCalibrationPoints()
+        calibrationPoints.makeCalibrationPointsHolder()
+        calibrationPoints.tellNewPointfileOpened(CooRparameters.dataPOSFilename)
+        For colIx As Integer = 0 To 3
+            c = New CICollector(0)
+            c.setupForCalibration(colIx, True)
+            DataBox.createBlueChannelData(c, msg)
+            areas = 0
+            prevIx = 0
+            If DataBox.giveMePoints() Then
+                Do While DataBox.nextPoint(ix, lastMember)
+                    With DataBox.p(ix)
+                        ' The label of a group sits on its first point.
+                        lbl = Trim(DataBox.p(prevIx).lbl)
+                        If lastMember AndAlso .r = 2 AndAlso prevIx > 0 AndAlso DataBox.p(prevIx).g = .g _
+                            AndAlso aNumber(lbl) AndAlso DataBox.p(prevIx).ringNumber >= 0 _
+                            AndAlso DataBox.p(prevIx).ringNumber < c.CIDatas Then
+                            If c.CIData(DataBox.p(prevIx).ringNumber) IsNot Nothing Then
+                                calibrationPoints.saveCalibrationPoint(colIx, c(DataBox.p(prevIx).ringNumber).origColor, CInt(CVal(lbl)))
+                                areas += 1
+                            End If
+                        End If
+                    End With
+                    prevIx = ix
+                Loop
+            End If
+        Next
+        If areas < 2 Then
+            MsgBox("At least two double-points with a density value as label are needed!" & vbCrLf & vbCrLf & calibrationInfo)
+            Return False
+        End If
+        calibrationPoints.checkMaxValuesOfCalibrationPointHolders()
+        calibrationPoints.loadPointsIntoRegressionAndSavecurves(holder, calibrationPoints.calibrationPointHolder(0).trendRegORDER, False)
+        Return True
+    End Function
 End Module

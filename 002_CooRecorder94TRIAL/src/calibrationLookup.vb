@@ -8,6 +8,10 @@ Imports System.Drawing.Color
 ''' calibrationLookupTable.
 ''' </summary>
 Module calibrationLookup
+    Public Const RGB_RED As Integer = 0
+    Public Const RGB_GREEN As Integer = 1
+    Public Const RGB_BLUE As Integer = 2
+    Public Const K_GRAY As Integer = 3
     Public _calibrationHolder As New clsCalibrationHolder
     ''' <summary>
     ''' Only the first letter counts, case-insensitively. Any unknown or empty text maps to 2, the
@@ -351,6 +355,68 @@ L0:         Return origShade
             End If
             FileClose(fileN)
             Return True
+        End Function
+
+        ''' <summary>
+        ''' Stores the calibrated value of one shade, creating the channel's table when needed.
+        ''' </summary>
+        Public Sub saveCalibrationValue(ByVal colorIx As Integer, ByVal fromShade As Integer, ByVal value As Double)
+            If calibrationLookupTable Is Nothing Then ReDim calibrationLookupTable(3)
+            If calibrationLookupTable(colorIx) Is Nothing Then calibrationLookupTable(colorIx) = New clsCalibrationLookup(colorIx)
+            calibrationLookupTable(colorIx)(fromShade) = value
+        End Sub
+
+        ''' <summary>
+        ''' Reads a file written by writeLookupTablesToFile: "#C CALIBRATIONCURVES", optionally
+        ''' "#C COLORCORRECTION=YES", then for each channel "#C COLOR=name" and its "shade  value"
+        ''' lines. msg tells why False is returned.
+        ''' </summary>
+        Public Function readCalibrationCurvesFromFile(ByVal fileName As String, ByRef msg As String) As Boolean
+            Dim fileN As Integer = -1
+            Dim buff, word1, word2 As String
+            Dim posLine As Integer
+            Dim colorIx As Integer = -1
+            Dim isCurveFile As Boolean = False
+            msg = ""
+            If Not lookfile(fileName) Then
+                msg = "No such file as " & fileName
+                Return False
+            End If
+            On Error GoTo badFile
+            emptyCalibrationLookupTable()
+            ReDim calibrationLookupTable(3)
+            fileN = FreeFile()
+            FileOpen(fileN, fileName, OpenMode.Input)
+            While Not EOF(fileN)
+                buff = LineInput(fileN)
+                posLine = 1
+                word1 = getword(buff, posLine)
+                word2 = getword(buff, posLine)
+                If word1 = "#C" Then
+                    If UCase(word2) = "CALIBRATIONCURVES" Then isCurveFile = True
+                    If word2 = "COLORCORRECTION=YES" Then withColorCorrection = True
+                    If word2.StartsWith("COLOR=") Then
+                        colorIx = colorIndex(Mid(word2, 7))
+                        calibrationLookupTable(colorIx) = New clsCalibrationLookup(colorIx)
+                    End If
+                ElseIf colorIx >= 0 AndAlso isDigits(word1) AndAlso isIntOrFloat(word2) Then
+                    calibrationLookupTable(colorIx)(CInt(word1)) = CVal(word2)
+                End If
+            End While
+            FileClose(fileN)
+            If Not isCurveFile Or colorIx < 0 Then
+                emptyCalibrationLookupTable()
+                msg = fileName & " is not a calibration CURVES file!"
+                Return False
+            End If
+            calibrationAvailable = True
+            calibrationCurveFilename = fileName
+            Return True
+badFile:
+            If fileN >= 0 Then FileClose(fileN)
+            emptyCalibrationLookupTable()
+            msg = "Could not read the calibration curves of " & fileName
+            Return False
         End Function
     End Class
 

@@ -846,6 +846,27 @@ L0:
     ''' This copies the global enable flag onto the ON/OFF buttons. It does nothing while the form
     ''' is not loaded.
     ''' </summary>
+    ''' <summary>
+    ''' A user close only hides the form, so displayColorCalibration shows the same instance, with
+    ''' its holder and unsaved state, again.
+    ''' </summary>
+    Private Sub frmWindows_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs)
+        If e.CloseReason = CloseReason.UserClosing Then
+            Me.Visible = False
+            e.Cancel = True
+        End If
+    End Sub
+
+    ''' <summary>
+    ''' Fires when ON is checked and when it is unchecked; calibration follows ON, and the
+    ''' densitometer and the main picture follow the change.
+    ''' </summary>
+    Private Sub rdTurnCalibrationON_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs)
+        If myCalibrationHolder Is Nothing Then Exit Sub
+        frmMain.turnCalibrationON_OFF(rdTurnCalibrationON.Checked)
+        frmDensitometer.synchronizeDensitometer()
+    End Sub
+
     Public Sub synchronizeCalibration()
         If Not IAmLoaded() Then Exit Sub
         Select Case CooRparameters.p_CI_CalibrationEnable
