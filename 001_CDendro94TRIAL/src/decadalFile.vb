@@ -1032,6 +1032,105 @@ ende:
         If Not toldUser Then MsgBox("Bad Tucson .rwl_crns cronology decadal file")
         filtmp = Nothing
     End Function
+    ''' <summary>
+    ''' Reads a Heidelberg (.fh) file: blocks of "HEADER:" and Key=Value lines, each followed by
+    ''' "DATA:Tree" (one number per ring), "DATA:Chrono" or "DATA:Quadro" (four per ring; for a
+    ''' chronology the second is the sample depth) and Length values, oldest first. KeyCode names the
+    ''' sample, DateBegin or DateEnd dates it (an undated sample starts in year 1) and Unit gives the
+    ''' scale (1/100 mm by default); the other keys become the sample's comment. Keys not followed
+    ''' by data, like the file header written before the samples, go to the file's decHeader.
+    ''' </summary>
+    Private Function openHeidelbergFile(ByVal openFilename As String, ByVal forceReopen As Boolean) As Boolean
+        Dim s As String = "", value As String, keyCode As String = "", dataFormat As String = "", erMsg As String = ""
+        Dim lng, fYear, dateEnd, lineNumber, p, i, n, m As Integer
+        Dim hasBegin, hasEnd, atEnd As Boolean
+        Dim scaleToUse As Double
+        Dim d() As Single, lbl() As String, density() As Integer
+        Dim headerLines As New List(Of String)
+
+        If Filename = openFilename And onceLoaded And Not forceReopen Then Return True
+        Dim filtmp As New sqinFile
+        If Not filtmp.fopen(openFilename, True) Then
+            MsgBox("Could not open " & openFilename)
+            Return False
+        End If
+        sampleNames = 0
+        currentSampleNumber = 0
+        decHeader = New clsTextBlock(myKeyHolder)
+        ReDim sample(0), withDensity(0), widthInFile(0), densityInFile(0)
+        Do
+            atEnd = filtmp.eofSQ
+            If Not atEnd Then s = Trim(filtmp.readLine) : lineNumber += 1
+            If atEnd OrElse UCase(s) = "HEADER:" Then
+                For Each h As String In headerLines
+                    If Not UCase(h).StartsWith("LENGTH=") Then decHeader.decodeKeyedInfoAndComments(h)
+                Next
+                headerLines.Clear()
+            ElseIf UCase(Mid(s, 1, 5)) = "DATA:" Then
+                keyCode = "" : dataFormat = "" : lng = 0 : hasBegin = False : hasEnd = False : scaleToUse = 1 / 100
+                For Each h As String In headerLines
+                    p = InStr(h, "=")
+                    value = Trim(Mid(h, p + 1))
+                    Select Case If(p > 1, UCase(Trim(Mid(h, 1, p - 1))), "")
+                        Case "KEYCODE" : keyCode = value
+                        Case "LENGTH" : isInteger(value, lng)
+                        Case "DATEBEGIN" : hasBegin = isInteger(value, fYear)
+                        Case "DATEEND" : hasEnd = isInteger(value, dateEnd)
+                        Case "UNIT" : scaleToUse = pickUpHeidelbergScale(value)
+                        Case "DATAFORMAT" : dataFormat = value
+                        Case Else : decHdrForSamples.decodeKeyedInfoAndComments(h)
+                    End Select
+                Next
+                headerLines.Clear()
+                ReDim d(Math.Max(lng, 0)), lbl(Math.Max(lng, 0))
+                density = Nothing
+                If lng <= 0 Then erMsg = "No Length given for the data of " & keyCode
+                If lng <= 0 OrElse Not getHeidelbergData(filtmp, lineNumber, d, lbl, density, lng, Trim(Mid(s, 6)), dataFormat, scaleToUse, erMsg) Then
+                    MsgBox(erMsg & vbCrLf & "(line " & lineNumber & ")", MsgBoxStyle.OkOnly, "Error: " & openFilename)
+                    Return False
+                End If
+                sampleNames += 1
+                ReDim Preserve sample(sampleNames), withDensity(sampleNames), widthInFile(n + lng), densityInFile(n + lng)
+                withDensity(sampleNames) = density IsNot Nothing
+                With sample(sampleNames)
+                    .sampleName = legalizeSampleName(keyCode)
+                    If .sampleName = "" Then .sampleName = CStr(sampleNames)
+                    .fYear = If(hasBegin, fYear, If(hasEnd, dateEnd - lng + 1, 1))
+                    .rings = lng
+                    .firstIxOfSample = n + 1
+                    .Comment = decHdrForSamples.encodeAsKeyedInfo(True)
+                    For i = 1 To lng
+                        widthInFile(n + i) = d(i)
+                        densityInFile(n + i) = If(density IsNot Nothing, density(i), If(d(i) = 0, 0, 1))
+                        labelInfile(n + i) = lbl(i)
+                        If d(i) = 0 Then .zeroValues += 1
+                    Next i
+                End With
+                decHdrForSamples.clearPropertyvalues()
+                n += lng
+            ElseIf s <> "" Then
+                headerLines.Add(s)
+            End If
+        Loop Until atEnd
+        If sampleNames = 0 Then
+            MsgBox("Could not find any ring width data", MsgBoxStyle.OkOnly, "Error: " & openFilename)
+            Return False
+        End If
+        ' Names used more than once get ":n" suffixes in file order, as in the other readers.
+        For i = 1 To sampleNames
+            p = 1
+            For m = i + 1 To sampleNames
+                If sample(i).sampleName = sample(m).sampleName And sample(m).sampleOrder = 0 Then
+                    p += 1
+                    sample(m).sampleOrder = p
+                End If
+            Next m
+            If p > 1 Then sample(i).sampleOrder = 1
+        Next i
+        Filename = openFilename
+        onceLoaded = True
+        Return True
+    End Function
     Private Function pickUpHeidelbergScale(ByVal unitTxt As String) As Double
         Dim first As Integer
         Dim scale As Single

@@ -422,6 +422,145 @@ err_Renamed:
 
     End Function
 
+    ''' <summary>
+    ''' Successive addition to the target collection. Each checked member of this collection not
+    ''' yet tried (failedMember) is matched against a mean of the target built anew, and one that
+    ''' meets the conditions of frmAddSpec is chosen: the best by t-value or, with
+    ''' disregardAddingBestFirst, the first in member order (findWhichSample may ask for one that
+    ''' expands the target on its young or old side). In incremental mode (stopBeforeAdding) it is
+    ''' handed back in f with its t-value, offset and block for the user to look at and add, and is
+    ''' not offered again. Otherwise it is added to the target at that offset and unchecked here,
+    ''' and the search goes on with the grown target until no member qualifies, the stop ident has
+    ''' been added or cancel is set. The steps go to this collection's report.
+    ''' </summary>
+    Public Sub tryAddMembersToAnotherCollection(ByRef cancel As Boolean, ByRef prgBar As ProgressBar, ByRef lblTimeLeft As Label, ByRef f As memberFile, _
+                                               ByVal withDialog As Boolean, ByRef succesTtest As Single, ByRef succesOffset As Integer, ByRef blockName As String)
+        Dim target As dendroCollection = treelib.getTargetCollection()
+        Dim savedTargetChain As ringChain = Nothing
+        Dim q As selectorDef.qualityOfPosExtendedT = Nothing, candQ As selectorDef.qualityOfPosExtendedT = Nothing
+        Dim nextT, meanT, candNextT, candMeanT As Double
+        Dim i, cand, blockStart, candBlock, matchLng, matchLag As Integer
+        Dim why As String = "", rejects As String, txt As String = ""
+        Dim lowCorr As Single, bl, bd As Integer, extendedMsg, doCancel As Boolean
+        Dim rc As ringChain
+
+        f = Nothing : succesTtest = 0 : succesOffset = 0 : blockName = ""
+        If target Is Nothing OrElse target Is Me Then Exit Sub
+        frmAddSpec.extMsgAndBlockChecking(lowCorr, bl, bd, extendedMsg)
+        frmAddSpec.withBlockMatching(matchLng, matchLag)
+        savedTargetChain = target.myRingchain
+        On Error GoTo finish
+        If withDialog Then txt = "Adding checked members of " & fullFileName & " to the target collection " & target.fullFileName & vbCrLf & requiredConditions()
+        Do While moreToAdd() And Not cancel
+            target.myRingchain = Nothing
+            If Not target.normalize(False, 1, False, True, False, False) Then Exit Do
+            cand = 0 : rejects = ""
+            startJobCount(goodMembers(), prgBar, lblTimeLeft)
+            For i = 1 To actualMembers
+                If Not members(i).disabled And Not members(i).disConnected And Not members(i).failedMember Then
+                    stepJobCount(prgBar, lblTimeLeft)
+                    syrenia_DoEvents(0)
+                    If cancel Then Exit Do
+                    If meetsAdditionConditions(members(i), target.myRingchain, q, nextT, meanT, blockStart, why) Then
+                        If cand = 0 OrElse q.TTest() > candQ.TTest() Then
+                            cand = i : candQ = q : candNextT = nextT : candMeanT = meanT : candBlock = blockStart
+                        End If
+                        If frmAddSpec.disregardAddingBestFirst Then Exit For
+                    Else
+                        rejects &= Mathlib.trailFill(members(i).memberIdent, 20) & " not added: " & Trim(why) & vbCrLf
+                    End If
+                End If
+            Next i
+            If cand = 0 Then
+                txt &= "No more member meets the conditions." & vbCrLf & IIf(extendedMsg, rejects, "").ToString
+                Exit Do
+            End If
+            With members(cand)
+                succesOffset = candQ.offsetInRef
+                succesTtest = candQ.TTest()
+                If candBlock > 0 Then blockName = "rings " & candBlock & "-" & (candBlock + matchLng - 1)
+                If frmAddSpec.stopBeforeAdding Then
+                    .failedMember = True
+                    f = members(cand)
+                    txt &= addInfo(.memberIdent, target.yearDated - succesOffset, .years, " candidate at", succesOffset, candQ.corr(), succesTtest, candNextT, candQ.overlap, candQ.skeletonChi2(), candMeanT) & " " & blockName & vbCrLf
+                    Exit Do
+                End If
+                rc = mdiDendro.loadDataFile(.fName, .fType, .coreId, False, False, False, Me, Nothing)
+                doCancel = False
+                If treelib.addToCollection(treelib.sampleAddingT.eFROMCOLLECTION, False, .fName, .coreId, succesOffset, .years, .zeroValues, doCancel, rc, True, .decHeader) Then
+                    .disConnected = True
+                    txt &= addInfo(.memberIdent, target.yearDated - succesOffset, .years, " added at", succesOffset, candQ.corr(), succesTtest, candNextT, candQ.overlap, candQ.skeletonChi2(), candMeanT) & " " & blockName & vbCrLf
+                    If frmAddSpec.stopAfterAddingIdent <> "" And UCase(.memberIdent) = frmAddSpec.stopAfterAddingIdent Then Exit Do
+                Else
+                    .failedMember = True
+                    If doCancel Then Exit Do
+                End If
+            End With
+        Loop
+finish:
+        If Err.Number <> 0 Then txt &= "Error: " & Err.Description & vbCrLf
+        target.myRingchain = savedTargetChain
+        If cancel Then txt &= "Cancelled." & vbCrLf
+        If Not frm Is Nothing Then frm.updateReport("<pre>" & txt & "</pre>", refreshT.MAKEREFRESH, True, False)
+        updateCheckBoxes()
+        updNumberOfMembers()
+    End Sub
+
+    ''' <summary>
+    ''' Matches member m against the target's mean and tells whether it meets the conditions of
+    ''' frmAddSpec. q is the best match of the whole sample or, with block matching, of the first
+    ''' block that meets them (blockStart > 0; q.offsetInRef is then the offset of the whole
+    ''' sample). why lists the tests that failed.
+    ''' </summary>
+    Private Function meetsAdditionConditions(ByVal m As memberFile, ByVal targetChain As ringChain, ByRef q As selectorDef.qualityOfPosExtendedT, _
+                                             ByRef nextT As Double, ByRef meanT As Double, ByRef blockStart As Integer, ByRef why As String) As Boolean
+        Dim best() As selectorDef.qualityOfPosExtendedT = Nothing
+        Dim meanCC As Double, lowCorr As Single, extendedMsg As Boolean
+        Dim blockLength, blockDist, matchLng, matchLag, bl, ovl, zeros, k As Integer
+        Dim checkBlocks As Boolean = frmAddSpec.extMsgAndBlockChecking(lowCorr, blockLength, blockDist, extendedMsg)
+        Dim matchBlocks As Boolean = frmAddSpec.withBlockMatching(matchLng, matchLag)
+        Dim rc As ringChain = mdiDendro.loadDataFile(m.fName, m.fType, m.coreId, False, False, False, Me, Nothing)
+        Dim tested As ringChain = rc
+        blockStart = 0
+        why = "could not be loaded"
+        If rc Is Nothing Then Return False
+        why = "zero values inside"
+        If Not frmAddSpec.withZeroesInsideSamples AndAlso rc.containsZeroValues(zeros) Then Return False
+        Do
+            why = "no match"
+            If tested.sortBy_Selector().find_3_Best(0, tested.maxCorrLng(), True, 0, targetChain, best, Nothing, frmAddSpec.findWhichSample()) Then
+                q = best(0)
+                nextT = If(best(1) Is Nothing, 0, best(1).TTest())
+                meanT = 0
+                If frmAddSpec.checkAlsoToMeanOfSlidingFrames Then q.MeanOfSlidingFrameQuality(meanCC, meanT)
+                why = ""
+                If q.corr() < frmAddSpec.atLeastCorr Then why &= " CC"
+                If q.TTest() < frmAddSpec.atLeastTTest Then why &= " T"
+                If q.TTest() - nextT < frmAddSpec.minTDiffToNextBest Then why &= " NextT"
+                If q.overlap < frmAddSpec.OverlapAtLeast Then why &= " Olap"
+                If selectorsGlobal(sortByT.eSORTBYSKELETONCHI2).doCalculate AndAlso q.skeletonChi2() < frmAddSpec.atLeastChi2 Then why &= " SkChi2"
+                If frmAddSpec.checkAlsoToMeanOfSlidingFrames AndAlso meanT < frmAddSpec.atLeastMeanTTest Then why &= " MeanT"
+                ' With block checking every whole block lying on the target has to reach lowCorr.
+                If why = "" And checkBlocks Then
+                    For k = 0 To tested.dWn() - blockLength Step Math.Max(blockDist, 1)
+                        If tested.selectors(selectorDef.corrSelectorIx()).qualityOfPos(k, targetChain, q.offsetInRef + k, blockLength, bl, ovl) < lowCorr AndAlso ovl >= blockLength Then
+                            why &= " Block"
+                            Exit For
+                        End If
+                    Next k
+                End If
+                If why = "" Then
+                    If blockStart > 0 Then q.offsetInRef -= blockStart - 1
+                    Return True
+                End If
+            End If
+            ' With block matching the sample's blocks are tried in turn, from its youngest rings.
+            blockStart = If(blockStart = 0, 1, blockStart + Math.Max(matchLag, 1))
+            If Not matchBlocks OrElse blockStart + matchLng - 1 > rc.dWn() Then Return False
+            tested = getLongBlockOfRingchain(rc, blockStart, matchLng, mdiDendro.loadDataFile(m.fName, m.fType, m.coreId, False, False, False, Me, Nothing))
+        Loop
+    End Function
+
     Public Sub normalizeSonOfCollection(ByRef silent As Boolean, ByRef InNewWindow As Boolean, ByRef multicurves As Boolean)
         normalizeSonOfCollection(silent, InNewWindow, multicurves, Nothing)
     End Sub
@@ -848,6 +987,19 @@ err_Renamed:
         Exit Function
 err_Renamed:
         Exit Function
+    End Function
+
+    ''' <summary>
+    ''' Reads a decadal file (.rwl, .fh, .txt, .rwc) into this collection, which has no window, and
+    ''' normalizes all its samples into myRingchain, shown in a sample window when display is set.
+    ''' fType returns the type the file was read as; didCancel tells that reading was cancelled.
+    ''' </summary>
+    Public Function DEC_normalize(ByVal fName As String, ByRef fType As treelib.fileTypeT, ByVal display As Boolean, ByRef didCancel As Boolean) As Boolean
+        didCancel = False
+        If Not DEC_readCollection(fName, fType, didCancel) Then Return False
+        fType = df.fType
+        setFilename(fName, "")
+        Return normalize(True, 1, display, False, False, False)
     End Function
 
 End Class

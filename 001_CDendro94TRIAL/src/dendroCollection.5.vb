@@ -922,4 +922,15 @@ err_:
 
         setupNewCollection = True
     End Function
+
+    ''' <summary>
+    ''' Would write the collection in a decadal format (.rwl, .fh). This TRIAL edition writes no
+    ''' decadal files: it shows noDecadalWriteMsg, writes nothing and returns False.
+    ''' </summary>
+    Public Function writeDecadalCollection(ByVal fType As fileTypeT, ByVal fName As String, ByVal commentWriting As eCommentWriting, _
+                                           ByVal withDialog As Boolean, ByRef skipSampleSelection As Boolean, ByRef maySkipThisOne As Boolean, _
+                                           ByVal woodType As seasonWoodTypeT, ByVal cropInfo As collectionCropInfoT, ByVal sumByStem As eSumByStem) As Boolean
+        MsgBox(mdiDendro.noDecadalWriteMsg)
+        Return False
+    End Function
 End Class

@@ -67,7 +67,7 @@ Partial Friend Class mdiDendro
 #Region "Constants"
 
     'messages
-    Private Const noDecadalWriteMsg As String = "This TRIAL version of CDendro cannot write .rwl or .fh files (decadal files)!"
+    Friend Const noDecadalWriteMsg As String = "This TRIAL version of CDendro cannot write .rwl or .fh files (decadal files)!"
 #End Region
 
 

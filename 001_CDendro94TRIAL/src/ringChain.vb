@@ -2599,6 +2599,16 @@ ender:
 
     End Sub
 
+    ''' <summary>
+    ''' Would write the chronology as a .crn file, a decadal format that this TRIAL edition does not
+    ''' write: errMsg gets noDecadalWriteMsg for the caller to show, nothing is written and False is
+    ''' returned.
+    ''' </summary>
+    Public Function writeChronologyData(ByVal fName As String, ByRef errMsg As String) As Boolean
+        errMsg = mdiDendro.noDecadalWriteMsg
+        Return False
+    End Function
+
     Public Function pwdWrite(ByVal ffType As treelib.fileTypeT, _
                              ByVal fName As String, _
                              ByVal woodtype As treelib.seasonWoodTypeT, _
