@@ -564,6 +564,22 @@ Friend Module spotRectangle
             height = _height
             setupSpotRectangle()
         End Sub
+        ''' <summary>
+        ''' The patch corners, in drawing order: the left and right mid points moved half the
+        ''' height to either side, at right angles to the left-right line. The margins are already
+        ''' taken off the mid points and the height.
+        ''' </summary>
+        Private Sub setupSpotRectangle()
+            Dim dx As Double = rightMidPoint.X - leftMidPoint.X
+            Dim dy As Double = rightMidPoint.Y - leftMidPoint.Y
+            Dim lng As Double = Math.Max(1, Math.Sqrt(dx * dx + dy * dy))
+            Dim hx As Integer = CInt(-dy / lng * height / 2)
+            Dim hy As Integer = CInt(dx / lng * height / 2)
+            spotRectanglePoints(0) = New Point(leftMidPoint.X - hx, leftMidPoint.Y - hy)
+            spotRectanglePoints(1) = New Point(rightMidPoint.X - hx, rightMidPoint.Y - hy)
+            spotRectanglePoints(2) = New Point(rightMidPoint.X + hx, rightMidPoint.Y + hy)
+            spotRectanglePoints(3) = New Point(leftMidPoint.X + hx, leftMidPoint.Y + hy)
+        End Sub
         Public ReadOnly Property darkSpot() As Boolean
             Get
                 ' The rounded mean of the card RGB values. Unset values are 0, so the patch counts

@@ -95,6 +95,19 @@ Friend Class frmDistToPith
 
     End Sub
     ' -----------------------------------------------------------------------------
+    Private Sub cmdSetDistanceToPithToZero_Click(ByVal sender As Object, ByVal e As System.EventArgs)
+        ' -----------------------------------------------------------------------------
+        ' The oldest point lies on the pith: a defined distance of 0 and no years to it.
+
+        DataBox.decHeader.distanceToPith = 0
+        DataBox.decHeader("YearsToPith") = ""
+        DataBox.defineDistanceToPith(True)
+        DataBox.changedData = True
+
+        Me.Close()
+
+    End Sub
+    ' -----------------------------------------------------------------------------
     Private Sub frmDistToPith_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         ' -----------------------------------------------------------------------------
 

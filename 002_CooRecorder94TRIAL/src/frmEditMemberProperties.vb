@@ -794,6 +794,56 @@ ErrorHandler:
 
     End Sub
 
+    ''' <summary>
+    ''' Writes every text box into the header under its Tag key. Comment rows that look like
+    ''' key=value are untagged first, so they stay comment rows when the header is read back.
+    ''' </summary>
+    Private Sub saveTextBoxData()
+        For i As Integer = 1 To tagNames
+            With myTextbox(i)
+                If UCase(.Tag.ToString) = "COMMENT" Then
+                    decHeader(.Tag.ToString) = untagComment(.Text)
+                Else
+                    decHeader(.Tag.ToString) = .Text
+                End If
+            End With
+        Next
+    End Sub
+
+    ''' <summary>
+    ''' Counterpart of Copy: the "Key=Value" lines after "CDendro properties:" on the clipboard go
+    ''' into the header, the Comment lines replacing the comment, and the boxes are rebuilt.
+    ''' </summary>
+    Private Sub cmdPaste_Click(sender As System.Object, e As System.EventArgs)
+        Dim txt As String = My.Computer.Clipboard.GetText()
+        Dim rows() As String = Nothing
+        Dim rowCount As Integer = 0
+        Dim pos As Integer
+        Dim key As String
+        Dim firstComment As Boolean = True
+        getRowsFromMultiRowString(txt, rows, rowCount)
+        If rowCount = 0 OrElse Trim(rows(1)) <> "CDendro properties:" Then
+            MsgBox("There are no copied properties on the clipboard!")
+            Exit Sub
+        End If
+        saveTextBoxData()
+        For i As Integer = 2 To rowCount
+            pos = InStr(rows(i), "=")
+            If pos > 1 Then
+                key = Trim(Mid(rows(i), 1, pos - 1))
+                If UCase(key) = "COMMENT" Then
+                    decHeader.comment(Not firstComment) = Mid(rows(i), pos + 1)
+                    firstComment = False
+                Else
+                    decHeader(key) = Mid(rows(i), pos + 1)
+                End If
+            End If
+        Next
+        getCurrentKeys()
+        makeUpInputFields(targetPanel)
+        sortValues()
+    End Sub
+
     Private Sub cmdCopy_Click(sender As System.Object, e As System.EventArgs) Handles cmdCopy.Click
         ' Box contents are written into the header first so the clipboard shows current edits.
         saveTextBoxData()

@@ -1267,6 +1267,13 @@ dAna5:
         xPix = CSng(xImage * _XYscale + imgLeft)
         yPix = CSng(yImage * _XYscale + imgTop)
     End Sub
+    ''' <summary>
+    ''' The same conversion from image to panel coordinates, for whole points.
+    ''' </summary>
+    Public Sub pointConvert(ByVal pImage As Drawing.Point, ByRef pPanel As Drawing.Point)
+        pPanel.X = CInt(pImage.X * _XYscale + imgLeft)
+        pPanel.Y = CInt(pImage.Y * _XYscale + imgTop)
+    End Sub
 
     Private Sub writePerpendicularLine(ByRef isPen As Pen, ByVal x As Single, ByVal y As Single, ByVal xDiff As Single, ByVal yDiff As Single)
         Dim xOne As Single = x + xDiff

@@ -137,6 +137,20 @@ Unavail:
         Return False
     End Function
 
+    ''' <summary>
+    ''' Resolves relPath, which starts with "..", against basePath: each ".." steps one folder up.
+    ''' E.g. "C:\Prog\CooRecorder" with "..\help\index.htm" gives "C:\Prog\help\index.htm".
+    ''' </summary>
+    Private Function translatedPath(ByVal basePath As String, ByVal relPath As String) As String
+        Dim folder As String = basePath.TrimEnd("\"c, "/"c)
+        Dim rest As String = relPath
+        Do While rest.StartsWith("..")
+            rest = rest.Substring(2).TrimStart("\"c, "/"c)
+            folder = folder.Substring(0, Math.Max(0, folder.LastIndexOfAny(New Char() {"\"c, "/"c})))
+        Loop
+        Return folder & "\" & rest
+    End Function
+
     Public Function thatBitmap() As Bitmap
         Return thisBitmap
     End Function

@@ -11,6 +11,26 @@ Public Class frmYearsToPith
     Public Sub resetCount()
         count = 5
     End Sub
+
+    ''' <summary>
+    ''' Shows the estimate of the years to the pith for a distance of distMM. OK stores the years
+    ''' in YearsToPith and keeps the ring widths drawn towards the pith; Cancel removes them.
+    ''' </summary>
+    Public Sub defineYearsToPith(ByVal distMM As Double)
+        distanceToPith = distMM
+        ok_pressed = False
+        lblDistanceToPith.Text = "DistanceToPith = " & CRound(distMM, 1) & " millimetres"
+        doUpDate()
+        ShowDialog()
+        If ok_pressed AndAlso Mathlib.isDigits(txtYearsToPith.Text) Then
+            yearsToPith = CInt(txtYearsToPith.Text)
+            frmMain.sampleTree.widthsToPithSave(growRings(yearsToPith))
+            DataBox.decHeader("YearsToPith") = yearsToPith.ToString
+        Else
+            frmMain.sampleTree.widthsToPithReset()
+        End If
+        frmMain.repaint()
+    End Sub
     Private Sub frmYearsToPith_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles MyBase.FormClosed
         IAmLoaded = False
     End Sub
