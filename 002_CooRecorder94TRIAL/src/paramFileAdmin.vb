@@ -11,7 +11,7 @@ Friend Module paramFileAdmin
     ''' Prepends "\" when missing, since the name is appended straight to a directory path. Returns
     ''' False when no file exists, and then fileNumber is left unchanged.
     ''' </summary>
-    Public Function paramFileOpenInput(ByVal useAsBaseName As String, ByRef fileNumber As Integer, ByRef actualName As String) As Boolean
+    Public Function paramFileOpenInput(ByVal useAsBaseName As String, ByRef fileNumber As Integer, Optional ByRef actualName As String = "") As Boolean
         On Error GoTo errorExit
         Dim fileFound As Boolean
         If (Not useAsBaseName.StartsWith("\")) Then
@@ -54,9 +54,10 @@ errorExit:
     End Function
 
     ''' <summary>
-    ''' Requires an earlier paramFileOpenInput call, because baseName is only set there.
+    ''' Requires an earlier paramFileOpenInput call, because baseName is only set there. writtenTo
+    ''' gets the full name of the file opened.
     ''' </summary>
-    Public Function paramFileOpenOutput(ByRef fileNumber As Integer) As Boolean
+    Public Function paramFileOpenOutput(ByRef fileNumber As Integer, Optional ByRef writtenTo As String = "") As Boolean
         On Error GoTo errorExit
         If baseName = "" Then
             MsgBox("Program error. The parameter file name has not been initialized through an intial read operation!")
@@ -70,6 +71,7 @@ writeInAppPath:
         End If
         fileNumber = FreeFile()
         FileOpen(fileNumber, _fullParamFilename, OpenMode.Output)
+        writtenTo = _fullParamFilename
         Return (True)
 errorExit:
         ' On failure the write is retried once in user application data. The flag stays False, so
