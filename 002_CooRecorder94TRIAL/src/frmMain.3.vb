@@ -253,6 +253,38 @@ Partial Public Class frmMain
         Exit Function
 GotErr:
     End Function
+    ''' <summary>
+    ''' A click in a point-setting mode stores the point: a ring point, a season wood point, or a
+    ''' disabled "%gap" crack marker. In a special mode it is a special-use point. The first one
+    ''' of the densitometer is its start point, and the second one of the two-point modes runs
+    ''' the mode on the area between them.
+    ''' </summary>
+    Public Overrides Sub addNewData(ByVal x As Integer, ByVal y As Integer, ByVal savePointLabel As Boolean)
+        Dim pointType As CooRparameters.ePointTypeT = CooRparameters.ePointTypeT.eSTDPNT
+        If currentMode() = frmImgDisplay.modeT.SEASONWOODMODE Then pointType = CooRparameters.ePointTypeT.eSEASONWOODPNT
+        If currentMode() = frmImgDisplay.modeT.CRACKMARKERMODE Then pointType = CooRparameters.ePointTypeT.eDISABLEPNT
+
+        acceptRelDataToSend(x, y, False, pointType, -1, savePointLabel, True)
+
+        If DataBox.STARTDENSITOMETERMODE() Then
+            DataBox.DensitometerPoints.p1 = New Point(x, y)
+            DataBox.DensitometerPoints.p3 = DataBox.DensitometerPoints.p1
+        ElseIf DataBox.specialPoints = 2 Then
+            Select Case DataBox.SpecialModeIs
+                Case DataBox.specialModeT.eAUTOPLACEMODE
+                    autoPlacePoints()
+                Case DataBox.specialModeT.eDPICALIBRATIONMODE
+                    makeCalibration()
+                Case DataBox.specialModeT.eTUNEAUTOPLACE
+                    tuneAutoPlacePoints()
+                Case DataBox.specialModeT.eERASEMODEALL, DataBox.specialModeT.eERASEMODESEASON
+                    doErasePoints()
+                Case DataBox.specialModeT.eSETHELPLINEMODE
+                    setHelpLineData()
+            End Select
+        End If
+    End Sub
+
     Private Sub closeCurrentGroup()
         Dim repainted As Boolean = False
         DataBox.closeGroup()
@@ -580,7 +612,7 @@ gotErr:
         setSelectCommands()
     End Sub
 
-    Private Sub tsBtnSelect_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub tsBtnSelect_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles tsBtnSelect.Click
         
         Me.specialModeCancel(True)
         Me.tsBtnSelect_Click()

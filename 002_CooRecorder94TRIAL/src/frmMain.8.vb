@@ -454,7 +454,7 @@ L0:     errMsg = "Could not transform that image!"
         panPict.Invalidate()
     End Sub
 
-    Private Sub OpenSyreniaWebHelpInNewBrowserWindow_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuOpenSyreniaHelp.Click
+    Private Sub OpenSyreniaWebHelpInNewBrowserWindow_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuOpenSyreniaHelp.Click, mnuOpenCybisHelp.Click
         openHelp("http://help.example/dendro/helpcoorecorder7")
 
     End Sub
