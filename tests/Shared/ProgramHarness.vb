@@ -76,6 +76,9 @@ Public Module ProgramHarness
                     btn.PerformClick()
                 End If
             ElseIf f.GetType().Name = "frmInfo" Then
+                SyncLock Messages
+                    Messages.Add(String.Join(vbLf, f.Controls.Find("lblMsg", True).Concat(f.Controls.Find("txtMsg", True)).Select(Function(c) c.Text)))
+                End SyncLock
                 Dim agree As CheckBox = TryCast(f.Controls.Find("chkAgree", True).FirstOrDefault(), CheckBox)
                 If agree IsNot Nothing AndAlso agree.Visible Then agree.Checked = True
                 CType(f.Controls.Find("cmdOK", True)(0), Button).PerformClick()
