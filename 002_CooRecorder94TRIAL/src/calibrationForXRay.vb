@@ -27,16 +27,26 @@ Module calibrationForXRay
     ''' <summary>
     ''' Builds calibration curves for all four channels from the loaded ladder .pos file. Each
     ''' double-point (a group of two points) with a number as its label gives one calibration
-    ''' point: the shade measured between its two points, as a full ring, maps to that number.
-    ''' The curve is a polynomial fit without the black and white end points. At least two such
+    ''' point: the mean shade of the rectangle that has the two points as opposite corners, read as
+    ''' the IT8 patches are, maps to that number. The curve is a polynomial fit of the points alone,
+    ''' kept at 0 or above but not cut at 255, since densities may be larger. At least two such
     ''' double-points are needed.
     ''' </summary>
     Public Function tryToCalibrate(ByVal holder As calibrationLookup.clsCalibrationHolder) As Boolean
-        Dim msg As String = ""
         Dim ix, prevIx, areas As Integer
         Dim lastMember As Boolean
-        Dim c As CICollector
         Dim lbl As String
+        Dim a, b As Point
+        Dim shade As Integer
+        Dim reg As RegressionObject
+        Dim ci As New CICollector(-1)
+        With ci
+            .woodType = CooRparameters.seasonWoodTypeT.eFULLRING
+            .borderDistance = 0
+            .darkSide = True
+            .frameWidthLimitingFactor = 1
+            .usePercent = 100
+        End With
         If frmMain.thisBitmap Is Nothing OrElse Not DataBox.dataExist() Then
             MsgBox("First open the .pos file of the ladder image!")
             Return False
@@ -45,36 +55,40 @@ Module calibrationForXRay
         calibrationPoints.emptyCalibrationPoints()
         calibrationPoints.makeCalibrationPointsHolder()
         calibrationPoints.tellNewPointfileOpened(CooRparameters.dataPOSFilename)
-        For colIx As Integer = 0 To 3
-            c = New CICollector(0)
-            c.setupForCalibration(colIx, True)
-            DataBox.createBlueChannelData(c, msg)
-            areas = 0
-            prevIx = 0
-            If DataBox.giveMePoints() Then
-                Do While DataBox.nextPoint(ix, lastMember)
-                    With DataBox.p(ix)
-                        ' The label of a group sits on its first point.
-                        lbl = Trim(DataBox.p(prevIx).lbl)
-                        If lastMember AndAlso .r = 2 AndAlso prevIx > 0 AndAlso DataBox.p(prevIx).g = .g _
-                            AndAlso aNumber(lbl) AndAlso DataBox.p(prevIx).ringNumber >= 0 _
-                            AndAlso DataBox.p(prevIx).ringNumber < c.CIDatas Then
-                            If c.CIData(DataBox.p(prevIx).ringNumber) IsNot Nothing Then
-                                calibrationPoints.saveCalibrationPoint(colIx, c(DataBox.p(prevIx).ringNumber).origColor, CInt(CVal(lbl)))
-                                areas += 1
-                            End If
-                        End If
-                    End With
-                    prevIx = ix
-                Loop
-            End If
-        Next
+        prevIx = 0
+        If DataBox.giveMePoints() Then
+            Do While DataBox.nextPoint(ix, lastMember)
+                ' The label of a group sits on its first point.
+                lbl = Trim(DataBox.p(prevIx).lbl)
+                If lastMember AndAlso DataBox.p(ix).r = 2 AndAlso prevIx > 0 AndAlso DataBox.p(prevIx).g = DataBox.p(ix).g AndAlso aNumber(lbl) Then
+                    a = New Point(DataBox.p(prevIx).x, DataBox.p(prevIx).y)
+                    b = New Point(DataBox.p(ix).x, DataBox.p(ix).y)
+                    For colIx As Integer = 0 To 3
+                        ci.channel = calibrationLookup.colorCode(colIx)
+                        shade = calibratedShadeOfRectangleBetweenPoints(ci, New Point(Math.Min(a.X, b.X), (a.Y + b.Y) \ 2), _
+                                    New Point(Math.Max(a.X, b.X), (a.Y + b.Y) \ 2), Math.Abs(a.Y - b.Y), Nothing, Nothing, Nothing).origColor
+                        calibrationPoints.saveCalibrationPoint(colIx, shade, CInt(CVal(lbl)))
+                    Next
+                    areas += 1
+                End If
+                prevIx = ix
+            Loop
+        End If
         If areas < 2 Then
             MsgBox("At least two double-points with a density value as label are needed!" & vbCrLf & vbCrLf & calibrationInfo)
             Return False
         End If
         calibrationPoints.checkMaxValuesOfCalibrationPointHolders()
-        calibrationPoints.loadPointsIntoRegressionAndSavecurves(holder, calibrationPoints.calibrationPointHolder(0).trendRegORDER, False)
+        For colIx As Integer = 0 To 3
+            With calibrationPoints.calibrationPointHolder(colIx)
+                reg = .loadPointsIntoRegressionObject(.trendRegORDER)
+                .withENDPOINTS = False
+            End With
+            For fromShade As Integer = 0 To 255
+                holder.saveCalibrationValue(colIx, fromShade, Math.Max(0, reg.RegVal(fromShade)))
+            Next
+        Next
+        holder.calibrationAvailable = True
         Return True
     End Function
 End Module
