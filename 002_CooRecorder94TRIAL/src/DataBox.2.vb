@@ -76,8 +76,12 @@ Partial Module DataBox
         If dated Then PrintLine(fileNo, "#C DATED " & yearDated().ToString)
         ' A distance of 0 is read back as defined only from this form.
         If distanceToPithDefined() AndAlso decHeader.distanceToPith = 0 Then PrintLine(fileNo, "#C DISTANCETOPITH 0")
-        Dim rows As String = decHeader.encodeAsKeyedInfo(True, "#C ", Not withoutSyreniaTags)
-        If rows <> "" Then PrintLine(fileNo, rows)
+        Dim rows() As String = {}
+        Dim rowCount As Integer = 0
+        getRowsFromMultiRowString(decHeader.encodeAsKeyedInfo(True, "", Not withoutSyreniaTags), rows, rowCount)
+        For i As Integer = 1 To rowCount
+            If Trim(rows(i)) <> "" Then PrintLine(fileNo, "#C " & rows(i))
+        Next
     End Sub
 
     ''' <summary>
