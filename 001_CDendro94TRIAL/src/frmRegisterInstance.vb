@@ -1,13 +1,11 @@
 ''' <summary>
 ''' frmRegister is part 002's form, so this program's My.Forms has no default instance of it;
-''' this property gives the program that one instance.
+''' this property gives the program part 002's one instance, the one its frmInfo reads.
 ''' </summary>
 Friend Module frmRegisterInstance
-    Private _frmRegister As CooRecorder94TRIAL.frmRegister
     Friend ReadOnly Property frmRegister() As CooRecorder94TRIAL.frmRegister
         Get
-            If _frmRegister Is Nothing OrElse _frmRegister.IsDisposed Then _frmRegister = New CooRecorder94TRIAL.frmRegister
-            Return _frmRegister
+            Return CooRecorder94TRIAL.My.MyProject.Forms.frmRegister
         End Get
     End Property
 End Module

@@ -1,7 +1,7 @@
 Imports CooRecorder94TRIAL
 
 ''' <summary>Starts the program once for all tests, through its own Main, behind the licence agreement.</summary>
-Public Module Program
+Friend Module Program
 
     Public Function Main() As frmMain
         ProgramHarness.StartProgram(Sub() CooRecorder94TRIAL.My.MyApplication.Main(New String() {}),
