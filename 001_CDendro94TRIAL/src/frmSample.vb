@@ -20,7 +20,7 @@ Partial Friend Class frmSample
     ''' Public fields such as formInfo, header, sampleName, myRingchain and offset can be written
     ''' from anywhere in the assembly, so this class alone cannot keep any rule that links them.
     ''' </summary>
-    Public formInfo As formInfoSample
+    Public formInfo As New formInfoSample
     ''' <summary>
     ''' A class-level Dim declares a Private field, so the Dim and Private declarations in this
     ''' class give the same access.
