@@ -767,7 +767,7 @@ err_Renamed:
 
                 Else
                     numberOfMembers = numberOfMembers + 1
-                    stemNumberText = IIf(stemSumming, members(mbrnum).familyId, members(mbrnum).memberIdent).ToString
+                    stemNumberText = IIf(stemsummingNow, members(mbrnum).familyId, members(mbrnum).memberIdent).ToString
 
                     Call build_addedMembersProperty(mbrnum)
                     needsNewSample = True
