@@ -879,9 +879,9 @@ ErrLbl:
         fName = fullFilename
         pjt = Len(fName)
 
-        ' Only "\" counts as a separator. path keeps its trailing backslash: "C:\d\f.txt" gives
-        ' path "C:\d\" and returns "f.txt".
-        If scanback(fName, pjt, "\") Then
+        ' "\" and "/" (as Mono gives paths) count as separators. path keeps its trailing separator:
+        ' "C:\d\f.txt" gives path "C:\d\" and returns "f.txt".
+        If scanback(Replace(fName, "/", "\"), pjt, "\") Then
             removePath = Mid(fName, pjt + 1)
             path = Mid(fName, 1, pjt)
         Else

@@ -532,6 +532,8 @@ Failed:
             End If
         Else
             oldFileFound = paramFileAdmin.paramFileOpenInput("\cdendro5.par", oldFileNumber)
+            ' paramFileAdmin (part 002) opened it in its own file table: reopen it in this one.
+            If oldFileFound Then paramFileAdmin.paramFileClose(oldFileNumber) : oldFileNumber = FreeFile() : FileOpen(oldFileNumber, paramFileAdmin.fullParamFilename, OpenMode.Input)
         End If
         '
         ' CALCULATE PARAMETER NUMERIC VALUES AND ASSIGN
@@ -606,6 +608,8 @@ Failed:
         If (collectAllInfo) Then mdiDendro.tellParameters()
         '
         If paramFileAdmin.paramFileOpenOutput(fileNumber, paramWrittenToFilename) Then
+            ' Reopened in this part's file table (see readParameters).
+            paramFileAdmin.paramFileClose(fileNumber) : fileNumber = FreeFile() : FileOpen(fileNumber, paramWrittenToFilename, OpenMode.Output)
             PrintLine(fileNumber, "WRITTEN_WHEN: " & todayDateTimeSec())
             For i = 1 To pNameT.MAXPNAME
                 PrintLine(fileNumber, pName(i) & " " & pData(i))
@@ -634,7 +638,7 @@ Failed:
             ' See if this is a full path:
             l = Len(fullFilename)
             If l > 0 Then
-                If scanback(fullFilename, l, "\"c) Then
+                If scanback(Replace(fullFilename, "/", "\"), l, "\"c) Then
                     thePath = Mid(fullFilename, 1, l - 1)
                     If (frmMoreSettings.p_rememberDECPaths _
                         And (fType = fileTypeT.DECTYPE Or fType = fileTypeT.rwlType)) Then

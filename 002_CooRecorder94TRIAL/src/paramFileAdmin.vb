@@ -86,6 +86,14 @@ errorExit:
         End If
     End Function
 
+    ''' <summary>
+    ''' Closes a file opened by paramFileOpenInput/Output. File numbers belong to the assembly that opened
+    ''' them, so part 001 closes the file here and opens the same name in its own file table.
+    ''' </summary>
+    Public Sub paramFileClose(ByVal fileNumber As Integer)
+        FileClose(fileNumber)
+    End Sub
+
     Public Sub killParamFile()
         ' Any error is ignored, so a failed delete leaves the file in place without notice.
         On Error GoTo errorExit
