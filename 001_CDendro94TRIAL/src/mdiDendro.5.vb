@@ -234,6 +234,9 @@ bck:
                 shortFName = removePath(fileName, pth)
             End If
 
+            ' Open ANY and group files give no format: take the one the extension names, as the
+            ' collection menus do, so the window knows it was read from its own .rwl/.fh file.
+            If fType = treelib.fileTypeT.NOTYPE Then fType = say_ftype(fileName)
             c = New dendroCollection()
 
             ' With withForm False the collection is read and its offsets recalculated, but no
@@ -723,7 +726,7 @@ errbck:
         loadDataFile = tmpR
     End Function
 
-    Public Function loadDataFile(ByVal fName As String, ByVal fType As treelib.fileTypeT, ByRef coreId As String, ByVal selectCurves As Boolean, ByRef display As Boolean, ByRef forceDecadalReload As Boolean, ByVal myCollection As dendroCollection, ByRef maySkipThis As Boolean, ByRef doCancel As Boolean, ByRef wasMultiSample As Boolean, Optional ByRef headerToUse As clsTextBlock = Nothing) As ringChain
+    Public Function loadDataFile(ByVal fName As String, ByRef fType As treelib.fileTypeT, ByRef coreId As String, ByVal selectCurves As Boolean, ByRef display As Boolean, ByRef forceDecadalReload As Boolean, ByVal myCollection As dendroCollection, ByRef maySkipThis As Boolean, ByRef doCancel As Boolean, ByRef wasMultiSample As Boolean, Optional ByRef headerToUse As clsTextBlock = Nothing) As ringChain
         Dim tmpR As ringChain
         Dim ok As Boolean
 

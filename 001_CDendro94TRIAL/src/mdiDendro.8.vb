@@ -733,9 +733,9 @@ errHandler:
                     End If
                     If cancelled Then Exit For
                     If fType = fileTypeT.POSTYPE Then
-                        ' lastPosFilePath is taken from the current directory, not from theFile.
-                        ' The Open-youngest command later searches that folder.
-                        lastPosFilePath = My.Computer.FileSystem.CurrentDirectory()
+                        ' lastPosFilePath is the folder of theFile (Mono's file dialog leaves the
+                        ' current directory as it was). The Open-youngest command later searches it.
+                        removePath(theFile, lastPosFilePath)
                     End If
                 End If
             Next i
