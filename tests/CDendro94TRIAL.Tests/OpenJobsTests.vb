@@ -118,6 +118,21 @@ Public Class OpenJobsTests
         Assert.Equal(3, ProgramHarness.OnUI(Function() Assert.Single(Collections()).myCollection.actualMembers))
     End Sub
 
+    <Theory>
+    <InlineData("S01.pos", 1, 0)>
+    <InlineData("CHR01.crn", 1, 0)>
+    <InlineData("COLL.fh", 0, 1)>
+    <InlineData("MYCOLL.fil", 0, 1)>
+    <InlineData("S04.datw", 0, 0)>
+    Public Sub Job01_OpenAnyOpensCommonFilesAsSampleOrCollectionByExtension(file As String, sampleWindows As Integer, collectionWindows As Integer)
+        Dim dir As String = IO.Path.GetDirectoryName(ProgramHarness.SampleCopy("cdendro", "S01.pos", "CHR01.crn", "COLL.fh", "MYCOLL.fil", "REF01.wid", "COLL.rwl", "S04.datw"))
+
+        Dim msgs = OpenThroughMenu(main.mnuOpenANYCDendroFile, IO.Path.Combine(dir, file))
+
+        Assert.Empty(msgs)
+        Assert.Equal({sampleWindows, collectionWindows}, {Samples().Count, Collections().Count})
+    End Sub
+
     <Fact>
     Public Sub Job01_OpenYoungestOpensTheNewestPosFileOfTheLastPosFolder()
         Dim path As String = ProgramHarness.SampleCopy("cdendro", "S01.pos")
@@ -160,6 +175,17 @@ Public Class OpenJobsTests
         Dim got = ProgramHarness.OnUI(Function() String.Join(" ", Enumerable.Range(1, c.actualMembers).Select(Function(i) c.members(i).memberIdent & ":" & c.members(i).offset & ":" & c.members(i).years & ":" & (Not c.members(i).disConnected))))
         Assert.Equal("REF01:0:120:True TST001:5:105:True TST002:0:96:False", got)
         Assert.Equal("Synthetic site", ProgramHarness.OnUI(Function() c.decHeader("Location")))
+    End Sub
+
+    <Fact>
+    Public Sub Job02_AFilMemberWhoseFileIsMissingIsToldAndLeftOut()
+        Dim path As String = ProgramHarness.SampleCopy("cdendro", "MYCOLL.fil", "COLL.rwl")
+
+        Dim msgs = OpenThroughMenu(main.mnuNewCollectionFromDecadal, path)
+
+        Assert.Equal({"File " & IO.Path.Combine(IO.Path.GetDirectoryName(path), "REF01.wid") & " not found!"}, msgs)
+        Dim c As dendroCollection = Assert.Single(Collections()).myCollection
+        Assert.Equal("TST001 TST002", ProgramHarness.OnUI(Function() String.Join(" ", Enumerable.Range(1, c.actualMembers).Select(Function(i) c.members(i).memberIdent))))
     End Sub
 
     <Fact>

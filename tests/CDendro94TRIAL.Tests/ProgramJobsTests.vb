@@ -75,8 +75,14 @@ Public Class ProgramJobsTests
             End Sub)
         ProgramHarness.OnUI(Sub() main.mnuNMethod.PerformClick())
 
+        Dim par As String = ProgramHarness.OnUI(Function() CooRecorder94TRIAL.paramFileAdmin.fullParamFilename())
         Assert.Equal(30, ProgramHarness.OnUI(Function() parameters.p_minOverlap))
-        Assert.Contains("MINOVERLAP 30", IO.File.ReadAllLines(ProgramHarness.OnUI(Function() CooRecorder94TRIAL.paramFileAdmin.fullParamFilename())))
+        Assert.Contains("MINOVERLAP 30", IO.File.ReadAllLines(par))
+
+        ' cdendro5.par read as the program does at its start
+        IO.File.WriteAllLines(par, IO.File.ReadAllLines(par).Select(Function(l) If(l = "MINOVERLAP 30", "MINOVERLAP 40", l)))
+        ProgramHarness.OnUI(Sub() parameters.readParameters())
+        Assert.Equal(40, ProgramHarness.OnUI(Function() parameters.p_minOverlap))
 
         ' Settings > Try retrieve settings from an old parameter file, its name on the clipboard
         Dim old As String = IO.Path.Combine(IO.Path.GetDirectoryName(ProgramHarness.SampleCopy("cdendro", "REF01.wid")), "old.par")
