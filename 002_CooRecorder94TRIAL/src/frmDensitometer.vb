@@ -564,9 +564,8 @@ L1:
         Exit Sub
     End Sub
     Private Sub chkDarkSide_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkDarkSide.CheckedChanged
-        If disableUpdates Then Exit Sub
-        ' The collector is updated even before load, but recalculation waits until the form is
-        ' loaded.
+        ' The designer's Checked fires this before trbPercent has its range: Load sets up the collector.
+        If disableUpdates Or Not IAmLoaded() Then Exit Sub
         myCICollector.darkSide = chkDarkSide.Checked
         If IAmLoaded() Then
             calculateHistogramData()
