@@ -1,8 +1,9 @@
 Module syrenia
     ''' <summary>
-    ''' Maximum side in pixels of one HBitmap slice, the largest 16-bit signed value.
+    ''' Maximum side in pixels of one image slice: libgdiplus (cairo) draws no bitmap side of 32767
+    ''' pixels or more.
     ''' </summary>
-    Private Const MAXBUF As Integer = 32767
+    Private Const MAXBUF As Integer = 32766
     ''' <summary>
     ''' Shared by every imgSlice and read by their properties. It must be set before any slice
     ''' rectangle is computed; syreniaDrawBIGImage does this.
@@ -91,13 +92,13 @@ Module syrenia
 
     End Class
     ''' <summary>
-    ''' One slice owns one HBitmap covering image pixels sliceStartsAtSrc to sliceEndsAtSrc, both
+    ''' One slice owns one bitmap covering image pixels sliceStartsAtSrc to sliceEndsAtSrc, both
     ''' inclusive, along the slicing axis. Across that axis it spans the whole image.
     ''' </summary>
     Public Class imgSlice
         ' the source rectangle in an array of sliced images
         Public tooWideImg As Boolean
-        Public HBitmap As IntPtr = IntPtr.Zero ' |the HBitmap for this slice
+        Public HBitmap As Bitmap ' |the bitmap for this slice
         Public sliceOwnRect As Rectangle
         Public sliceStartsAtSrc As Integer
         Public sliceEndsAtSrc As Integer
@@ -210,61 +211,48 @@ Module syrenia
         ''' Zeroing the handle makes a second call do nothing.
         ''' </summary>
         Public Sub release()
-            ' releases the hbitmap
-            If HBitmap <> IntPtr.Zero Then
-                syrenia.DeleteObject(HBitmap)
-                HBitmap = IntPtr.Zero
+            ' releases the bitmap
+            If HBitmap IsNot Nothing Then
+                HBitmap.Dispose()
+                HBitmap = Nothing
             End If
         End Sub
 
     End Class
     Dim cancelled As Boolean = False
 
-    Private Function getHBitmapSegment(ByVal aBitmap As Bitmap, ByVal x As Integer, ByVal y As Integer) As IntPtr
+    Private Function getHBitmapSegment(ByVal aBitmap As Bitmap, ByVal x As Integer, ByVal y As Integer) As Bitmap
         Dim ret As Rectangle
         Return getHBitmapSegment(aBitmap, x, y, ret)
     End Function
     ''' <summary>
-    ''' The caller owns the returned HBitmap and must release it with DeleteObject. rectInImg
+    ''' The caller owns the returned bitmap and must release it with Dispose. rectInImg
     ''' receives the covered rectangle in image coordinates.
     ''' </summary>
-    Private Function getHBitmapSegment(ByVal aBitmap As Bitmap, ByVal x As Integer, ByVal y As Integer, ByRef rectInImg As Rectangle) As IntPtr
-        ' returns an HBitmap of a portion of at most MAXBUF x MAXBUF pixels
+    Private Function getHBitmapSegment(ByVal aBitmap As Bitmap, ByVal x As Integer, ByVal y As Integer, ByRef rectInImg As Rectangle) As Bitmap
+        ' returns a bitmap of a portion of at most MAXBUF x MAXBUF pixels
         ' of the bitmap (or whatever is left at the end of the bitmap)
         Dim newBitMap As Bitmap
-        Dim destRect, srcRect As Rectangle
-        Dim gx As Graphics
-        Dim oldHBitmap As IntPtr
         Dim cx, cy As Integer
 
-        ' When the whole bitmap fits, it is converted directly without an intermediate copy.
+        ' When the whole bitmap fits, it is copied whole.
         If x = 0 And y = 0 And aBitmap.Width <= MAXBUF And aBitmap.Height <= MAXBUF Then
             rectInImg.Size = aBitmap.Size
             rectInImg.X = x
             rectInImg.Y = y
 
-            Return aBitmap.GetHbitmap
+            Return aBitmap.Clone
         Else
             ' copies the portion into a new bitmap first
             cx = Math.Min(MAXBUF, aBitmap.Width - x)
             cy = Math.Min(MAXBUF, aBitmap.Height - y)
 
-            newBitMap = New Bitmap(cx, cy)
+            ' Clone copies the pixels directly: no Graphics can draw from a source this large.
+            newBitMap = aBitmap.Clone(New Rectangle(x, y, cx, cy), aBitmap.PixelFormat)
             rectInImg.Size = newBitMap.Size
             rectInImg.X = x
             rectInImg.Y = y
-
-            srcRect = New Rectangle(x, y, cx, cy)
-            destRect = New Rectangle(0, 0, cx, cy)
-            gx = Graphics.FromImage(newBitMap)
-            gx.DrawImage(aBitmap, destRect, srcRect, GraphicsUnit.Pixel)
-            gx.Dispose()
-
-            ' GetHbitmap makes an independent GDI copy, so the managed bitmap can be disposed
-            ' right after.
-            oldHBitmap = newBitMap.GetHbitmap
-            newBitMap.Dispose()
-            Return oldHBitmap
+            Return newBitMap
         End If
     End Function
 
@@ -277,28 +265,14 @@ Module syrenia
 
         ' draws the srcRect portion of the image stretched into destRect.
         ' Images larger than MAXBUF in any direction are drawn by syreniaDrawBIGImage.
-        ' Use reset to clear the cancel flag and to release the cached HBitmap.
+        ' Use reset to clear the cancel flag and to release the big-image slices.
         ' unitType is not used.
 
-        Static firstTime As Boolean
-        ' firstTime is True while lastHBitmap holds a handle. The handle is made from the first
-        ' bitmap drawn and reused until reset, so a reset is needed whenever the image changes.
-        Static lastHBitmap As IntPtr
-
         On Error GoTo terr
-        Dim hdc As IntPtr
-        Dim charHDC, oldHBitmap As IntPtr
 
-        ' Reset releases the cached HBitmap and all big-image slices and clears cancelled. It
+        ' Reset releases all big-image slices and clears cancelled. It
         ' draws nothing and returns False.
         If reset Then
-            If firstTime Then
-                If lastHBitmap <> IntPtr.Zero Then
-                    DeleteObject(lastHBitmap)
-                    lastHBitmap = IntPtr.Zero
-                End If
-                firstTime = False
-            End If
             syreniaDrawBIGImage(reset, g, thisBitmap, destRect, srcRect, unitType)
             cancelled = False
             Exit Function
@@ -313,32 +287,12 @@ Module syrenia
             Return syreniaDrawBIGImage(reset, g, thisBitmap, destRect, srcRect, unitType)
         End If
 
-        ' GetHdc locks the Graphics. It must be released before g is used again, on the error path
-        ' too.
-        hdc = g.GetHdc
-        If Not firstTime Then
-            lastHBitmap = thisBitmap.GetHbitmap() ' we need just on pointer to the hbitmap
-            firstTime = True
-        End If
-
-        charHDC = CreateCompatibleDC(hdc)
-        ' The memory DC's own bitmap is put back before DeleteDC, so the cached HBitmap is not
-        ' left selected.
-        oldHBitmap = SelectObject(charHDC, lastHBitmap)
-
-        ' COLORONCOLOR drops eliminated rows and columns instead of blending them.
-        SetStretchBltMode(hdc, stretchMode.COLORONCOLOR)
-        StretchBlt(hdc, destRect.X, destRect.Y, destRect.Width, destRect.Height, charHDC, _
-                   srcRect.X, srcRect.Y, srcRect.Width, srcRect.Height, TernaryRasterOperations.SRCCOPY)
-
-        SelectObject(charHDC, oldHBitmap)
-        DeleteDC(charHDC)
-        g.ReleaseHdc(hdc)
+        ' NearestNeighbor drops eliminated rows and columns instead of blending them.
+        g.InterpolationMode = Drawing2D.InterpolationMode.NearestNeighbor
+        g.DrawImage(thisBitmap, destRect, srcRect, GraphicsUnit.Pixel)
 
         Return True
 terr:
-        ' hdc is still Zero if the error came before GetHdc.
-        If hdc <> IntPtr.Zero Then g.ReleaseHdc(hdc)
         MsgBox("An error occurred in SyreniaDrawImage:" & vbCrLf & Err.Description)
     End Function
     Public Function sliceImageInto_HBitmaps(ByRef img As Bitmap, ByVal tooWide As Boolean) As imgSlice()
@@ -349,7 +303,7 @@ terr:
         imgSize = Math.Max(img.Width, img.Height)
         ' The Double is rounded into the Integer. Example: 70000 / 32767 + 0.5 = 2.64 gives 3
         ' slices.
-        numSlices = imgSize / 32767 + 0.5
+        numSlices = imgSize / MAXBUF + 0.5
         ReDim sliceArr(numSlices - 1)
         For ix = 0 To numSlices - 1
             sliceArr(ix) = New imgSlice
@@ -388,7 +342,7 @@ terr:
                                       ByVal unitType As GraphicsUnit) As Boolean
 
         ' this sub draws an image of arbitrarily large size.
-        ' It slices the image into HBitmaps of at most MAXBUF pixels
+        ' It slices the image into bitmaps of at most MAXBUF pixels
         ' along its longer side and stretches each slice into its part
         ' of the destination rectangle.
 
@@ -397,9 +351,6 @@ terr:
         ' reset call first.
         Static sliceArrLength As Integer = 0
 
-
-        Dim hdc As IntPtr
-        Dim charHDC, oldHBitmap As IntPtr
 
         Dim sliceIsChanged As Boolean
         Dim whereSliceBegins, offsetInSlice As Integer
@@ -433,9 +384,6 @@ terr:
         ' One zoom factor, taken from the widths, serves both axes. Example: a srcRect width of
         ' 4000 into 800 pixels gives 5, so 2767 source pixels take about 553.
         zoomFactor = srcRect.Width / destRect.Width
-        hdc = g.GetHdc
-
-        charHDC = CreateCompatibleDC(hdc)
 
         whereSliceBegins = -1
 
@@ -476,21 +424,14 @@ terr:
         For ix = 0 To sliceArrLength - 1
             With imgSlices(ix)
                 If .dataWithinSlice Then
-                    oldHBitmap = SelectObject(charHDC, .HBitmap)
-                    SetStretchBltMode(hdc, stretchMode.COLORONCOLOR)
-                    StretchBlt(hdc, .destRect.X, .destRect.Y, .destRect.Width, .destRect.Height, charHDC, _
-                               .sliceRect.X, .sliceRect.Y, .sliceRect.Width, .sliceRect.Height, TernaryRasterOperations.SRCCOPY)
-                    SelectObject(charHDC, oldHBitmap)
+                    g.InterpolationMode = Drawing2D.InterpolationMode.NearestNeighbor
+                    g.DrawImage(.HBitmap, .destRect, .sliceRect, GraphicsUnit.Pixel)
                 End If
             End With
         Next
 
-        DeleteDC(charHDC)
-        g.ReleaseHdc(hdc)
-
         Return True
 terr:
-        If hdc <> IntPtr.Zero Then g.ReleaseHdc(hdc)
         ' Cancel sets cancelled, which stops syreniaDrawImage until the next reset.
         If MsgBox(Err.Description, MsgBoxStyle.OkCancel) = MsgBoxResult.Cancel Then cancelled = True
     End Function
