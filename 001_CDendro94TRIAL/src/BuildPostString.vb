@@ -54,7 +54,7 @@ Public Class BuildPostString
 
 #End Region
 
-    Private Declare Function PostMessage Lib "user32.dll" Alias "PostMessageA" (ByVal hwnd As Int32, ByVal wMsg As Int32, ByVal wParam As Int32, ByVal lParam As Int32) As Int32
+    ' PostMessage: stubs/twinMessages.vb carries the messages to the other program over loopback
 
     ''' <summary>
     ''' Each call carries one UTF-16 code unit, low byte then high. Both bytes zero ends the string.

@@ -116,7 +116,7 @@ Partial Class mdiDendro
     ''' below, it would still be Nothing when handed to this constructor. Both objects exist before
     ''' the constructor body runs.
     ''' </summary>
-    Dim CooRecorderCommunication As _CooRecorderCommunication = New _CooRecorderCommunication("CooRecorderTRIAL", "CDendroTRIAL", BS)
+    Dim CooRecorderCommunication As _CooRecorderCommunication = New _CooRecorderCommunication("CooRecorder94TRIAL", "CDendroTRIAL", BS)
     Dim p_CooRecorderExeFileName As String = ""
 
 End Class

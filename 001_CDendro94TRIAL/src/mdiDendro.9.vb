@@ -147,6 +147,7 @@ ErrorHandler:
     ''' </summary>
     Protected Overrides Sub WndProc(ByRef m As System.Windows.Forms.Message)
         Dim dummy As String
+        twinMessages.Listen(Me) ' once: CooRecorder's messages come to this window (stubs/twinMessages.vb)
         Select Case m.Msg
             Case 1024
                 If CInt(m.WParam) = 0 And CInt(m.LParam) = 0 Then

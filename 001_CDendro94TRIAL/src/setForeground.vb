@@ -1,5 +1,5 @@
 Module setForeground
-    Private Declare Function SetForegroundWindow Lib "user32" (ByVal hWnd As IntPtr) As Long
+    ' SetForegroundWindow: stubs/twinMessages.vb activates the window of the other program over loopback
 
     ''' <summary>
     ''' Asks Windows to bring the window owning this handle to the front and activate it.

@@ -92,7 +92,7 @@ noSuccess:
                 'It exited since the last time we used it. Do not try to use it!
             Else
                 'It "lost focus" since the last time we saw it, but not because it exited. So try to reactivate it: 
-                AppActivate(TwinProgramPointer.Id)
+                twinMessages.AppActivate(TwinProgramPointer.Id)
                 usedExistingVersionOfTP = True
             End If
         End If
@@ -112,7 +112,7 @@ noSuccess:
             ' Up to 51 tries 100 ms apart, about 5 seconds, for a freshly started copy to create
             ' its main window.
             For attempteCount As Integer = 0 To 50
-                hwnd = TwinProgramPointer.MainWindowHandle
+                hwnd = twinMessages.MainWindowHandle(TwinProgramPointer)
                 If hwnd <> System.IntPtr.Zero Then Exit For
                 System.Threading.Thread.Sleep(100)
                 ' MainWindowHandle is cached by Process, so Refresh is needed before the next try
@@ -137,10 +137,10 @@ noSuccess:
         For Each newTP_Process In System.Diagnostics.Process.GetProcesses
             ' The process name has no ".exe", so it is compared with prgId1 as is; the first
             ' matching process wins.
-            Select Case newTP_Process.ProcessName
+            Select Case twinMessages.ProcessName(newTP_Process)
                 Case prgId1
                     twinProgramProcess = newTP_Process
-                    AppActivate(twinProgramProcess.Id)
+                    twinMessages.AppActivate(twinProgramProcess.Id)
                     Exit For
             End Select
         Next

@@ -60,8 +60,7 @@ Inherits System.ComponentModel.Component
 	''' </summary>
 	Private tempA(-1) As Byte
 
-	Private Declare Function PostMessage Lib "user32.dll" Alias "PostMessageA" ( _
-	 ByVal hwnd As Integer, ByVal wMsg As Integer, ByVal wParam As Integer, ByVal lParam As Integer) As Integer
+	' PostMessage: stubs/twinMessages.vb carries the messages to the other program over loopback
     ''' <summary>
     ''' A pair of zero bytes ends the string. Any other pair is appended, so a UTF-16 character
     ''' whose two bytes are both zero cannot be carried.

@@ -698,6 +698,7 @@ SaveErrorWid:
     Protected Overrides Sub WndProc(ByRef m As System.Windows.Forms.Message)
         Dim ReceiveError As String
         Const WM_POSTSTRING As Integer = &H400
+        twinMessages.Listen(Me) ' once: CDendro's messages come to this window (stubs/twinMessages.vb)
         Select Case m.Msg
             Case WM_POSTSTRING
                 If CType(m.WParam, Integer) = 0 And CType(m.LParam, Integer) = 0 Then

@@ -91,7 +91,7 @@ L0:
         If lastTwinProgramProcess IsNot Nothing AndAlso Not lastTwinProgramProcess.HasExited Then ' Try to use the process whose pointer you saved
             ' Notice - if the program is closed by the user and restarted by something other than this button,
             '          this will fall apart!
-            AppActivate(lastTwinProgramProcess.Id)
+            twinMessages.AppActivate(lastTwinProgramProcess.Id)
 
         ElseIf findAndActivateTwinProgram(lastTwinProgramProcess) Then ' The twin program is active
             ' Do nothing
@@ -104,7 +104,7 @@ L0:
             currentPOSFilename() <> "" And DataBox.dataExist() Then
             ' Give the program the name of the POSfile for loading
             For i = 0 To 50
-                twinProgramHwnd = lastTwinProgramProcess.MainWindowHandle
+                twinProgramHwnd = twinMessages.MainWindowHandle(lastTwinProgramProcess)
                 If twinProgramHwnd <> IntPtr.Zero Then Exit For
                 Threading.Thread.Sleep(100) ' Wait maximimum 5 sec (50 * 100 msec) + time to refresh the process internals
                 ' MainWindowHandle is cached by Process; Refresh is needed before it can change
@@ -129,10 +129,10 @@ L0:
         twinProgramProcess = Nothing
         Dim processingProgramProcess As Process = Nothing
         For Each processingProgramProcess In Process.GetProcesses
-            Dim uStr As String = processingProgramProcess.ProcessName
+            Dim uStr As String = twinMessages.ProcessName(processingProgramProcess)
             If uStr.StartsWith(prgId1, True, Nothing) Then
                 twinProgramProcess = processingProgramProcess
-                AppActivate(twinProgramProcess.Id)
+                twinMessages.AppActivate(twinProgramProcess.Id)
                 Exit For
             End If
         Next
