@@ -10,7 +10,7 @@ Partial Friend Class frmCollection
 
 	Private Sub cmdEdit_Click() Handles cmdEdit.Click
 		' The Static flag blocks re-entry, for example from a second click handled while
-		' cybis_DoEvents pumps messages. Every exit path has to clear it, or the button stops
+		' syrenia_DoEvents pumps messages. Every exit path has to clear it, or the button stops
 		' working.
 		Static computing As Boolean
 		If operating() Then Exit Sub
@@ -22,7 +22,7 @@ Partial Friend Class frmCollection
 			If lstVSamples.FocusedItem Is Nothing Then
 				MsgBox("There is no member selected!")
 			Else
-				Dim memberFile As treelib.memberFile = lstVSamples.FocusedItem.Tag
+				Dim memberFile As memberFile = lstVSamples.FocusedItem.Tag
 				If myCollection.editMember(memberFile) Then
 					formInfo.unSaved = True
 					mdiDendro.enableMenues()
@@ -59,6 +59,44 @@ badExit:
 
 	Private Sub cmdDoNormalize(ByVal rightClick As Boolean, Optional ByVal allowFocus As Boolean = True)
 		cmdDoNormalize(rightClick, allowFocus, Nothing)
+	End Sub
+
+	''' <summary>
+	''' Builds the mean value sample of the checked members. A right click puts it into a new
+	''' window and then asks for names of the previous and the new mean value sample windows. With
+	''' a time lines request only that request is filled.
+	''' </summary>
+	Private Sub cmdDoNormalize(ByVal rightClick As Boolean, ByVal allowFocus As Boolean, ByVal tmReq As timeLinesRequest)
+		Static computing As Boolean
+		Dim previousChain As ringChain = Nothing
+		If operating() Then Exit Sub
+		If computing Then Exit Sub
+		computing = True
+
+		On Error GoTo badExit
+		myCollection.updateFromListView()
+		If myCollection.actualMembers = 0 Or checkedMembers = 0 Then
+			If tmReq Is Nothing Then MsgBox("No members checked!")
+			GoTo exitSub
+		End If
+		If rightClick Then
+			previousChain = myCollection.myRingchain
+			myCollection.myRingchain = Nothing
+		End If
+		myCollection.normalizeSonOfCollection(False, rightClick, False, tmReq)
+		If tmReq Is Nothing And Not myCollection.myRingchain Is Nothing Then
+			myCollection.myRingchain.frm.setCurveDisplay()
+			myCollection.myRingchain.frm.doRefreshCmd(allowFocus)
+			If rightClick Then
+				frmSet2AliasName.setNamesToSampleWindows(If(previousChain Is Nothing, Nothing, previousChain.frm), myCollection.myRingchain.frm)
+			End If
+		End If
+
+badExit:
+		' A failed new-window run gives the collection its previous mean value sample back.
+		If myCollection.myRingchain Is Nothing Then myCollection.myRingchain = previousChain
+exitSub:
+		computing = False
 	End Sub
 
 	Private Sub cmdPlotParallel_Click(ByVal eventSender As Object, ByVal eventArgs As System.EventArgs) Handles cmdPlotParallel.Click
@@ -103,7 +141,7 @@ exitSub:
 			If OldColor = Nothing Then OldColor = btnCancelOrCloseReport.BackColor
 			btnCancelOrCloseReport.BackColor = System.Drawing.Color.White
 			btnCancelOrCloseReport.Visible = True
-			cybis_DoEvents(0)
+			syrenia_DoEvents(0)
 		Else
 			btnCancelOrCloseReport.Text = closeReportTxt
 			If Not OldColor = Nothing Then btnCancelOrCloseReport.BackColor = OldColor
@@ -263,7 +301,7 @@ badExit:
 		End If
 
 		stopReport = False
-		cybis_DoEvents(0)
+		syrenia_DoEvents(0)
 		showWeb()
 		setOperating()
 
@@ -688,7 +726,7 @@ badExit:
 			MsgBox("There is no member selected!")
 			Exit Sub
 		End If
-		Dim mF As treelib.memberFile = lstVSamples.FocusedItem.Tag
+		Dim mF As memberFile = lstVSamples.FocusedItem.Tag
 		Dim cOldMemb As Integer = mF(myCollection)
 		Dim tC As String = InputBox("Name for new target collection", , "COL_" & mF.memberIdent)
 		Dim newCollection As dendroCollection = Nothing
@@ -696,7 +734,7 @@ badExit:
 		If tC <> "" Then newCollection = mdiDendro.mnuNewCollection_Click(tC)
 
 		If Not newCollection Is Nothing Then
-			Dim newMember As treelib.memberFile = newCollection.acceptNextMemberOfMine(mF, 0)
+			Dim newMember As memberFile = newCollection.acceptNextMemberOfMine(mF, 0)
 			newMember.dated = True
 			' The value from mF(myCollection) becomes the new collection's dating year.
 			newCollection.yearDated = cOldMemb

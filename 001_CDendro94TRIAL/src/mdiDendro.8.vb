@@ -20,7 +20,7 @@ Partial Friend Class mdiDendro
         collectionsToFirstSave = ""
         getCWindows(theWin)
         Do While nextCWindow(theInfo, theWin)
-            If (theInfo.isFrmCollection And Not theInfo.nowClosing()) Then
+            If (theInfo.isFrmCollection And Not theInfo.nowClosing) Then
                 If (theInfo.unSaved Or Not theInfo.asReadFromOriginalRwlOrFhFile) Then
                     If collectionsToFirstSave <> "" Then collectionsToFirstSave &= vbCrLf
                     collectionsToFirstSave &= theInfo.fileNameNoPath()
@@ -239,7 +239,6 @@ endAddData:
         Dim startDir As String
 
         Dim expectedTimeDisp As String
-        Dim tff As dendroFileIO.clsTheFilter
         Dim theFilter As String
 
         'open only one kind of files to add from a selected directory
@@ -465,7 +464,6 @@ errHandler:
             adding = False
             Dim startDir As String
 
-            Dim tff As dendroFileIO.clsTheFilter
 
             Dim dendrochronologyDates As ringChain
 

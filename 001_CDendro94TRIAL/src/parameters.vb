@@ -157,6 +157,9 @@ Friend Module parameters
     Public p_skeletonOrdinary As Single = -0.2
     Public p_skeletonWide As Single = -0.6
     Public p_skeletonNoData As Single = 0
+    'texts drawn at skeleton points coded p_skeletonWide and p_skeletonNoData
+    Public p_skeletonSmallIdentString As String = "B"
+    Public p_skeletonUnknownDataIdentString As String = "?"
     '
     Public Const d_corrStdDevEnable As Boolean = False
     Public p_corrStdDevEnable As Boolean = False
@@ -633,7 +636,7 @@ Failed:
             If l > 0 Then
                 If scanback(fullFilename, l, "\"c) Then
                     thePath = Mid(fullFilename, 1, l - 1)
-                    If (mdiDendro.frmMoreSettings.p_rememberDECPaths _
+                    If (frmMoreSettings.p_rememberDECPaths _
                         And (fType = fileTypeT.DECTYPE Or fType = fileTypeT.rwlType)) Then
                         setParameter(pNameT.DECPATHP, thePath, False)
                     ElseIf (fType = fileTypeT.fGROUPFILE) Then

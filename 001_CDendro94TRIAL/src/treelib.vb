@@ -107,13 +107,15 @@ isSyreniaTagExit:
         eElev
         eLatLong
         eName
+        eComment
     End Enum
     ''' <summary>
     ''' The order must follow rwlKeyT, since RWLKey indexes by its value. eLatLong maps to
-    ''' "EarthCoord".
+    ''' "EarthCoord". The comment key is written in capitals, as the header writers compare it
+    ''' with UCase of a key; it is no field of the RWL header rows, so isRWLKey stops at eName.
     ''' </summary>
     Private RWLKeyTxt() As String = {"SiteId", "Location", "SpeciesCode", _
-        "Country", "SpeciesName", "Elev", "EarthCoord", "Name"}
+        "Country", "SpeciesName", "Elev", "EarthCoord", "Name", "COMMENT"}
     Public Function RWLKey(ByVal keyNo As rwlKeyT) As String
         Return RWLKeyTxt(keyNo)
     End Function
@@ -124,7 +126,7 @@ isSyreniaTagExit:
         Dim i As Integer = 0
         On Error GoTo FalseAtError
         key = UCase(key)
-        For i = 0 To RWLKeyTxt.Length - 1
+        For i = 0 To rwlKeyT.eName
             If key = UCase(RWLKeyTxt(i)) Then Return True
         Next i
 FalseAtError:
@@ -327,6 +329,7 @@ FalseAtError:
         eCOLNotUsed = 0
         eCOLFirstUsed = 1
         eCOLMemberId = 1
+        colText = 1 'the item's own text; the columns after it are its subitems
         eCOLSameStem = 2
         eCOLOffset = 3
         eCOLEndYear = 4
@@ -432,6 +435,11 @@ FalseAtError:
         eSORTBYMEANSF
         eSORTBYPROP2YRSLIMITED
         eMAXSORTBY = 12
+    End Enum
+    'The corridor method: its detrender in ringChain.deTrenders and its selector in selectorsGlobal
+    Public Enum tsirkelIx As Integer
+        corridor = eDETRENDED.eCORRIDORDETREND
+        Detrend = sortByT.eSORTBYCORRIDOR
     End Enum
     Private _allowTabWarnings As Boolean = True
 
@@ -628,7 +636,7 @@ FalseAtError:
             Exit Function
         End If
         If w.isFrmSample Then
-            fName = myRingchain.fullFileName()
+            fName = myRingchain.fullFileName
             coreId = myRingchain.coreId
             decHeader = myRingchain.decHeader.memberInfo()
         Else
@@ -686,7 +694,7 @@ erh:
             zeroValues = .zeroValues
             isDated = .dated
             atYear = .yearDated
-            Comment = .decHeader.get_comment(False)
+            Comment = .decHeader.comment(False)
         End With
 
         getDatingInfo = True
@@ -752,12 +760,12 @@ ErrorExit:
             If c_zeroValues = 0 Then c_zeroValues = rC.zeroValues
             dated = rC.dated
             dateYear = rC.yearDated
-            comment = rC.decHeader.get_comment(False)
+            comment = rC.decHeader.comment(False)
         End If
 
         ' Both statements after Then run only when the condition holds.
         If sampleAdding = sampleAddingT.eFROMSAMPLE And Not frmMoreSettings.p_copySampleCommentsToCollections Then _
-            comment = "" : rC.decHeader.set_comment(False, comment)
+            comment = "" : rC.decHeader.comment(False) = comment
 
         'Perform the adding
 
@@ -1243,7 +1251,7 @@ ErrorExit:
     ''' Returns the text before the first CRLF. A comment starting with CRLF is returned whole, with
     ''' isMultiLine False.
     ''' </summary>
-    Public Function line1Of(ByVal longComment As String, ByRef isMultiLine As Boolean) As String
+    Public Function line1Of(ByVal longComment As String, Optional ByRef isMultiLine As Boolean = False) As String
         On Error GoTo FirstLineAtErr
         Dim firstLinefeedLoc As Int32 = InStr(longComment, vbCrLf)
         If firstLinefeedLoc > 1 Then
@@ -1879,4 +1887,11 @@ ErrorExit: 'Normal exit works also...
 ErrorExit:
     End Function
 
+    ''' <summary>
+    ''' Reports an error caught by an error handler, with Err's description, in the error reports
+    ''' window.
+    ''' </summary>
+    Public Sub WriteErr(ByVal msg As String, ByVal source As String)
+        mdiDendro.publishErrorReport(source & ": " & msg & Err.Description)
+    End Sub
 End Module
