@@ -1,7 +1,8 @@
 ' Stand-in for the Windows calls that hand file names between the two programs, which can't be had here: user32
-' PostMessage and SetForegroundWindow, AppActivate, Process.MainWindowHandle and the name of a program that Mono
-' runs (its process is "mono"). Each program listens on a loopback port (127.0.0.1) derived from its name; a
-' "window handle" is that port, and a posted message reaches the listening window's WndProc on its UI thread.
+' PostMessage and SetForegroundWindow, AppActivate, Process.MainWindowHandle, the name of a program that Mono runs
+' (its process is "mono") and the start of the other program. Each program listens on a loopback port (127.0.0.1)
+' derived from its name; a "window handle" is that port, and a posted message reaches the listening window's WndProc
+' on its UI thread.
 Public Module twinMessages
 
     Private Const WM_ACTIVATE As Integer = 6
@@ -22,12 +23,26 @@ Public Module twinMessages
     ''' </summary>
     Public Function ProcessName(ByVal p As Process) As String
         Dim cmdline As String = "/proc/" & p.Id & "/cmdline"
-        If p.ProcessName.StartsWith("mono", StringComparison.OrdinalIgnoreCase) AndAlso IO.File.Exists(cmdline) Then
+        If IO.Path.GetFileName(p.ProcessName).StartsWith("mono", StringComparison.OrdinalIgnoreCase) AndAlso IO.File.Exists(cmdline) Then
             For Each arg As String In IO.File.ReadAllText(cmdline).Split(ChrW(0))
                 If arg.EndsWith(".exe", StringComparison.OrdinalIgnoreCase) Then Return IO.Path.GetFileNameWithoutExtension(arg.Replace("\"c, "/"c))
             Next
         End If
         Return p.ProcessName
+    End Function
+
+    ''' <summary>
+    ''' Starts the program of p. Off Windows an .exe (a .NET program) is started as "mono <exe>", its path written with
+    ''' forward slashes.
+    ''' </summary>
+    Public Function Start(ByVal p As Process) As Boolean
+        Dim exe As String = p.StartInfo.FileName
+        If IO.Path.DirectorySeparatorChar = "/"c AndAlso exe.EndsWith(".exe", StringComparison.OrdinalIgnoreCase) Then
+            p.StartInfo.FileName = "mono"
+            p.StartInfo.Arguments = """" & exe.Replace("\"c, "/"c) & """ " & p.StartInfo.Arguments
+            p.StartInfo.UseShellExecute = False
+        End If
+        Return p.Start()
     End Function
 
     ''' <summary>

@@ -157,7 +157,7 @@ problem1:
             TwinProgramPointer = New System.Diagnostics.Process()
             TwinProgramPointer.StartInfo.FileName = TwinExeKey
             TwinProgramPointer.StartInfo.UseShellExecute = True
-            TwinProgramPointer.Start()
+            twinMessages.Start(TwinProgramPointer)
             Return True
         End If
     End Function

@@ -149,7 +149,7 @@ L0:
             TwinProgramPointer.StartInfo.FileName = prgKey
             ' UseShellExecute lets the stored path be started through the Windows shell.
             TwinProgramPointer.StartInfo.UseShellExecute = True
-            TwinProgramPointer.Start()
+            twinMessages.Start(TwinProgramPointer)
             Return True
         End If
     End Function
