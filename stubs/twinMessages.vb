@@ -1,8 +1,8 @@
 ' Stand-in for the Windows calls that hand file names between the two programs, which can't be had here: user32
 ' PostMessage and SetForegroundWindow, AppActivate, Process.MainWindowHandle, the name of a program that Mono runs
 ' (its process is "mono") and the start of the other program. Each program listens on a loopback port (127.0.0.1)
-' derived from its name; a "window handle" is that port, and a posted message reaches the listening window's WndProc
-' on its UI thread.
+' derived from its process id; a "window handle" is that port, and a posted message reaches the listening window's
+' WndProc on its UI thread.
 Public Module twinMessages
 
     Private Const WM_ACTIVATE As Integer = 6
@@ -10,12 +10,9 @@ Public Module twinMessages
     ' Messages wait here in the order they came: Mono runs BeginInvoke calls out of order.
     Private ReadOnly inbox As New Collections.Concurrent.ConcurrentQueue(Of Integer())
 
-    Private Function portOf(ByVal programName As String) As Integer
-        Dim h As Integer = 0
-        For Each c As Char In programName.ToUpperInvariant()
-            h = (h * 31 + AscW(c)) Mod 10007
-        Next
-        Return 20000 + h
+    ' Below the ports Linux hands out to outgoing connections.
+    Private Function portOf(ByVal processId As Integer) As Integer
+        Return 20000 + processId Mod 12000
     End Function
 
     ''' <summary>
@@ -51,11 +48,11 @@ Public Module twinMessages
     Public Sub Listen(ByVal mainWindow As Form)
         If window IsNot Nothing Then Return
         window = mainWindow
-        Dim server As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, portOf(ProcessName(Process.GetCurrentProcess())))
+        Dim server As New Net.Sockets.TcpListener(Net.IPAddress.Loopback, portOf(Process.GetCurrentProcess().Id))
         Try
             server.Start()
         Catch ex As Net.Sockets.SocketException
-            Return ' another copy of this program receives them
+            Return ' the port is taken: no messages reach this program
         End Try
         Dim t As New Threading.Thread(Sub() receive(server))
         t.IsBackground = True
@@ -66,9 +63,12 @@ Public Module twinMessages
         Do
             Using client As Net.Sockets.TcpClient = server.AcceptTcpClient(), reader As New IO.BinaryReader(client.GetStream())
                 Try
+                    Dim writer As New IO.BinaryWriter(client.GetStream())
+                    writer.Write(Process.GetCurrentProcess().Id) ' who answers
+                    writer.Flush()
                     inbox.Enqueue(New Integer() {reader.ReadInt32(), reader.ReadInt32(), reader.ReadInt32()})
                     window.BeginInvoke(New MethodInvoker(AddressOf deliver))
-                Catch ex As IO.EndOfStreamException
+                Catch ex As IO.IOException
                     ' MainWindowHandle only looked whether the window is there
                 End Try
             End Using
@@ -90,15 +90,14 @@ Public Module twinMessages
     ''' The "window handle" of a program that listens, else Zero (its window isn't there yet).
     ''' </summary>
     Public Function MainWindowHandle(ByVal p As Process) As IntPtr
-        Dim port As Integer = portOf(ProcessName(p))
         Try
-            Using client As New Net.Sockets.TcpClient()
-                client.Connect(Net.IPAddress.Loopback, port)
+            Using client As New Net.Sockets.TcpClient() With {.ReceiveTimeout = 1000}
+                client.Connect(Net.IPAddress.Loopback, portOf(p.Id))
+                If New IO.BinaryReader(client.GetStream()).ReadInt32() = p.Id Then Return New IntPtr(portOf(p.Id))
             End Using
-            Return New IntPtr(port)
-        Catch ex As Net.Sockets.SocketException
-            Return IntPtr.Zero
+        Catch ex As Exception When TypeOf ex Is Net.Sockets.SocketException OrElse TypeOf ex Is IO.IOException
         End Try
+        Return IntPtr.Zero
     End Function
 
     ''' <summary>
@@ -108,12 +107,13 @@ Public Module twinMessages
         Try
             Using client As New Net.Sockets.TcpClient()
                 client.Connect(Net.IPAddress.Loopback, hwnd)
+                Dim listener As Integer = New IO.BinaryReader(client.GetStream()).ReadInt32()
                 Dim writer As New IO.BinaryWriter(client.GetStream())
                 writer.Write(wMsg) : writer.Write(wParam) : writer.Write(lParam)
                 writer.Flush()
             End Using
             Return 1
-        Catch ex As Exception When TypeOf ex Is Net.Sockets.SocketException OrElse TypeOf ex Is ArgumentOutOfRangeException
+        Catch ex As Exception When TypeOf ex Is Net.Sockets.SocketException OrElse TypeOf ex Is IO.IOException OrElse TypeOf ex Is ArgumentOutOfRangeException
             Return 0
         End Try
     End Function
