@@ -32,53 +32,46 @@ Friend Module CollectionTestHelpers
         Return CStr(GetType(frmCollection).GetField("txtBody", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f))
     End Function
 
-    ''' <summary>When the next modal form whose type is named formName shows, runs setup on it and presses its button btn.
-    ''' Call on the UI thread.</summary>
+    ''' <summary>Runs answer on the first visible form that fits, once, within 10 seconds. Call on the UI thread.</summary>
+    Private Sub WhenShown(ByVal fits As Func(Of Form, Boolean), ByVal answer As Action(Of Form))
+        Dim until As Date = Now.AddSeconds(10)
+        Dim t As New Timer With {.Interval = 100}
+        AddHandler t.Tick, Sub()
+                               If Now > until Then t.Stop()
+                               Dim f As Form = Application.OpenForms.Cast(Of Form).FirstOrDefault(Function(x) x.Visible AndAlso fits(x))
+                               If f IsNot Nothing AndAlso t.Enabled Then
+                                   t.Stop()
+                                   answer(f)
+                               End If
+                           End Sub
+        t.Start()
+    End Sub
+
+    ''' <summary>When the program's modal form named formName shows, runs setup on it and presses its button btn.</summary>
     Friend Sub AnswerDialog(ByVal formName As String, ByVal btn As String, Optional ByVal setup As Action(Of Form) = Nothing)
-        Dim t As New Timer With {.Interval = 100}
-        AddHandler t.Tick, Sub()
-                               For Each f As Form In Application.OpenForms.Cast(Of Form).ToArray()
-                                   If String.Equals(f.GetType().Name, formName, StringComparison.OrdinalIgnoreCase) AndAlso f.Visible AndAlso f.Modal Then
-                                       t.Stop()
-                                       If setup IsNot Nothing Then setup(f)
-                                       CType(f.Controls.Find(btn, True)(0), Button).PerformClick()
-                                       Exit For
-                                   End If
-                               Next
-                           End Sub
-        t.Start()
+        WhenShown(Function(f) f.Modal AndAlso String.Equals(f.GetType().Name, formName, StringComparison.OrdinalIgnoreCase),
+                  Sub(f)
+                      If setup IsNot Nothing Then setup(f)
+                      CType(f.Controls.Find(btn, True)(0), Button).PerformClick()
+                  End Sub)
     End Sub
 
-    ''' <summary>Answers the next open or save file dialog with the file name path. Call on the UI thread.</summary>
+    ''' <summary>Answers the next open or save file dialog with the file name path.</summary>
     Friend Sub AnswerFileDialog(ByVal path As String)
-        Dim t As New Timer With {.Interval = 100}
-        AddHandler t.Tick, Sub()
-                               For Each f As Form In Application.OpenForms.Cast(Of Form).ToArray()
-                                   If f.GetType().Name = "DialogForm" AndAlso f.Visible Then
-                                       t.Stop()
-                                       f.Controls.OfType(Of ComboBox).First(Function(c) c.GetType() Is GetType(ComboBox) AndAlso Not c.Text.Contains("*")).Text = path
-                                       f.Controls.OfType(Of Button).First(Function(b) b.Text = "Save" OrElse b.Text = "Open").PerformClick()
-                                       Exit For
-                                   End If
-                               Next
-                           End Sub
-        t.Start()
+        WhenShown(Function(f) f.GetType().Name = "DialogForm",
+                  Sub(f)
+                      f.Controls.OfType(Of ComboBox).First(Function(c) c.GetType() Is GetType(ComboBox) AndAlso Not c.Text.Contains("*")).Text = path
+                      f.Controls.OfType(Of Button).First(Function(b) b.Text = "Save" OrElse b.Text = "Open").PerformClick()
+                  End Sub)
     End Sub
 
-    ''' <summary>Answers the next input box with text. Call on the UI thread.</summary>
+    ''' <summary>Answers the next input box with text.</summary>
     Friend Sub AnswerInputBox(ByVal text As String)
-        Dim t As New Timer With {.Interval = 100}
-        AddHandler t.Tick, Sub()
-                               For Each f As Form In Application.OpenForms.Cast(Of Form).ToArray()
-                                   If f.GetType() Is GetType(Form) AndAlso f.Visible AndAlso f.Modal AndAlso f.Controls.OfType(Of TextBox).Any() Then
-                                       t.Stop()
-                                       f.Controls.OfType(Of TextBox).First().Text = text
-                                       f.Controls.OfType(Of Button).First(Function(b) b.Text = "OK").PerformClick()
-                                       Exit For
-                                   End If
-                               Next
-                           End Sub
-        t.Start()
+        WhenShown(Function(f) f.Modal AndAlso f.GetType() Is GetType(Form) AndAlso f.Controls.OfType(Of TextBox).Any(),
+                  Sub(f)
+                      f.Controls.OfType(Of TextBox).First().Text = text
+                      f.Controls.OfType(Of Button).First(Function(b) b.Text = "OK").PerformClick()
+                  End Sub)
     End Sub
 
     ''' <summary>Checked state of each member row, as "ID:True".</summary>
