@@ -996,6 +996,8 @@ err_Renamed:
     ''' </summary>
     Public Function DEC_normalize(ByVal fName As String, ByRef fType As treelib.fileTypeT, ByVal display As Boolean, ByRef didCancel As Boolean) As Boolean
         didCancel = False
+        ' The menu gives no format: take the one the extension names, as the collection menus do.
+        If fType = treelib.fileTypeT.NOTYPE Then fType = treelib.say_ftype(fName)
         If Not DEC_readCollection(fName, fType, didCancel) Then Return False
         fType = df.fType
         setFilename(fName, "")

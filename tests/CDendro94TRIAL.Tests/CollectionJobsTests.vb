@@ -202,11 +202,12 @@ Public Class CollectionJobsTests
 
     <Fact>
     Public Sub Job20_ReferenceCurveFromABigDecadalFile()
-        Dim d As String = Dir("COLL.rwl")
+        ' a .rwc (rwl with latewood) file: the menu gives no format, the extension names it
+        Dim d As String = Dir("COLL.rwc")
         Dim m As mdiDendro = MainForm
         Try
             ProgramHarness.OnUI(Sub()
-                                    AnswerFileDialog(IO.Path.Combine(d, "COLL.rwl"))
+                                    AnswerFileDialog(IO.Path.Combine(d, "COLL.rwc"))
                                     m.mnuCreateRefofDec_Click(Nothing, EventArgs.Empty)
                                     Assert.NotNull(m.refChain)
                                     Assert.Equal(110, m.refChain.years)
