@@ -1,6 +1,6 @@
 ' Stand-in for WindowsControlLibrarySyrenia1.pictureBoxGetKey, a control of an outside library that can't be had here.
 ' A picture box that takes the focus and raises LeftOrRightKeyPressed for the Left and Right keys; a handler that sets
-' Cancel swallows the key.
+' Cancel swallows the key. The program draws on it through its own buffer, so it keeps no double buffer that would paint over that.
 Namespace WindowsControlLibrarySyrenia1
 
     Public Class pictureBoxGetKey
@@ -10,6 +10,7 @@ Namespace WindowsControlLibrarySyrenia1
 
         Public Sub New()
             SetStyle(ControlStyles.Selectable, True)
+            SetStyle(ControlStyles.OptimizedDoubleBuffer, False)
             TabStop = True
         End Sub
 

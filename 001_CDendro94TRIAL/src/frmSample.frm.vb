@@ -67,6 +67,8 @@ Partial Friend Class frmSample
             penTTFat = New Pen(Color.Blue, 2)
             penCCNextBest = New Pen(Color.SandyBrown, 1)
             penTTNextBest = New Pen(Color.Violet, 1)
+            fontForIndex = Me.Font
+            fontForSkeleton = Me.Font
             pensMade = True
         End If
     End Sub

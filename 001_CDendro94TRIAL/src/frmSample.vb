@@ -136,7 +136,7 @@ Partial Friend Class frmSample
 
     Public originalCommentFromCollection As String
     Public extraAdditionInfo As String
-    Dim myOffsetInfoKeeper As offsetInfoKeeper
+    Dim myOffsetInfoKeeper As New offsetInfoKeeper
     Dim requestContinuedAddition As Boolean
     Public currentCurveType As treelib.curveTypeT
 

@@ -1,0 +1,421 @@
+Imports System.Reflection
+Imports CDendro94TRIAL
+Imports CDendro94TRIAL.treelib
+
+''' <summary>Jobs 9-15 of part 001 in a sample window: cross-dating, curves, quality functions, skeleton,
+''' detrending, dating and ring edits. S01.pos holds the years 1941-2000 of the signal REF01.wid (dated 2010) holds.</summary>
+Public Class SampleJobsTests
+
+    ''' <summary>Answers one of the program's own modal dialogs (the harness answers message boxes only): while a form
+    ''' of that type is shown, act runs on it on the UI thread.</summary>
+    Friend Class DialogAnswer
+        Implements IDisposable
+        Private ReadOnly timer As Threading.Timer
+        Public Sub New(ByVal typeName As String, ByVal act As Action(Of Form))
+            timer = New Threading.Timer(Sub(state)
+                                            Dim host As Form = Nothing
+                                            Try
+                                                host = Application.OpenForms(0)
+                                            Catch ex As Exception
+                                            End Try
+                                            If host Is Nothing OrElse Not host.IsHandleCreated Then Return
+                                            host.BeginInvoke(New Action(Sub()
+                                                                            For Each f As Form In Application.OpenForms.Cast(Of Form).ToArray()
+                                                                                If f.Visible AndAlso f.GetType().Name = typeName Then act(f) : Exit For
+                                                                            Next
+                                                                        End Sub))
+                                        End Sub, Nothing, 300, 300)
+        End Sub
+        ''' <summary>Answers the file dialog (Save or Open) with this full path.</summary>
+        Public Shared Function FileDialog(ByVal path As String) As DialogAnswer
+            Return New DialogAnswer("DialogForm", Sub(f)
+                                                      Dim all = AllControls(f)
+                                                      all.OfType(Of ComboBox).First(Function(c) c.DropDownStyle = ComboBoxStyle.DropDown AndAlso c.GetType() Is GetType(ComboBox)).Text = path
+                                                      all.OfType(Of Button).First(Function(b) b.Text = "Save" OrElse b.Text = "Open").PerformClick()
+                                                  End Sub)
+        End Function
+        Public Sub Dispose() Implements IDisposable.Dispose
+            timer.Dispose()
+        End Sub
+    End Class
+
+    Friend Shared Function AllControls(ByVal c As Control) As List(Of Control)
+        Dim l As New List(Of Control)
+        For Each x As Control In c.Controls
+            l.Add(x)
+            l.AddRange(AllControls(x))
+        Next
+        Return l
+    End Function
+
+    Friend Shared Function OpenSample(ByVal path As String) As ringChain
+        Dim main As mdiDendro = Program.Main()
+        Return ProgramHarness.OnUI(Function()
+                                       Dim fType As fileTypeT = fileTypeT.NOTYPE
+                                       Dim cancelled As Boolean
+                                       Return main.loadSampleDataFile(path, fType, cancelled)
+                                   End Function)
+    End Function
+
+    ''' <summary>Runs a handler the form joins to one of its controls, as the control's event does.</summary>
+    Friend Shared Function Handler(ByVal target As Object, ByVal name As String, ParamArray args() As Object) As Object
+        Dim m As MethodInfo = target.GetType().GetMethods(BindingFlags.Instance Or BindingFlags.Public Or BindingFlags.NonPublic).First(Function(x) x.Name = name AndAlso x.GetParameters().Length = args.Length)
+        Return m.Invoke(target, args)
+    End Function
+
+    Private Shared ReadOnly LeftClick As New MouseEventArgs(MouseButtons.Left, 1, 10, 10, 0)
+
+    ''' <summary>REF01.wid as the reference and S01.pos as the sample.</summary>
+    Private Shared Sub withRefAndSample(ByVal test As Action(Of ringChain, ringChain), Optional ByVal sampleName As String = "S01.pos")
+        Dim ref As ringChain = OpenSample(ProgramHarness.Sample("cdendro", "REF01.wid"))
+        Dim smp As ringChain = OpenSample(ProgramHarness.SampleCopy("cdendro", sampleName))
+        Try
+            ProgramHarness.OnUI(Sub() ref.frm.cmdSetRef_Click(False))
+            test(ref, smp)
+        Finally
+            CloseWindows(smp, ref)
+        End Try
+    End Sub
+
+    Friend Shared Sub CloseWindows(ByVal ParamArray chains() As ringChain)
+        ProgramHarness.OnUI(Sub()
+                                For Each c In chains
+                                    If c IsNot Nothing AndAlso c.frm IsNot Nothing AndAlso Not c.frm.IsDisposed Then
+                                        c.frm.formInfo.unSaved = False
+                                        c.frm.Activate()
+                                        c.frm.Close()
+                                    End If
+                                Next
+                                CDendro94TRIAL.My.MyProject.Forms.mdiDendro.refChain = Nothing
+                            End Sub)
+    End Sub
+
+    ' ---- Job 9: cross-dating against the reference ----
+
+    <Fact>
+    Public Sub CrossDatingPlacesTheYoungestRingOfS01At2000()
+        withRefAndSample(Sub(ref, smp)
+                             Dim report As String = ProgramHarness.OnUI(Function()
+                                                                            Handler(smp.frm, "cmdDoKorr_MouseDown", smp.frm.cmdDoKorr, LeftClick)
+                                                                            Return smp.frm.txtReport.Text
+                                                                        End Function)
+                             Dim rows = report.Split({vbCrLf, vbLf}, StringSplitOptions.None)
+                             Dim best As String = rows.First(Function(r) r.StartsWith("   ") AndAlso r.Contains("(") AndAlso Char.IsDigit(r.Trim()(0)))
+                             Assert.StartsWith("   10   59    0.91", best)
+                             Assert.EndsWith("(2000)", best)
+                             Assert.Contains("Dated to 2010", report)
+                             Assert.Equal("10", ProgramHarness.OnUI(Function() smp.frm.txtOffset.Text))
+                         End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub BlockCorrelationFindsTheSameYearForEveryBlock()
+        withRefAndSample(Sub(ref, smp)
+                             Dim report As String = ProgramHarness.OnUI(Function()
+                                                                            smp.frm.txtBlockLng.Text = "30"
+                                                                            Handler(smp.frm, "cmdDoBlock_MouseDown", smp.frm.cmdDoBlock, LeftClick)
+                                                                            Return smp.frm.txtReport.Text
+                                                                        End Function)
+                             Assert.Contains("Block length: 30", report)
+                             Assert.Contains("Most recurrent years: " & vbCrLf & " 2000(3)", report.Replace(vbLf, vbCrLf).Replace(vbCr & vbCrLf, vbCrLf))
+                         End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub CorrelationWithoutAReferenceAsksForOne()
+        Dim smp As ringChain = OpenSample(ProgramHarness.Sample("cdendro", "S02.wid"))
+        Try
+            Dim msgs = ProgramHarness.MessagesDuring(Sub() Handler(smp.frm, "cmdDoKorr_MouseDown", smp.frm.cmdDoKorr, LeftClick))
+            Assert.Contains("Please, first select a reference", msgs)
+            Assert.Equal("", ProgramHarness.OnUI(Function() smp.frm.txtReport.Text))
+        Finally
+            CloseWindows(smp)
+        End Try
+    End Sub
+
+    ' ---- Job 10: curve display ----
+
+    <Fact>
+    Public Sub CurveDisplayAlignsToATypedYearAndPlotsTheCurves()
+        withRefAndSample(Sub(ref, smp)
+                             ProgramHarness.OnUI(Sub()
+                                                     smp.frm.SSTab1.SelectedIndex = 1
+                                                     smp.frm.txtOffset.Text = "y2000"
+                                                     Handler(smp.frm, "txtOffset_KeyDown", smp.frm.txtOffset, New KeyEventArgs(Keys.Enter))
+                                                 End Sub)
+                             Assert.Equal("10", ProgramHarness.OnUI(Function() smp.frm.txtOffset.Text))
+                             Assert.StartsWith("0.91", ProgramHarness.OnUI(Function() smp.frm.lblCorrCoff.Text))
+                             Assert.StartsWith("10  (2000)", ProgramHarness.OnUI(Function() smp.frm.lbl_isOffset.Text))
+                             ' What the plot shows on the screen: the red sample curve among the rest.
+                             Threading.Thread.Sleep(500)
+                             Dim red As Integer = ProgramHarness.OnUI(Function()
+                                                                          Dim r As Rectangle = smp.frm.pBox.RectangleToScreen(smp.frm.pBox.ClientRectangle)
+                                                                          Dim n As Integer = 0
+                                                                          Using bmp As New Bitmap(r.Width, r.Height), g As Graphics = Graphics.FromImage(bmp)
+                                                                              g.CopyFromScreen(r.Location, Point.Empty, r.Size)
+                                                                              For x As Integer = 0 To bmp.Width - 1 Step 2
+                                                                                  For y As Integer = 0 To bmp.Height - 1
+                                                                                      Dim c As Color = bmp.GetPixel(x, y)
+                                                                                      If c.R > 200 AndAlso c.G < 80 AndAlso c.B < 80 Then n += 1
+                                                                                  Next
+                                                                              Next
+                                                                          End Using
+                                                                          Return n
+                                                                      End Function)
+                             Assert.True(red > 100, "red pixels in the plot: " & red)
+                         End Sub)
+    End Sub
+
+    ' ---- Job 11: crossdating quality functions ----
+
+    <Fact>
+    Public Sub QualityFunctionsShowCalculateAndSaveTheCorrelationOverAllOffsets()
+        Dim main As mdiDendro = Program.Main()
+        Dim outFile As String = IO.Path.Combine(IO.Path.GetDirectoryName(ProgramHarness.SampleCopy("cdendro", "S02.wid")), "corrData.txt")
+        withRefAndSample(Sub(ref, smp)
+                             ProgramHarness.OnUI(Sub()
+                                                     If Not parameters.p_EnableCrossDatingQualityFunctions Then main.mnuEnableCrossDatingQualityFunctions_Click(Nothing, EventArgs.Empty)
+                                                     smp.frm.SSTab1.SelectedIndex = 1
+                                                 End Sub)
+                             Try
+                                 Assert.True(ProgramHarness.OnUI(Function() smp.frm.fraCrossFunc.Visible))
+                                 ProgramHarness.OnUI(Sub() Handler(smp.frm, "cmdShowCorr_Click", smp.frm.cmdShowCorr, EventArgs.Empty))
+                                 Assert.Equal("Close", ProgramHarness.OnUI(Function() smp.frm.cmdShowCorr.Text))
+                                 Using New DialogAnswer("frmGetBlockLngQ", Sub(f)
+                                                                               CType(f, frmGetBlockLngQ).txtBlockLng.Text = "30"
+                                                                               CType(f, frmGetBlockLngQ).cmdOK.PerformClick()
+                                                                           End Sub)
+                                     ProgramHarness.OnUI(Sub() Handler(smp.frm, "cmdCalcNew_Click", smp.frm.cmdCalcNew, EventArgs.Empty))
+                                 End Using
+                                 Assert.True(ProgramHarness.OnUI(Function() smp.frm.optBlockwise.Checked))
+                                 Dim msgs As List(Of String)
+                                 Using DialogAnswer.FileDialog(outFile)
+                                     msgs = ProgramHarness.MessagesDuring(Sub() Handler(smp.frm, "btnSaveCorr_Click", smp.frm.btnSaveCorr, EventArgs.Empty))
+                                 End Using
+                                 Assert.Contains("Correlation data saved in " & outFile, msgs)
+                                 Dim text As String = IO.File.ReadAllText(outFile)
+                                 Assert.Contains("Reference name: " & ref.fullCoreIdent & " dated to 2010", text)
+                                 Assert.Contains("Std deviations:", text)
+                                 ' One row per tested position; the one for the youngest ring at 2000 holds the best correlation.
+                                 Dim row2000 As String = IO.File.ReadAllLines(outFile).First(Function(l) l.StartsWith(" 2000 "))
+                                 Assert.Contains(" 0.91 ", row2000)
+                             Finally
+                                 ProgramHarness.OnUI(Sub()
+                                                         Handler(smp.frm, "cmdShowCorr_Click", smp.frm.cmdShowCorr, EventArgs.Empty)
+                                                         main.mnuEnableCrossDatingQualityFunctions_Click(Nothing, EventArgs.Empty)
+                                                     End Sub)
+                             End Try
+                         End Sub)
+    End Sub
+
+    ' ---- Job 12: skeleton plot and its settings ----
+
+    <Fact>
+    Public Sub SkeletonPlotTakesItsParametersFromTheSampleFrameAndTheSettings()
+        Dim smp As ringChain = OpenSample(ProgramHarness.Sample("cdendro", "S02.wid"))
+        Dim smp2 As ringChain = Nothing
+        Dim oldWidth As Integer = parameters.p_skeletonFilterWidth
+        Try
+            Dim before As Single() = ProgramHarness.OnUI(Function()
+                                                             smp.frm.SSTab1.SelectedIndex = 1
+                                                             smp.frm.chkSkeletonPlot.Checked = True
+                                                             Dim v As Single
+                                                             smp.mySkeleton.skeletonLength(1, v)
+                                                             Return CType(smp.mySkeleton.skeletonData.Clone(), Single())
+                                                         End Function)
+            Assert.Equal(parameters.p_skeletonFilterWidth.ToString, ProgramHarness.OnUI(Function() smp.frm.txtSkeletonFilterFrameWidth.Text))
+            Dim after As Single() = ProgramHarness.OnUI(Function()
+                                                            smp.frm.txtSkeletonFilterFrameWidth.Text = "7"
+                                                            Handler(smp.frm, "btnSkeletonUpdate_Click", smp.frm.btnSkeletonUpdate, EventArgs.Empty)
+                                                            Dim v As Single
+                                                            smp.mySkeleton.skeletonLength(1, v)
+                                                            Return smp.mySkeleton.skeletonData
+                                                        End Function)
+            Assert.Equal(7, ProgramHarness.OnUI(Function() smp.mySkeleton.skeletonFilterWidth))
+            Assert.NotEqual(before, after)
+            ' Settings > Skeleton plot default settings: the defaults every new sample starts with.
+            Using New DialogAnswer("frmSkeletonSettings", Sub(f)
+                                                              CType(f, frmSkeletonSettings).txtSkeletonFilterFrameWidth.Text = "15"
+                                                              CType(f, frmSkeletonSettings).btnOK.PerformClick()
+                                                          End Sub)
+                ProgramHarness.OnUI(Sub() Handler(Program.Main(), "mnuSkeletonPlotDefaultSettings_Click", Nothing, EventArgs.Empty))
+            End Using
+            Assert.Equal(15, parameters.p_skeletonFilterWidth)
+            smp2 = OpenSample(ProgramHarness.Sample("cdendro", "S01.pos"))
+            Assert.Equal(15, ProgramHarness.OnUI(Function() smp2.mySkeleton.skeletonFilterWidth))
+        Finally
+            parameters.p_skeletonFilterWidth = oldWidth
+            CloseWindows(smp, smp2)
+        End Try
+    End Sub
+
+    ' ---- Job 13: detrending ----
+
+    <Fact>
+    Public Sub DetrendApplyChangesTheCurveAndTheNormalizationBasis()
+        withRefAndSample(Sub(ref, smp)
+                             Dim shown As Single() = ProgramHarness.OnUI(Function()
+                                                                             smp.frm.takeCareOfDeTrendApplyCommand(New deTrendingMessage With {
+                                                                                 .detrendMethodForRW = eDETRENDED.eEXPDETREND,
+                                                                                 .sameDeTrendForNormalization = True,
+                                                                                 .detrendMethodForNormalization = eDETRENDED.eEXPDETREND})
+                                                                             Return smp.isRWidthDetrended()
+                                                                         End Function)
+                             ' The ring-width curve is now the raw widths divided by the negative exponential.
+                             Assert.NotEqual(smp.Rwidth(5), shown(5))
+                             Assert.InRange(shown.Skip(1).Take(smp.rings).Average(), 0.8F, 1.2F)
+                             Assert.StartsWith("NegExp", ProgramHarness.OnUI(Function() smp.frm.lblDetrendingNameRW.Text))
+                             Assert.StartsWith("NegExp", ProgramHarness.OnUI(Function() smp.frm.lblDetrendingNameNorm.Text))
+                             Dim report As String = ProgramHarness.OnUI(Function()
+                                                                            smp.frm.doFullCorrelationReport()
+                                                                            Return smp.frm.txtReport.Text
+                                                                        End Function)
+                             Assert.Contains(smp.fullCoreIdent & " using NegExp", report)
+                             ' Back to no detrending for the display only: the curve is the raw widths again.
+                             Dim raw As Single() = ProgramHarness.OnUI(Function()
+                                                                           smp.frm.takeCareOfDeTrendApplyCommand(New deTrendingMessage With {.detrendMethodForRW = eDETRENDED.eNODETREND})
+                                                                           Return smp.isRWidthDetrended()
+                                                                       End Function)
+                             Assert.Equal(smp.Rwidth(5), raw(5))
+                             Assert.Equal(eDETRENDED.eEXPDETREND, smp.detrendRequestNorm)
+                         End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub TheDetrendButtonOpensTheDialogAndItsChoiceChangesTheCurve()
+        Dim smp As ringChain = OpenSample(ProgramHarness.Sample("cdendro", "S02.wid"))
+        Try
+            Using New DialogAnswer("frmDeTrend", Sub(f)
+                                                     Dim radio = AllControls(f).OfType(Of RadioButton).First(Function(r) r.Text.StartsWith("Polynom"))
+                                                     radio.Checked = True
+                                                     CType(f, frmDeTrend).cmdOK.PerformClick()
+                                                 End Sub)
+                ProgramHarness.OnUI(Sub() smp.frm.btnRWDisplay.PerformClick())
+            End Using
+            Assert.Equal(eDETRENDED.ePOLYNOMDETREND, smp.detrendRequestRW)
+            Assert.StartsWith("Polynom", ProgramHarness.OnUI(Function() smp.frm.lblDetrendingNameRW.Text))
+            Assert.NotEqual(smp.Rwidth(5), ProgramHarness.OnUI(Function() smp.isRWidthDetrended()(5)))
+        Finally
+            CloseWindows(smp)
+        End Try
+    End Sub
+
+    ' ---- Job 14: dating ----
+
+    <Fact>
+    Public Sub DatingASampleSetsTheYearOfItsYoungestRing()
+        Dim smp As ringChain = OpenSample(ProgramHarness.SampleCopy("cdendro", "S01.pos"))
+        Try
+            Assert.False(smp.dated)
+            Using New DialogAnswer("frmDate", Sub(f)
+                                                  Dim all = AllControls(f)
+                                                  all.OfType(Of CheckBox).First().Checked = True
+                                                  all.OfType(Of TextBox).First().Text = "2000"
+                                                  all.OfType(Of Button).First(Function(b) b.Text = "OK").PerformClick()
+                                              End Sub)
+                ProgramHarness.OnUI(Sub() Handler(smp.frm, "cmdDate_Click", smp.frm.cmdDate, EventArgs.Empty))
+            End Using
+            Assert.True(smp.dated)
+            Assert.Equal(2000, smp.yearDated)
+            Assert.Equal("Dated to 2000", ProgramHarness.OnUI(Function() smp.frm.cmdDate.Text))
+            Assert.True(ProgramHarness.OnUI(Function() smp.frm.formInfo.unSaved))
+            Assert.Contains("1941 - 2000", ProgramHarness.OnUI(Function() smp.frm.Text))
+        Finally
+            CloseWindows(smp)
+        End Try
+    End Sub
+
+    ' ---- Job 15: ring edits ----
+
+    <Fact>
+    Public Sub RightClickOnTheCurveInsertsAZeroRingThatCanBeRemovedAgain()
+        withRefAndSample(Sub(ref, smp)
+                             Dim rings As Integer = smp.rings
+                             ProgramHarness.OnUI(Sub()
+                                                     smp.frm.SSTab1.SelectedIndex = 1
+                                                     ' The x of ring 20 on the plot.
+                                                     Dim parms As Object() = {20, 0.0F}
+                                                     Handler(smp.frm, "XAtRingIndex", parms)
+                                                     Handler(smp.frm, "pBox_MouseDown", smp.frm.pBox, New MouseEventArgs(MouseButtons.Right, 1, CInt(parms(1)), 20, 0))
+                                                 End Sub)
+                             Assert.Equal(rings + 1, smp.rings)
+                             Assert.Equal(1, Enumerable.Range(1, smp.rings).Count(Function(i) smp.Rwidth(i) = 0))
+                             Assert.True(ProgramHarness.OnUI(Function() smp.frm.formInfo.unSaved))
+                             ' Shift + right-click takes the zero ring out again.
+                             Dim zeroAt As Integer = Enumerable.Range(1, smp.rings).First(Function(i) smp.Rwidth(i) = 0)
+                             Assert.True(ProgramHarness.OnUI(Function() smp.insertOrRemoveZERO_Ring(-1, zeroAt - 1)))
+                             Assert.Equal(rings, smp.rings)
+                         End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub RemovingANonZeroRingAddsItsWidthToTheOlderNeighbour()
+        Dim smp As ringChain = OpenSample(ProgramHarness.Sample("cdendro", "S02.wid"))
+        Try
+            Dim rings As Integer = smp.rings
+            Dim w10 As Single = smp.Rwidth(11), w11 As Single = smp.Rwidth(12)
+            Dim ok As Boolean
+            Using New DialogAnswer("frmRemoveNonZeroRing", Sub(f)
+                                                               CType(f, frmRemoveNonZeroRing).rdAddToOlder.Checked = True
+                                                               CType(f, frmRemoveNonZeroRing).cmdOK.PerformClick()
+                                                           End Sub)
+                ok = ProgramHarness.OnUI(Function() CDendro94TRIAL.My.MyProject.Forms.frmRemoveNonZeroRing.removeNonZeroRing(smp, 10))
+            End Using
+            Assert.True(ok)
+            Assert.Equal(rings - 1, smp.rings)
+            Assert.Equal(w10 + w11, smp.Rwidth(11), 3)
+            Assert.Contains("Ring 10 (width=" & Math.Round(w10, 2).ToString(Globalization.CultureInfo.InvariantCulture) & ") was removed.", smp.decHeader.comment(True))
+        Finally
+            CloseWindows(smp)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub ANonZeroRingOfAPosFileIsLeftToCooRecorder()
+        withRefAndSample(Sub(ref, smp)
+                             Dim rings As Integer = smp.rings
+                             ' What a Shift + right-click on a ring of a .pos sample that is not a zero ring comes to.
+                             Assert.False(ProgramHarness.OnUI(Function() smp.insertOrRemoveZERO_Ring(-1, 20)))
+                             Assert.Equal(rings, smp.rings)
+                         End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub CreateSampleFromBlockAndReloadTheFile()
+        Dim smp As ringChain = OpenSample(ProgramHarness.SampleCopy("cdendro", "S02.wid"))
+        Dim block As ringChain = Nothing
+        Dim reloaded As ringChain = Nothing
+        Try
+            Dim rings As Integer = smp.rings
+            block = ProgramHarness.OnUI(Function()
+                                            smp.frm.SSTab1.SelectedIndex = 1
+                                            smp.frm.txt1StartAtYear.Text = "10"
+                                            smp.frm.txt1BlockEnd.Text = "29"
+                                            smp.frm.txt2StartAtYear.Text = "0"
+                                            smp.frm.txt2BlockEnd.Text = "58"
+                                            Handler(smp.frm, "cmdCreateSample_MouseDown", smp.frm.cmdCreateSample, LeftClick)
+                                            Return Program.Main().winOnTop.myRingchain
+                                        End Function)
+            Assert.NotSame(smp, block)
+            Assert.Equal(20, block.dWn)
+            Assert.Equal(smp.Rwidth(11), block.Rwidth(1))
+            Assert.EndsWith("S02_C", block.fullFileName)
+            Assert.False(ProgramHarness.OnUI(Function() block.frm.storedInFile))
+            ' Reload datafile: the sample comes back from its file, with its insertion undone.
+            reloaded = ProgramHarness.OnUI(Function()
+                                               smp.insertOrRemoveZERO_Ring(1, 20)
+                                               smp.frm.formInfo.unSaved = False
+                                               smp.frm.Activate()
+                                               smp.frm.cmdReload_Click()
+                                               Return Application.OpenForms.OfType(Of frmSample).Select(Function(f) f.myRingchain).First(Function(c) c IsNot smp AndAlso c.fullFileName = smp.fullFileName)
+                                           End Function)
+            Assert.NotSame(smp, reloaded)
+            Assert.Equal(smp.fullFileName, reloaded.fullFileName)
+            Assert.Equal(rings, reloaded.rings)
+            Assert.Null(smp.frm)
+        Finally
+            CloseWindows(block, reloaded, smp)
+        End Try
+    End Sub
+
+End Class
