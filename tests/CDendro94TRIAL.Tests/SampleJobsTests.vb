@@ -11,6 +11,7 @@ Public Class SampleJobsTests
     Friend Class DialogAnswer
         Implements IDisposable
         Private ReadOnly timer As Threading.Timer
+        Private busy As Boolean
         Public Sub New(ByVal typeName As String, ByVal act As Action(Of Form))
             timer = New Threading.Timer(Sub(state)
                                             Dim host As Form = Nothing
@@ -21,7 +22,20 @@ Public Class SampleJobsTests
                                             If host Is Nothing OrElse Not host.IsHandleCreated Then Return
                                             host.BeginInvoke(New Action(Sub()
                                                                             For Each f As Form In Application.OpenForms.Cast(Of Form).ToArray()
-                                                                                If f.Visible AndAlso f.GetType().Name = typeName Then act(f) : Exit For
+                                                                                If Not busy AndAlso f.Visible AndAlso f.GetType().Name = typeName Then
+                                                                                    ' A dialog the answer opens in turn runs this loop again: answer each showing once.
+                                                                                    busy = True
+                                                                                    Try
+                                                                                        act(f)
+                                                                                    Catch ex As Exception
+                                                                                        ' A failed answer must not leave the dialog open: the test then fails on what it finds.
+                                                                                        Console.WriteLine(typeName & ": " & ex.Message)
+                                                                                        f.Close()
+                                                                                    Finally
+                                                                                        busy = False
+                                                                                    End Try
+                                                                                    Exit For
+                                                                                End If
                                                                             Next
                                                                         End Sub))
                                         End Sub, Nothing, 300, 300)
@@ -56,6 +70,25 @@ Public Class SampleJobsTests
                                        Return main.loadSampleDataFile(path, fType, cancelled)
                                    End Function)
     End Function
+
+    ''' <summary>Opens a collection file (here .fil) as Collections > Open does and returns its window.</summary>
+    Friend Shared Function OpenCollection(ByVal path As String) As frmCollection
+        Dim main As mdiDendro = Program.Main()
+        Return ProgramHarness.OnUI(Function()
+                                       Handler(main, "openCollectionFiles", New String() {"", path}, 1)
+                                       Return Application.OpenForms.OfType(Of frmCollection).Last(Function(f) f.myCollection IsNot Nothing AndAlso f.myCollection.fullFileName = path)
+                                   End Function)
+    End Function
+
+    Friend Shared Sub CloseCollection(ByVal frm As frmCollection)
+        If frm Is Nothing Then Return
+        ProgramHarness.OnUI(Sub()
+                                If frm.IsDisposed Then Return
+                                frm.formInfo.unSaved = False
+                                frm.Activate()
+                                frm.Close()
+                            End Sub)
+    End Sub
 
     ''' <summary>Runs a handler the form joins to one of its controls, as the control's event does.</summary>
     Friend Shared Function Handler(ByVal target As Object, ByVal name As String, ParamArray args() As Object) As Object
@@ -122,6 +155,30 @@ Public Class SampleJobsTests
     End Sub
 
     <Fact>
+    Public Sub ALimitedSearchKeepsTheMatchInsideTheGivenYears()
+        withRefAndSample(Sub(ref, smp)
+                             Dim report As String
+                             Using New DialogAnswer("frmLimitSearch", Sub(f)
+                                                                          CType(f, frmLimitSearch).txtFirstYear.Text = "1960"
+                                                                          CType(f, frmLimitSearch).txtEndYear.Text = "1990"
+                                                                          CType(f, frmLimitSearch).btnOk.PerformClick()
+                                                                      End Sub)
+                                 report = ProgramHarness.OnUI(Function()
+                                                                  Handler(smp.frm, "cmdDoKorr_MouseDown", smp.frm.cmdDoKorr, New MouseEventArgs(MouseButtons.Right, 1, 10, 10, 0))
+                                                                  Return smp.frm.txtReport.Text
+                                                              End Function)
+                             End Using
+                             Assert.Contains("The search was LIMITED to give the sample its endYear within the year interval 1960 to 1990", report)
+                             Dim years = Text.RegularExpressions.Regex.Matches(report, "\((\d{4})\)\s*$", Text.RegularExpressions.RegexOptions.Multiline).
+                                 Cast(Of Text.RegularExpressions.Match).Select(Function(m) CInt(m.Groups(1).Value)).ToList()
+                             Assert.NotEmpty(years)
+                             Assert.All(years, Sub(y) Assert.InRange(y, 1960, 1990))
+                             ' The limits hold for that one search only.
+                             Assert.False(selectorDef.limitedSearch())
+                         End Sub)
+    End Sub
+
+    <Fact>
     Public Sub CorrelationWithoutAReferenceAsksForOne()
         Dim smp As ringChain = OpenSample(ProgramHarness.Sample("cdendro", "S02.wid"))
         Try
@@ -163,6 +220,30 @@ Public Class SampleJobsTests
                                                                           Return n
                                                                       End Function)
                              Assert.True(red > 100, "red pixels in the plot: " & red)
+                         End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub ArrowKeysZoomAndMathWorkOnTheCurveDisplay()
+        withRefAndSample(Sub(ref, smp)
+                             Dim scale As String = ProgramHarness.OnUI(Function()
+                                                                           smp.frm.SSTab1.SelectedIndex = 1
+                                                                           smp.frm.txtOffset.Text = "10"
+                                                                           Dim cancel As Boolean
+                                                                           Handler(smp.frm, "pBox_LeftOrRightKeyPressed", Keys.Right, cancel)
+                                                                           Handler(smp.frm, "pBox_KeyUp", smp.frm.pBox, New KeyEventArgs(Keys.Right))
+                                                                           Return smp.frm.lblScaleInfo.Text
+                                                                       End Function)
+                             Assert.Equal(If(parameters.p_plotOldestToRight, "11", "9"), ProgramHarness.OnUI(Function() smp.frm.txtOffset.Text))
+                             Dim zoomed As String = ProgramHarness.OnUI(Function()
+                                                                            Handler(smp.frm, "cmdTimeScale0_MouseDown", smp.frm.cmdTimeScale0, LeftClick)
+                                                                            Return smp.frm.lblScaleInfo.Text
+                                                                        End Function)
+                             Assert.StartsWith("Relative time scale 1:", zoomed)
+                             Assert.NotEqual(scale, zoomed)
+                             Dim msgs = ProgramHarness.MessagesDuring(Sub() Handler(smp.frm, "btnMath_MouseDown", smp.frm.btnMath, New MouseEventArgs(MouseButtons.Right, 1, 1, 1, 0)))
+                             Assert.StartsWith("The calculations have been copied to the clipboard.", msgs.Single())
+                             Assert.StartsWith("Some math parameters", ProgramHarness.OnUI(Function() My.Computer.Clipboard.GetText()))
                          End Sub)
     End Sub
 
@@ -322,6 +403,27 @@ Public Class SampleJobsTests
             Assert.Contains("1941 - 2000", ProgramHarness.OnUI(Function() smp.frm.Text))
         Finally
             CloseWindows(smp)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub RedatingACollectionMovesTheYearsOfItsMembers()
+        Dim coll As frmCollection = OpenCollection(ProgramHarness.SampleCopy("cdendro", "COLL.rwl"))
+        Try
+            Dim refMember = ProgramHarness.OnUI(Function() coll.LstVSamples.Items.Cast(Of ListViewItem).First(Function(i) i.Text = "TST002"))
+            Assert.Equal("2010", ProgramHarness.OnUI(Function() refMember.SubItems(collectionColumn.eCOLEndYear - 1).Text))
+            Using New DialogAnswer("frmDate", Sub(f)
+                                                  AllControls(f).OfType(Of TextBox).First().Text = "2012"
+                                                  AllControls(f).OfType(Of Button).First(Function(b) b.Text = "OK").PerformClick()
+                                              End Sub)
+                ProgramHarness.OnUI(Sub() Handler(coll, "cmdDate_Click", coll.cmdDate, EventArgs.Empty))
+            End Using
+            Assert.Equal(2012, coll.myCollection.yearDated)
+            Assert.Equal("2012", ProgramHarness.OnUI(Function() refMember.SubItems(collectionColumn.eCOLEndYear - 1).Text))
+            Assert.Equal("1917", ProgramHarness.OnUI(Function() refMember.SubItems(collectionColumn.eCOLStartYear - 1).Text))
+            Assert.True(ProgramHarness.OnUI(Function() coll.formInfo.unSaved))
+        Finally
+            CloseCollection(coll)
         End Try
     End Sub
 
