@@ -326,7 +326,9 @@ L1:
     ''' </summary>
     Private Sub openDeTrendDialog(ByVal sender As Object, ByVal e As System.EventArgs) Handles btnRWDisplay.Click, grpDetrendRWDisplay.Click, grpNormDetrend.Click, lblDetrendingNameNorm.Click, lblDetrendingNameRW.Click
         Dim saveInParent As Boolean
-        If frmDeTrend.getDetrendingData(myRingchain, saveInParent) AndAlso saveInParent AndAlso myRingchain.openedFromMember.decHeader IsNot Nothing Then
+        If frmDeTrend.getDetrendingData(myRingchain, saveInParent) AndAlso saveInParent Then
+            ' A member read without header lines gets one here, as frmEditMember gives it.
+            If myRingchain.openedFromMember.decHeader Is Nothing Then myRingchain.openedFromMember.decHeader = New clsTextBlock(myRingchain.openedFromCollection.myKeyHolder)
             myRingchain.openedFromMember.decHeader(deTrendTag) = myRingchain.decHeader(deTrendTag, False)
             myRingchain.openedFromCollection.frm.formInfo.unSaved = True
             mdiDendro.enableMenues()

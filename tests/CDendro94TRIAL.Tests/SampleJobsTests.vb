@@ -381,6 +381,39 @@ Public Class SampleJobsTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub ADetrendingOrderChosenForACollectionMemberIsSavedInTheCollection()
+        Dim coll As frmCollection = OpenCollection(ProgramHarness.SampleCopy("cdendro", "COLL.rwl"))
+        Dim smp As ringChain = Nothing
+        Try
+            Dim item = ProgramHarness.OnUI(Function() coll.LstVSamples.Items.Cast(Of ListViewItem).First(Function(i) i.Text = "TST002"))
+            Dim member As memberFile = item.Tag
+            smp = ProgramHarness.OnUI(Function()
+                                          item.Selected = True
+                                          coll.openSelectedMembers()
+                                          Return Application.OpenForms.OfType(Of frmSample).Single().myRingchain
+                                      End Function)
+            Assert.Same(member, smp.openedFromMember)
+            Assert.Equal(2010, smp.yearDated)
+            Using New DialogAnswer("frmDeTrend", Sub(f)
+                                                     Dim d = CType(f, frmDeTrend)
+                                                     AllControls(f).OfType(Of RadioButton).First(Function(r) r.Text.StartsWith("Polynom")).Checked = True
+                                                     d.cmdUp.PerformClick()
+                                                     d.chkSaveInParent.Checked = True
+                                                     d.cmdOK.PerformClick()
+                                                 End Sub)
+                ProgramHarness.OnUI(Sub() Handler(smp.frm, "openDeTrendDialog", smp.frm.lblDetrendingNameRW, EventArgs.Empty))
+            End Using
+            Assert.Equal(eDETRENDED.ePOLYNOMDETREND, smp.detrendRequestRW)
+            Assert.Equal("4", smp.decHeader("DeTrend", False))
+            Assert.Equal("4", member.decHeader("DeTrend", False))
+            Assert.True(ProgramHarness.OnUI(Function() coll.formInfo.unSaved))
+        Finally
+            CloseWindows(smp)
+            CloseCollection(coll)
+        End Try
+    End Sub
+
     ' ---- Job 14: dating ----
 
     <Fact>
@@ -480,6 +513,40 @@ Public Class SampleJobsTests
                              Assert.False(ProgramHarness.OnUI(Function() smp.insertOrRemoveZERO_Ring(-1, 20)))
                              Assert.Equal(rings, smp.rings)
                          End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub ACorridorSampleShiftsTheCurveToTheNarrowestWidthAskedFor()
+        Dim smp As ringChain = OpenSample(ProgramHarness.Sample("cdendro", "S02.wid"))
+        Dim corridor As ringChain = Nothing
+        Dim sortBy As sortByT = p_sortBy
+        Dim diff As Single
+        Try
+            ' Samples > Make sample from current Corridor data (offered while sorting by Corridor) asks in an input box.
+            Using New DialogAnswer("Form", Sub(f)
+                                               If Not AllControls(f).OfType(Of Label).Any(Function(l) l.Text.Contains("Set value for narrowest ring width")) Then Return
+                                               AllControls(f).OfType(Of TextBox).First().Text = "1.5"
+                                               AllControls(f).OfType(Of Button).First(Function(b) b.Text = "OK").PerformClick()
+                                           End Sub)
+                corridor = ProgramHarness.OnUI(Function()
+                                                   p_sortBy = sortByT.eSORTBYCORRIDOR
+                                                   smp.frm.Activate()
+                                                   Handler(Program.Main(), "mnuMakeSampleFromCurrentCorridorData_Click", Nothing, EventArgs.Empty)
+                                                   diff = smp.isDW(2) - smp.isDW(1)
+                                                   p_sortBy = sortBy
+                                                   Return Program.Main().winOnTop.myRingchain
+                                               End Function)
+            End Using
+            Assert.EndsWith("S02_CORRIDOR", corridor.fullFileName)
+            Assert.Equal(smp.rings, corridor.rings)
+            Assert.Equal(1.5F, Enumerable.Range(1, corridor.rings).Min(Function(i) corridor.Rwidth(i)), 3)
+            ' Every ring keeps its difference to the next one.
+            Assert.Equal(diff, corridor.Rwidth(2) - corridor.Rwidth(1), 3)
+            Assert.False(ProgramHarness.OnUI(Function() corridor.frm.storedInFile))
+        Finally
+            p_sortBy = sortBy
+            CloseWindows(corridor, smp)
+        End Try
     End Sub
 
     <Fact>
