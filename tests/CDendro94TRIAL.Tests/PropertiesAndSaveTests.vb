@@ -254,6 +254,44 @@ Public Class PropertiesAndSaveTests
             Assert.Contains("#C DATED 2010", lines)
             Assert.Contains(lines, Function(l) l.StartsWith(rwl & ":TST001  5 - 109  #C#"))
             Assert.Contains(lines, Function(l) l.StartsWith(rwl & ":TST003  10 - 69  #C#"))
+            H.CloseCollection(coll)
+            ' The list opens again as the same collection.
+            coll = H.OpenCollection(fil)
+            Assert.Equal(3, coll.myCollection.actualMembers)
+            Assert.Equal(2010, coll.myCollection.yearDated)
+            Assert.Equal("2005", ProgramHarness.OnUI(Function() coll.LstVSamples.Items.Cast(Of ListViewItem).First(Function(i) i.Text = "TST001").SubItems(collectionColumn.eCOLEndYear - 1).Text))
+        Finally
+            H.CloseCollection(coll)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub UncheckedMembersAreLeftOutOfTheFilWhenTheUserSaysSo()
+        Dim rwl As String = ProgramHarness.SampleCopy("cdendro", "COLL.rwl")
+        Dim fil As String = IO.Path.Combine(IO.Path.GetDirectoryName(rwl), "CHECKED.fil")
+        Dim coll As frmCollection = H.OpenCollection(rwl)
+        Try
+            ProgramHarness.OnUI(Sub() coll.LstVSamples.Items.Cast(Of ListViewItem).First(Function(i) i.Text = "TST003").Checked = False)
+            Dim msgs As List(Of String)
+            Using H.DialogAnswer.FileDialog(fil)
+                ' No to the question (the other boxes on the way have only an OK button, which No closes too).
+                SyncLock ProgramHarness.Answers
+                    For i As Integer = 1 To 5
+                        ProgramHarness.Answers.Enqueue(DialogResult.No)
+                    Next
+                End SyncLock
+                msgs = ProgramHarness.MessagesDuring(Sub()
+                                                         coll.Activate()
+                                                         Program.Main().mnuWriteAsFil_format_Click(Nothing, EventArgs.Empty)
+                                                     End Sub)
+                SyncLock ProgramHarness.Answers
+                    ProgramHarness.Answers.Clear()
+                End SyncLock
+            End Using
+            Assert.Contains("Do you want to include unchecked members:", msgs)
+            Dim lines = IO.File.ReadAllLines(fil)
+            Assert.Contains(lines, Function(l) l.Contains(":TST001 "))
+            Assert.DoesNotContain(lines, Function(l) l.Contains(":TST003 "))
         Finally
             H.CloseCollection(coll)
         End Try

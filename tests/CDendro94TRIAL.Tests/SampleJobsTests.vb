@@ -460,6 +460,38 @@ Public Class SampleJobsTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub ALongMatchProposesAYearThatTheDatingDialogOffers()
+        ' An undated sample of 80 rings: the years 2000 back to 1921 of the reference.
+        Dim refLines = IO.File.ReadAllLines(ProgramHarness.Sample("cdendro", "REF01.wid"))
+        Dim path As String = IO.Path.Combine(IO.Path.GetDirectoryName(ProgramHarness.SampleCopy("cdendro", "S02.wid")), "P80.wid")
+        IO.File.WriteAllLines(path, refLines.Skip(1 + 10).Take(80))
+        withRefAndSample(Sub(ref, ignored)
+                             Dim smp As ringChain = OpenSample(path)
+                             Try
+                                 Dim report As String = ProgramHarness.OnUI(Function()
+                                                                                Handler(smp.frm, "cmdDoKorr_MouseDown", smp.frm.cmdDoKorr, LeftClick)
+                                                                                Return smp.frm.txtReport.Text
+                                                                            End Function)
+                                 Assert.Contains("There is a possible match at relative year 10  i.e. at  2000", report)
+                                 Assert.Equal("Proposed year 2000", ProgramHarness.OnUI(Function() smp.frm.cmdDate.Text))
+                                 Dim offered As String = Nothing
+                                 Using New DialogAnswer("frmDate", Sub(f)
+                                                                       offered = AllControls(f).OfType(Of TextBox).First().Text
+                                                                       AllControls(f).OfType(Of CheckBox).First().Checked = True
+                                                                       AllControls(f).OfType(Of Button).First(Function(b) b.Text = "OK").PerformClick()
+                                                                   End Sub)
+                                     ProgramHarness.OnUI(Sub() Handler(smp.frm, "cmdDate_Click", smp.frm.cmdDate, EventArgs.Empty))
+                                 End Using
+                                 Assert.Equal("2000", offered)
+                                 Assert.True(smp.dated)
+                                 Assert.Equal(2000, smp.yearDated)
+                             Finally
+                                 CloseWindows(smp)
+                             End Try
+                         End Sub)
+    End Sub
+
     ' ---- Job 15: ring edits ----
 
     <Fact>
