@@ -353,7 +353,8 @@ err_Renamed:
         anyUnchecked = False
         cancelled = False
         '---------------------------------Try dealing with included paths. 2014-02-23, 2016-02-03
-        If Mid(Filename, 2, 1) = ":" Then
+        ' A full path: with a drive letter, or rooted at "/" as Mono gives it.
+        If Mid(Filename, 2, 1) = ":" Or Mid(Filename, 1, 1) = "/" Then
             chopToThis = Mathlib.removePath(Filename, savePath)
             '*** Added 2017-11-02
             savePath = UCase(savePath)

@@ -252,8 +252,9 @@ Public Class PropertiesAndSaveTests
             Dim lines = IO.File.ReadAllLines(fil)
             Assert.StartsWith("#DENDRO", lines(0))
             Assert.Contains("#C DATED 2010", lines)
-            Assert.Contains(lines, Function(l) l.StartsWith(rwl & ":TST001  5 - 109  #C#"))
-            Assert.Contains(lines, Function(l) l.StartsWith(rwl & ":TST003  10 - 69  #C#"))
+            ' Members beside the .fil are named relative to it.
+            Assert.Contains(lines, Function(l) l.StartsWith("COLL.rwl:TST001  5 - 109  #C#"))
+            Assert.Contains(lines, Function(l) l.StartsWith("COLL.rwl:TST003  10 - 69  #C#"))
             H.CloseCollection(coll)
             ' The list opens again as the same collection.
             coll = H.OpenCollection(fil)
