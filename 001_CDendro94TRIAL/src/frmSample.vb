@@ -212,5 +212,5 @@ Partial Friend Class frmSample
     Private leftExtendedCurveYears As Integer   'used for blockwise correlation curve in extended months
     Private plotCurve_LeftRingNum As Integer    'The leftmost oldest youngest ring number
     Private paintRequest As Boolean
-    Private firstShowOfSkeletonPlot As Boolean
+    Private firstShowOfSkeletonPlot As Boolean = True
 End Class

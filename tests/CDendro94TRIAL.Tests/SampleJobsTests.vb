@@ -293,18 +293,21 @@ Public Class SampleJobsTests
 
     <Fact>
     Public Sub SkeletonPlotTakesItsParametersFromTheSampleFrameAndTheSettings()
+        Program.Main()
+        Dim oldWidth As Integer = parameters.p_skeletonFilterWidth
+        parameters.p_skeletonFilterWidth = 17
         Dim smp As ringChain = OpenSample(ProgramHarness.Sample("cdendro", "S02.wid"))
         Dim smp2 As ringChain = Nothing
-        Dim oldWidth As Integer = parameters.p_skeletonFilterWidth
         Try
             Dim before As Single() = ProgramHarness.OnUI(Function()
                                                              smp.frm.SSTab1.SelectedIndex = 1
-                                                             smp.frm.chkSkeletonPlot.Checked = True
+                                                             smp.frm.chkSkeletonPlot.CheckState = CheckState.Checked ' as a click sets it
                                                              Dim v As Single
                                                              smp.mySkeleton.skeletonLength(1, v)
                                                              Return CType(smp.mySkeleton.skeletonData.Clone(), Single())
                                                          End Function)
-            Assert.Equal(parameters.p_skeletonFilterWidth.ToString, ProgramHarness.OnUI(Function() smp.frm.txtSkeletonFilterFrameWidth.Text))
+            ' The sample's frame shows the settings the skeleton was made with.
+            Assert.Equal("17", ProgramHarness.OnUI(Function() smp.frm.txtSkeletonFilterFrameWidth.Text))
             Dim after As Single() = ProgramHarness.OnUI(Function()
                                                             smp.frm.txtSkeletonFilterFrameWidth.Text = "7"
                                                             Handler(smp.frm, "btnSkeletonUpdate_Click", smp.frm.btnSkeletonUpdate, EventArgs.Empty)
@@ -325,6 +328,7 @@ Public Class SampleJobsTests
             smp2 = OpenSample(ProgramHarness.Sample("cdendro", "S01.pos"))
             Assert.Equal(15, ProgramHarness.OnUI(Function() smp2.mySkeleton.skeletonFilterWidth))
         Finally
+            ProgramHarness.OnUI(Sub() parameters.setParameter(parameters.pNameT.eSKELETONFILTERWIDTH, oldWidth.ToString, True))
             parameters.p_skeletonFilterWidth = oldWidth
             CloseWindows(smp, smp2)
         End Try
