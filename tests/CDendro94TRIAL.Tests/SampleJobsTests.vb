@@ -253,9 +253,10 @@ Public Class SampleJobsTests
     Public Sub QualityFunctionsShowCalculateAndSaveTheCorrelationOverAllOffsets()
         Dim main As mdiDendro = Program.Main()
         Dim outFile As String = IO.Path.Combine(IO.Path.GetDirectoryName(ProgramHarness.SampleCopy("cdendro", "S02.wid")), "corrData.txt")
+        Dim wasEnabled As Boolean = parameters.p_EnableCrossDatingQualityFunctions
         withRefAndSample(Sub(ref, smp)
                              ProgramHarness.OnUI(Sub()
-                                                     If Not parameters.p_EnableCrossDatingQualityFunctions Then main.mnuEnableCrossDatingQualityFunctions_Click(Nothing, EventArgs.Empty)
+                                                     If Not wasEnabled Then main.mnuEnableCrossDatingQualityFunctions_Click(Nothing, EventArgs.Empty)
                                                      smp.frm.SSTab1.SelectedIndex = 1
                                                  End Sub)
                              Try
@@ -283,7 +284,7 @@ Public Class SampleJobsTests
                              Finally
                                  ProgramHarness.OnUI(Sub()
                                                          Handler(smp.frm, "cmdShowCorr_Click", smp.frm.cmdShowCorr, EventArgs.Empty)
-                                                         main.mnuEnableCrossDatingQualityFunctions_Click(Nothing, EventArgs.Empty)
+                                                         If Not wasEnabled Then main.mnuEnableCrossDatingQualityFunctions_Click(Nothing, EventArgs.Empty)
                                                      End Sub)
                              End Try
                          End Sub)
