@@ -71,7 +71,7 @@ Public Class SampleJobsTests
                                    End Function)
     End Function
 
-    ''' <summary>Opens a collection file (here .fil) as Collections > Open does and returns its window.</summary>
+    ''' <summary>Opens a collection file as Collections > Open does and returns its window.</summary>
     Friend Shared Function OpenCollection(ByVal path As String) As frmCollection
         Dim main As mdiDendro = Program.Main()
         Return ProgramHarness.OnUI(Function()
@@ -99,9 +99,9 @@ Public Class SampleJobsTests
     Private Shared ReadOnly LeftClick As New MouseEventArgs(MouseButtons.Left, 1, 10, 10, 0)
 
     ''' <summary>REF01.wid as the reference and S01.pos as the sample.</summary>
-    Private Shared Sub withRefAndSample(ByVal test As Action(Of ringChain, ringChain), Optional ByVal sampleName As String = "S01.pos")
+    Private Shared Sub withRefAndSample(ByVal test As Action(Of ringChain, ringChain))
         Dim ref As ringChain = OpenSample(ProgramHarness.Sample("cdendro", "REF01.wid"))
-        Dim smp As ringChain = OpenSample(ProgramHarness.SampleCopy("cdendro", sampleName))
+        Dim smp As ringChain = OpenSample(ProgramHarness.SampleCopy("cdendro", "S01.pos"))
         Try
             ProgramHarness.OnUI(Sub() ref.frm.cmdSetRef_Click(False))
             test(ref, smp)
