@@ -136,7 +136,7 @@ Partial Friend Class frmSample
 
     Public originalCommentFromCollection As String
     Public extraAdditionInfo As String
-    Dim myOffsetInfoKeeper As offsetInfoKeeper
+    Dim myOffsetInfoKeeper As New offsetInfoKeeper
     Dim requestContinuedAddition As Boolean
     Public currentCurveType As treelib.curveTypeT
 
@@ -212,5 +212,5 @@ Partial Friend Class frmSample
     Private leftExtendedCurveYears As Integer   'used for blockwise correlation curve in extended months
     Private plotCurve_LeftRingNum As Integer    'The leftmost oldest youngest ring number
     Private paintRequest As Boolean
-    Private firstShowOfSkeletonPlot As Boolean
+    Private firstShowOfSkeletonPlot As Boolean = True
 End Class
