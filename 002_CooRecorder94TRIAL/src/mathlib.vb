@@ -746,8 +746,8 @@ L1:
 
         fullName = fullFilename
         p = Len(fullName)
-        ' path keeps its trailing backslash, and only "\" counts as a separator.
-        If scanback(fullName, p, "\") Then
+        ' path keeps its trailing separator; "\" and "/" both count as one.
+        If scanback(fullName.Replace("/", "\"), p, "\") Then
             name = Mid(fullName, p + 1)
             path = Mid(fullName, 1, p)
         Else
