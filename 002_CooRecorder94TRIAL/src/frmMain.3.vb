@@ -266,6 +266,9 @@ GotErr:
 
         acceptRelDataToSend(x, y, False, pointType, -1, savePointLabel, True)
 
+        ' A new ring, season wood or crack point takes its place in the chain (the caller then
+        ' finds it again by its coordinates).
+        If CooRparameters.p_dendroCompatible And Not DataBox.SpecialMode() Then resortDendroPoints()
         If DataBox.STARTDENSITOMETERMODE() Then
             DataBox.DensitometerPoints.p1 = New Point(x, y)
             DataBox.DensitometerPoints.p3 = DataBox.DensitometerPoints.p1
