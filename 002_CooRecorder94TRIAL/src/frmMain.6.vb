@@ -920,7 +920,9 @@ err_:
                 moveRightDown.Y = yy
 
                 ' The shifted copy is written as a pos file and does not become the current file.
+                Dim currentPosFile As String = dataPOSFilename
                 If coordSave(chosenFileName, False, moveRightDown) Then
+                    dataPOSFilename = currentPosFile
                     MsgBox("ok, check your new file " & chosenFileName & "!")
                     doSaveAs = True
 
