@@ -29,21 +29,27 @@ Public Class CoreLoopTests
         Return New KeyValuePair(Of String, Action(Of Form))(GetType(T).Name, Sub(f) act(CType(f, T)))
     End Function
 
-    ' Types a file name into the open/save file dialog and presses its Open/Save button.
+    ' Types the folder and then the name of a file into the open/save file dialog, each followed by its Open/Save button.
     Friend Shared Function FileDialogAnswer(ByVal fileName As String) As KeyValuePair(Of String, Action(Of Form))
         Return New KeyValuePair(Of String, Action(Of Form))("DialogForm",
             Sub(f)
                 Dim owner As Object = f.GetType().GetField("owner", Flags).GetValue(f)
-                CType(GetType(FileDialog).GetField("fileNameComboBox", Flags).GetValue(owner), ComboBox).Text = fileName
-                CType(GetType(FileDialog).GetField("openSaveButton", Flags).GetValue(owner), Button).PerformClick()
+                Dim name As ComboBox = CType(GetType(FileDialog).GetField("fileNameComboBox", Flags).GetValue(owner), ComboBox)
+                Dim openSave As Button = CType(GetType(FileDialog).GetField("openSaveButton", Flags).GetValue(owner), Button)
+                name.Text = IO.Path.GetDirectoryName(fileName) & "/"
+                openSave.PerformClick()
+                name.Text = IO.Path.GetFileName(fileName)
+                openSave.PerformClick()
             End Sub)
     End Function
 
-    ' A left click (or another button) on image pixel (x, y), as the picture panel gets it.
+    ' A left click (or another button) on image pixel (x, y), as the picture panel gets it: move there, press, release.
     Friend Shared Sub ClickImage(ByVal main As frmMain, ByVal x As Integer, ByVal y As Integer, Optional ByVal b As MouseButtons = MouseButtons.Left)
         Dim pp As Point
         main.pointConvert(New Point(x, y), pp)
+        Raise(main.panPict, "OnMouseMove", New MouseEventArgs(MouseButtons.None, 0, pp.X, pp.Y, 0))
         Raise(main.panPict, "OnMouseDown", New MouseEventArgs(b, 1, pp.X, pp.Y, 0))
+        Raise(main.panPict, "OnMouseUp", New MouseEventArgs(b, 1, pp.X, pp.Y, 0))
     End Sub
 
     ' Raises a control's event as Windows Forms does for a user's mouse or key action.
@@ -60,7 +66,7 @@ Public Class CoreLoopTests
         Answering(Sub()
                       main.specialModeCancel(True)
                       main.setMode(frmImgDisplay.modeT.NOMODE)
-                      main.closeDown(True)
+                      main.mnuClose.PerformClick()
                   End Sub, Answer(Of frmUnsaved)(Sub(d) d.btnNoSave.PerformClick()))
     End Sub
 
@@ -68,7 +74,8 @@ Public Class CoreLoopTests
     Friend Shared Function OpenSampleImage(ByVal main As frmMain, Optional ByVal seasonWood As Boolean = False) As String
         Reset(main)
         Dim img As String = ProgramHarness.SampleCopy("coorecorder", "sample.png")
-        Answering(Sub() Assert.True(main.setupImageFile(img, "")),
+        Answering(Sub() main.mnuOpenImg.PerformClick(),
+                  FileDialogAnswer(img),
                   Answer(Of frmDPI)(Sub(d)
                                         If seasonWood Then d.rdDendroSeasonWood.Checked = True Else d.rdDendroYearly.Checked = True
                                         d.txtDPI2.Text = "1200"
@@ -337,7 +344,7 @@ Public Class CoreLoopTests
         Dim main As frmMain = Program.Main()
         Reset(main)
         Dim pos As String = ProgramHarness.SampleCopy("coorecorder", "S2_full.pos", "sample.png")
-        Assert.True(ProgramHarness.OnUI(Function() main.openPosFile(pos, False)))
+        Answering(Sub() main.mnuOpenPos.PerformClick(), FileDialogAnswer(pos))
         ProgramHarness.OnUI(Sub()
                                 Assert.Equal("Image file: sample.png  Coord. file: S2_full.pos dated to 2019", main.lblFileInfo.Text.Trim())
                                 Assert.Equal("DPI: 1200,   Sorted data: Dendro, Late+EarlyWood", main.ToolStripStatusLabel1.Text)
