@@ -176,6 +176,23 @@ Public Class CoreLoopTests
     End Sub
 
     <Fact>
+    Public Sub AKeyOrTheButtonAgainCancelsCalibrationAndItsPoints()
+        Dim main As frmMain = Program.Main()
+        OpenSampleImage(main)
+        ProgramHarness.OnUI(Sub()
+                                main.tsBtnCalibrate.PerformClick()
+                                ClickImage(main, 50, 100)
+                                Key(main, Keys.Escape)
+                                Assert.False(DataBox.SpecialMode())
+                                Assert.Equal(0, DataBox.groups())
+                                main.tsBtnCalibrate.PerformClick()
+                                main.tsBtnCalibrate.PerformClick()
+                                Assert.False(DataBox.SpecialMode())
+                                Assert.False(main.mnuCancel.Visible)
+                            End Sub)
+    End Sub
+
+    <Fact>
     Public Sub ZoomFitActualSizeHandToolAndScroll()
         Dim main As frmMain = Program.Main()
         OpenSampleImage(main)
