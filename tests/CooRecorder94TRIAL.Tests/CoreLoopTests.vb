@@ -30,10 +30,14 @@ Public Class CoreLoopTests
     End Function
 
     ' Types the folder and then the name of a file into the open/save file dialog, each followed by its Open/Save button.
+    ' The name the program proposed in the last file dialog answered.
+    Friend Shared Proposed As String
+
     Friend Shared Function FileDialogAnswer(ByVal fileName As String) As KeyValuePair(Of String, Action(Of Form))
         Return New KeyValuePair(Of String, Action(Of Form))("DialogForm",
             Sub(f)
                 Dim owner As Object = f.GetType().GetField("owner", Flags).GetValue(f)
+                Proposed = CType(owner, FileDialog).FileName
                 Dim name As ComboBox = CType(GetType(FileDialog).GetField("fileNameComboBox", Flags).GetValue(owner), ComboBox)
                 Dim openSave As Button = CType(GetType(FileDialog).GetField("openSaveButton", Flags).GetValue(owner), Button)
                 name.Text = IO.Path.GetDirectoryName(fileName) & "/"
@@ -208,18 +212,27 @@ Public Class CoreLoopTests
                                 Key(main, Keys.Z)
                                 Key(main, Keys.Z, ctrl:=True)
                                 Assert.Equal(1.575, main.XYScale(), 3)
-                                Dim left0, top0, left1, top1 As Integer
-                                Key(main, Keys.Z)
-                                For i As Integer = 1 To 4
-                                    ClickImage(main, 300, 100)
-                                Next
-                                Key(main, Keys.Z)
+                                Assert.Equal("6.350  2.117", main.lblCoord.Text)
+                            End Sub)
+        Answering(Sub() main.tsLblScale.PerformClick(), New KeyValuePair(Of String, Action(Of Form))("Form", Sub(f)
+                                                                                                              f.Controls.OfType(Of TextBox).First().Text = "400"
+                                                                                                              f.AcceptButton.PerformClick()
+                                                                                                          End Sub))
+        ProgramHarness.OnUI(Sub()
+                                Assert.Equal(4.0, main.XYScale())
+                                Dim left0, top0, left1, top1, left2, top2 As Integer
                                 main.getImagePosition(left0, top0)
                                 Key(main, Keys.Right)
                                 main.getImagePosition(left1, top1)
                                 Assert.True(left1 < left0, "Right arrow scrolls the image left")
                                 Key(main, Keys.H)
-                                Assert.True(main.handMode())
+                                Dim pp As Point
+                                main.pointConvert(New Point(300, 100), pp)
+                                Raise(main.panPict, "OnMouseDown", New MouseEventArgs(MouseButtons.Left, 1, pp.X, pp.Y, 0))
+                                Raise(main.panPict, "OnMouseMove", New MouseEventArgs(MouseButtons.Left, 0, pp.X + 100, pp.Y, 0))
+                                Raise(main.panPict, "OnMouseUp", New MouseEventArgs(MouseButtons.Left, 1, pp.X + 100, pp.Y, 0))
+                                main.getImagePosition(left2, top2)
+                                Assert.Equal(left1 + 100, left2)
                                 main.tsBtnFitScreen.PerformClick()
                                 Assert.Equal(Math.Min(main.panPict.Width / 600, main.panPict.Height / 200), main.XYScale(), 1)
                             End Sub)
@@ -373,12 +386,13 @@ Public Class CoreLoopTests
     End Sub
 
     <Fact>
-    Public Sub RecordSaveAsCloseAndReopenShowsTheSamePoints()
+    Public Sub RecordSaveUntitledAsCloseAndReopenShowsTheSamePoints()
         Dim main As frmMain = Program.Main()
         Dim img As String = RecordEightRings(main)
         Dim before As String = Chain()
         Dim pos As String = IO.Path.Combine(IO.Path.GetDirectoryName(img), "S9.pos")
-        Answering(Sub() main.mnuSaveas.PerformClick(), Answer(Of frmDistToPith)(Sub(d) d.btnCancel.PerformClick()), FileDialogAnswer(pos))
+        Answering(Sub() main.mnuSave.PerformClick(), Answer(Of frmDistToPith)(Sub(d) d.btnCancel.PerformClick()), FileDialogAnswer(pos))
+        Assert.Equal(IO.Path.ChangeExtension(img, ".pos"), Proposed)
         ProgramHarness.OnUI(Sub()
                                 Assert.Equal(pos, CooRparameters.dataPOSFilename)
                                 Assert.False(DataBox.changedData)
@@ -388,6 +402,16 @@ Public Class CoreLoopTests
                             End Sub)
         Assert.Equal(before, Chain())
         Assert.Equal("#Imagefile sample.png", IO.File.ReadAllLines(pos)(1))
+    End Sub
+
+    <Fact>
+    Public Sub APosFileNamedOnTheCommandLineOpensWithItsImage()
+        Dim main As frmMain = Program.Main()
+        Reset(main)
+        Dim pos As String = ProgramHarness.SampleCopy("coorecorder", "S1.pos", "sample.png")
+        ProgramHarness.OnUI(Sub() GetType(frmMain).GetMethod("openADendroCoordFile", Flags).Invoke(main, New Object() {pos}))
+        Assert.Equal("Image file: sample.png  Coord. file: S1.pos", ProgramHarness.OnUI(Function() main.lblFileInfo.Text.Trim()))
+        Assert.Equal("520,100 450,100 380,100 320,100 240,100 180,100 110,100 50,100", Chain())
     End Sub
 
     <Fact>
