@@ -253,6 +253,32 @@ Public Class CoreLoopTests
     End Sub
 
     <Fact>
+    Public Sub RawDataClicksFormLabelledGroupsThatEnterCloses()
+        Dim main As frmMain = Program.Main()
+        Dim img As String = OpenSampleImage(main)
+        Answering(Sub() main.ToolStripStatusLabel1.PerformClick(), Answer(Of frmDPI)(Sub(d)
+                                                                                        d.rdRaw.Checked = True
+                                                                                        d.rdUsePixels.Checked = True
+                                                                                        d.btnOK.PerformClick()
+                                                                                    End Sub))
+        Dim pos As String = IO.Path.ChangeExtension(img, ".pos")
+        ProgramHarness.OnUI(Sub()
+                                Key(main, Keys.D)
+                                main.txtPointLabel.Text = "wing1"
+                                For Each pt As Point In {New Point(100, 50), New Point(140, 60), New Point(180, 55)}
+                                    ClickImage(main, pt.X, pt.Y)
+                                Next
+                                Key(main, Keys.Enter)
+                                ClickImage(main, 300, 60)
+                                ClickImage(main, 340, 70)
+                                Key(main, Keys.Enter)
+                                Assert.Equal(2, DataBox.groups())
+                                readWritePos.coordSave(pos)
+                            End Sub)
+        Assert.Equal({"100 50  140 60  180 55 #wing1", "300 60  340 70"}, DataLines(pos).Select(Function(l) l.Trim()).ToArray())
+    End Sub
+
+    <Fact>
     Public Sub SelectRelabelMoveDisableDeleteAndSetTheStartPoint()
         Dim main As frmMain = Program.Main()
         RecordEightRings(main)
@@ -465,11 +491,12 @@ Public Class CoreLoopTests
     End Sub
 
     <Fact>
-    Public Sub ClosingWithUnsavedPointsAsksAndCancelKeepsThem()
+    Public Sub ExitWithUnsavedPointsAsksAndCancelKeepsThem()
         Dim main As frmMain = Program.Main()
         RecordEightRings(main)
-        Answering(Sub() Assert.False(main.closeDown(True)), Answer(Of frmUnsaved)(Sub(d) d.btnCancel.PerformClick()))
+        Answering(Sub() main.mnuExit.PerformClick(), Answer(Of frmUnsaved)(Sub(d) d.btnCancel.PerformClick()))
         ProgramHarness.OnUI(Sub()
+                                Assert.True(main.Visible)
                                 Assert.Equal(8, DataBox.groups())
                                 Assert.True(DataBox.changedData)
                             End Sub)

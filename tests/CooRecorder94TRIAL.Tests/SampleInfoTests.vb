@@ -88,6 +88,32 @@ Public Class SampleInfoTests
         Assert.Equal("North side" & vbCrLf & "resin", Header("Comment"))
     End Sub
 
+    <Fact>
+    Public Sub PropertiesCopiedFromOneSamplePasteIntoAnother()
+        Dim main As frmMain = Program.Main()
+        OpenS1(main)
+        Dim box = Function(d As Form, key As String) AllBoxes(d).First(Function(t) CStr(t.Tag) = key)
+        CoreLoopTests.Answering(Sub() main.tsBtnComment.PerformClick(),
+                                CoreLoopTests.Answer(Of frmEditMemberProperties)(Sub(d)
+                                                                                     box(d, "Location").Text = "Umea"
+                                                                                     box(d, "Comment").Text = "core A"
+                                                                                     d.cmdCopy.PerformClick()
+                                                                                     d.cmdCancel.PerformClick()
+                                                                                 End Sub))
+        Assert.Equal("", Header("Location"))
+        OpenS1(main)
+        Dim pasted As String = Nothing
+        CoreLoopTests.Answering(Sub() main.tsBtnComment.PerformClick(),
+                                CoreLoopTests.Answer(Of frmEditMemberProperties)(Sub(d)
+                                                                                     d.cmdPaste.PerformClick()
+                                                                                     pasted = box(d, "Location").Text
+                                                                                     d.cmdOK.PerformClick()
+                                                                                 End Sub))
+        Assert.Equal("Umea", pasted)
+        Assert.Equal("Umea", Header("Location"))
+        Assert.Equal("core A", Header("Comment"))
+    End Sub
+
     Private Shared Function AllBoxes(ByVal c As Control) As IEnumerable(Of TextBox)
         Return c.Controls.Cast(Of Control).SelectMany(Function(x) If(TypeOf x Is TextBox, {CType(x, TextBox)}, AllBoxes(x)))
     End Function
