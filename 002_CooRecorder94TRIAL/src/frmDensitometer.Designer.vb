@@ -69,8 +69,6 @@ Partial Class frmDensitometer
         CType(Me.trbWidth, System.ComponentModel.ISupportInitialize).BeginInit()
         CType(Me.densPict, System.ComponentModel.ISupportInitialize).BeginInit()
         CType(Me.trbPercent, System.ComponentModel.ISupportInitialize).BeginInit()
-        Me.trbPercent.Maximum = 100
-        Me.trbPercent.Minimum = 5
         Me.grpWoodtype.SuspendLayout()
         Me.gbSelectColor.SuspendLayout()
         CType(Me.trbLength, System.ComponentModel.ISupportInitialize).BeginInit()
@@ -196,6 +194,8 @@ Partial Class frmDensitometer
         '
         Me.trbPercent.AutoSize = False
         Me.trbPercent.Location = New System.Drawing.Point(7, 78)
+        Me.trbPercent.Maximum = 100
+        Me.trbPercent.Minimum = 5
         Me.trbPercent.Name = "trbPercent"
         Me.trbPercent.Size = New System.Drawing.Size(320, 22)
         Me.trbPercent.TabIndex = 109
