@@ -132,9 +132,18 @@ Public Class CoreLoopTests
     End Sub
 
     <Fact>
-    Public Sub DpiDialogSwitchesToPixelsAndRawGroupsAndRefusesABadDpi()
+    Public Sub DpiDialogTakesAPixelWidthSwitchesToPixelsAndRawAndRefusesABadDpi()
         Dim main As frmMain = Program.Main()
         OpenSampleImage(main)
+        Answering(Sub() main.ToolStripStatusLabel1.PerformClick(),
+                  Answer(Of frmDPI)(Sub(d)
+                                        Raise(d.txtPixelWidth, "OnKeyDown", New KeyEventArgs(Keys.D2))
+                                        d.txtPixelWidth.Text = "21.2"
+                                        Raise(d.txtPixelWidth, "OnKeyDown", New KeyEventArgs(Keys.Enter))
+                                        Assert.Equal("1198", d.txtDPI2.Text)
+                                        d.btnOK.PerformClick()
+                                    End Sub))
+        Assert.Equal("DPI: 1198,   Sorted data: Dendro, Full ringwidth", ProgramHarness.OnUI(Function() main.ToolStripStatusLabel1.Text))
         Dim msgs As List(Of String) = Nothing
         Answering(Sub() main.ToolStripStatusLabel1.PerformClick(),
                   Answer(Of frmDPI)(Sub(d)
@@ -142,7 +151,7 @@ Public Class CoreLoopTests
                                         msgs = ProgramHarness.MessagesDuring(Sub() d.btnOK.PerformClick())
                                     End Sub))
         Assert.Contains(msgs, Function(m) m.StartsWith("Set the DPI value to an integer in the range 25-30000"))
-        Assert.Equal("DPI: 1200,   Sorted data: Dendro, Full ringwidth", ProgramHarness.OnUI(Function() main.ToolStripStatusLabel1.Text))
+        Assert.Equal("DPI: 1198,   Sorted data: Dendro, Full ringwidth", ProgramHarness.OnUI(Function() main.ToolStripStatusLabel1.Text))
         Answering(Sub() main.ToolStripStatusLabel1.PerformClick(),
                   Answer(Of frmDPI)(Sub(d)
                                         d.rdRaw.Checked = True
