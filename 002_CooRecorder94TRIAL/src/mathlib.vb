@@ -746,8 +746,8 @@ L1:
 
         fullName = fullFilename
         p = Len(fullName)
-        ' path keeps its trailing backslash, and only "\" counts as a separator.
-        If scanback(fullName, p, "\") Then
+        ' path keeps its trailing separator; "\" and "/" (paths under Mono) both count.
+        If scanback(Replace(fullName, "/", "\"), p, "\") Then
             name = Mid(fullName, p + 1)
             path = Mid(fullName, 1, p)
         Else
