@@ -6,6 +6,7 @@ Module xmlReader
     ''' while polygons keeps the new, failed keeper.
     ''' </summary>
     Public Function openXMLFile(xmlFileName As String) As Boolean
+        DataBox.decHeader = New clsTextBlock(New clsTextBlockKeys) ' a fresh header, as loadDataFile gives a .pos
         polygons = New polygonKeeper(xmlFileName)
         If polygons.readXMLPolygons() AndAlso polygons.distributePolygons() Then
             ' Polygons read successfully!
