@@ -1338,7 +1338,7 @@ L0:
         ' A path longer than 32767 characters overflows CShort and skips the whole save.
         i = CShort(Len(path))
         If i > 0 Then
-            If scanback(path, i, "\"c) Then
+            If scanback(Replace(path, "/", "\"), i, "\"c) Then
                 ' Keeps the text before position i. With i at the backslash before "s1.pos" in
                 ' "C:\wood\s1.pos", the path becomes "C:\wood".
                 p_lastPath = Mid(path, 1, i - 1) 'p_lastpath
