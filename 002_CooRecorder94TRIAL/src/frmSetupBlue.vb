@@ -30,7 +30,7 @@ Public Class frmSetupBlue
         Dim i As Integer
 
         If (tmpCICollector IsNot Nothing) Then
-            For i = 1 To p_CICollectors
+            For i = 1 To UBound(tmpCICollector) ' sized at the last opening; the count may have grown since
                 If (tmpCICollector(i) IsNot Nothing) Then
                     tmpCICollector(i).clearData()
                 End If
