@@ -56,6 +56,9 @@ Module calibrationForXRay
         calibrationPoints.makeCalibrationPointsHolder()
         calibrationPoints.tellNewPointfileOpened(CooRparameters.dataPOSFilename)
         prevIx = 0
+        ' Pick-up frames are not painted meanwhile: the next read would take their colours for the shades.
+        Dim frameDisplay As Boolean = CooRparameters.p_CIFrameDisplay
+        CooRparameters.p_CIFrameDisplay = False
         If DataBox.giveMePoints() Then
             Do While DataBox.nextPoint(ix, lastMember)
                 ' The label of a group sits on its first point.
@@ -74,6 +77,7 @@ Module calibrationForXRay
                 prevIx = ix
             Loop
         End If
+        CooRparameters.p_CIFrameDisplay = frameDisplay
         If areas < 2 Then
             MsgBox("At least two double-points with a density value as label are needed!" & vbCrLf & vbCrLf & calibrationInfo)
             Return False
