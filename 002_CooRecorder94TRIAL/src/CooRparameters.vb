@@ -367,8 +367,7 @@ Public Module CooRparameters
     Public Function getParameter(ByRef Key As pNameT) As String
         On Error GoTo L0
 
-        ' The file is read on first use. When no parameter file is found, paramRead stays False,
-        ' so every later call tries the file again.
+        ' The file is read on first use.
         If Not paramRead Then readParameters()
         ' Any error leaves the result as Nothing, such as pData not yet allocated by
         ' setDefaultValues or a key outside 0 to eMAXPNAME. The callers' comparisons with "" treat
@@ -438,6 +437,7 @@ L0:
         Else
             ' Without askForFilename, only the standard parameter file is tried.
             exists = paramFileAdmin.paramFileOpenInput(PARAMFILENAME, filNo, langF)
+            paramRead = True ' also with no file yet: one written later must not overwrite the settings in use
         End If
 
         If exists Then                  '1.3.3
