@@ -26,9 +26,15 @@ Friend Module UserActions
                              End Sub)
     End Sub
 
-    ' Closes the open coordinate file, dropping unsaved changes.
+    ' Closes the open coordinate file, dropping unsaved changes, and forgets answers a failed test left unused.
     Public Sub CloseData()
         Dim main As frmMain = Program.Main()
+        SyncLock answers
+            answers.Clear()
+        End SyncLock
+        SyncLock ProgramHarness.Answers
+            ProgramHarness.Answers.Clear()
+        End SyncLock
         ProgramHarness.MessagesDuring(Sub()
                                           DataBox.changedData = False
                                           main.mnuCloseCoord.PerformClick()
