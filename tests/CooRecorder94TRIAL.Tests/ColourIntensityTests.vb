@@ -141,6 +141,35 @@ Public Class ColourIntensityTests
         emptyCalibration()
     End Sub
 
+    ' Job 26: a SMALL part of the target (two corner points, top row A, 2 rows, columns 1 to 3) gives the points of
+    ' just those patches; the image's bands run across the rows, so row B reads as row A.
+    <Fact>
+    Public Sub IT8PartOfTheTargetGivesThePointsOfThatArea()
+        Dim main As frmMain = Program.Main()
+        Dim pos As String = ProgramHarness.SampleCopy("coorecorder", "IT8_corners.pos", "sample.png", "IT8_full.txt", "CI1.CItxt")
+        Dim dir As String = IO.Path.GetDirectoryName(pos)
+        IO.File.WriteAllLines(pos, IO.File.ReadAllLines(pos).Take(6))
+        Dim points As String = IO.Path.Combine(dir, "CALIBPOINTS_part.txt")
+        UserActions.FileName(IO.Path.Combine(dir, "IT8_full.txt"))
+        UserActions.OnForm("frmGetIT8Area", Sub(f)
+                                                Dim a As frmGetIT8Area = CType(f, frmGetIT8Area)
+                                                a.txtRowId.Text = "A" : a.txtRows.Text = "2" : a.txtTLColNumber.Text = "1" : a.txtColumns.Text = "3"
+                                                a.cmdOK.PerformClick()
+                                            End Sub)
+        UserActions.FileName(points)
+        ProgramHarness.MessagesDuring(Sub()
+                                          CooRparameters.readCIParameters(IO.Path.Combine(dir, "CI1.CItxt"))
+                                          main.openPosFile(pos, False)
+                                          main.mnuReadPartof_IT8CalibrationTargetAndData.PerformClick()
+                                      End Sub)
+        Dim lines() As String = IO.File.ReadAllLines(points)
+        Assert.Equal(3 * 6, lines.Count(Function(l) l.Contains("# ")))
+        Dim blue() As String = lines.SkipWhile(Function(l) l <> "#C COLOR=Blue").Skip(1).ToArray()
+        Assert.Equal({"A1", "A2", "A3", "B1", "B2", "B3"}, blue.Select(Function(l) l.Substring(l.IndexOf("# ") + 2)))
+        Assert.Equal(blue(0).Trim().Split(" "c)(0), blue(3).Trim().Split(" "c)(0))
+        emptyCalibration()
+    End Sub
+
     ' Job 27: calibration points make curves that are saved; a saved curve file is loaded, switched on and off.
     <Fact>
     Public Sub CalibrationCurvesFromPointsSavedLoadedAndSwitched()
