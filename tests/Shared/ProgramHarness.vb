@@ -117,4 +117,36 @@ Public Module ProgramHarness
         Return IO.Path.Combine(dir, names(0))
     End Function
 
+    ''' <summary>Creates, shows (but those in createOnly), hides and disposes every form class of mainForm's program but
+    ''' mainForm itself, on the UI thread; returns what each failing one threw.</summary>
+    Public Function FormFailures(ByVal mainForm As Type, ByVal createOnly As Type()) As List(Of String)
+        Dim failures As New List(Of String)
+        Dim thrown As Exception = Nothing
+        ' Mono hands an exception of a form's Load to Application.ThreadException (else it ends the program).
+        Dim onThrow As ThreadExceptionEventHandler = Sub(s, e) thrown = e.Exception
+        OnUI(Sub() AddHandler Application.ThreadException, onThrow)
+        For Each t As Type In mainForm.Assembly.GetTypes().Where(Function(x) GetType(Form).IsAssignableFrom(x) AndAlso Not x.IsAbstract)
+            ' The main form is already created and shown by the program's start.
+            If t Is mainForm Then Continue For
+            Dim ctor As ConstructorInfo = t.GetConstructor(BindingFlags.Instance Or BindingFlags.Public Or BindingFlags.NonPublic, Nothing, Type.EmptyTypes, Nothing)
+            If ctor Is Nothing Then Continue For
+            OnUI(Sub()
+                     thrown = Nothing
+                     Try
+                         Using f As Form = CType(ctor.Invoke(Nothing), Form)
+                             If Not createOnly.Contains(t) Then
+                                 f.Show()
+                                 f.Hide()
+                             End If
+                         End Using
+                     Catch ex As Exception
+                         thrown = If(TypeOf ex Is TargetInvocationException AndAlso ex.InnerException IsNot Nothing, ex.InnerException, ex)
+                     End Try
+                     If thrown IsNot Nothing Then failures.Add(t.Name & ": " & thrown.GetType().Name & ": " & thrown.Message & vbLf & thrown.StackTrace)
+                 End Sub)
+        Next
+        OnUI(Sub() RemoveHandler Application.ThreadException, onThrow)
+        Return failures
+    End Function
+
 End Module
