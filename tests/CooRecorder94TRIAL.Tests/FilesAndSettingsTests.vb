@@ -5,25 +5,39 @@ Imports CooRecorder94TRIAL
 ' in the order queued, and click or press on controls that have no PerformClick.
 Friend Module UserActions
 
-    Private ReadOnly answers As New Queue(Of KeyValuePair(Of String, Action(Of Form)))
+    ' Each answer: the type name of the window and what to do with it; True when done with it.
+    Private ReadOnly answers As New Queue(Of KeyValuePair(Of String, Func(Of Form, Boolean)))
+    Private ReadOnly seen As New HashSet(Of Form)
     Private watcher As Threading.Timer
+    Private ui As Form
 
     ' The next window of this type name, once shown, gets act run on it (on the UI thread).
     Public Sub OnForm(ByVal typeName As String, ByVal act As Action(Of Form))
-        SyncLock answers
-            answers.Enqueue(New KeyValuePair(Of String, Action(Of Form))(typeName, act))
-        End SyncLock
-        If watcher Is Nothing Then watcher = New Threading.Timer(AddressOf tick, Nothing, 150, 150)
+        enqueue(typeName, Function(f)
+                              act(f)
+                              Return True
+                          End Function)
     End Sub
 
-    ' The next open/save file dialog gets this name typed in and confirmed.
+    ' The next open/save file dialog gets this name typed in and confirmed (again, until the dialog is gone).
     Public Sub FileName(ByVal name As String)
-        OnForm("DialogForm", Sub(f)
-                                 Dim dlg As Object = f.GetType().GetField("owner", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f)
-                                 Dim field = Function(n As String) GetType(FileDialog).GetField(n, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(dlg)
-                                 CType(field("fileNameComboBox"), ComboBox).Text = name
-                                 CType(field("openSaveButton"), Button).PerformClick()
-                             End Sub)
+        enqueue("DialogForm", Function(f)
+                                  Dim dlg As Object = f.GetType().GetField("owner", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(f)
+                                  Dim field = Function(n As String) GetType(FileDialog).GetField(n, BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(dlg)
+                                  CType(field("fileNameComboBox"), ComboBox).Text = name
+                                  CType(field("openSaveButton"), Button).PerformClick()
+                                  Return f.DialogResult <> DialogResult.None
+                              End Function)
+    End Sub
+
+    Private Sub enqueue(ByVal typeName As String, ByVal act As Func(Of Form, Boolean))
+        SyncLock answers
+            answers.Enqueue(New KeyValuePair(Of String, Func(Of Form, Boolean))(typeName, act))
+        End SyncLock
+        If watcher Is Nothing Then
+            ui = Program.Main()
+            watcher = New Threading.Timer(AddressOf tick, Nothing, 150, 150)
+        End If
     End Sub
 
     ' Closes the open coordinate file, dropping unsaved changes, and forgets answers a failed test left unused.
@@ -63,23 +77,39 @@ Friend Module UserActions
         SyncLock answers
             If answers.Count = 0 Then Exit Sub
         End SyncLock
+        ui.BeginInvoke(New Action(AddressOf answerOnUI))
+    End Sub
+
+    ' A window is answered from the tick after the one that first saw it shown; not again while an answer is still
+    ' running (a message box it opened runs the ticks inside it).
+    Private Sub answerOnUI()
+        Static busy As Boolean
+        If busy Then Exit Sub
+        busy = True
         Try
-            Dim frm As Form = Application.OpenForms(0)
-            If frm.IsHandleCreated Then frm.BeginInvoke(New Action(AddressOf answerOnUI))
-        Catch ex As Exception
+            answerFirst()
+        Finally
+            busy = False
         End Try
     End Sub
 
-    Private Sub answerOnUI()
+    Private Sub answerFirst()
         For Each f As Form In Application.OpenForms.Cast(Of Form).ToArray()
-            Dim answer As KeyValuePair(Of String, Action(Of Form))
+            Dim answer As KeyValuePair(Of String, Func(Of Form, Boolean))
             SyncLock answers
                 If answers.Count = 0 Then Exit Sub
                 answer = answers.Peek()
-                If Not f.Visible OrElse f.GetType().Name <> answer.Key Then Continue For
-                answers.Dequeue()
             End SyncLock
-            answer.Value.Invoke(f)
+            If Not f.Visible OrElse f.GetType().Name <> answer.Key Then Continue For
+            If seen.Add(f) Then
+                AddHandler f.VisibleChanged, Sub() If Not f.Visible Then seen.Remove(f)
+                Continue For
+            End If
+            If answer.Value.Invoke(f) Then
+                SyncLock answers
+                    answers.Dequeue()
+                End SyncLock
+            End If
         Next
     End Sub
 
