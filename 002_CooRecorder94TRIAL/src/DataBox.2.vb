@@ -80,7 +80,8 @@ Partial Module DataBox
         Dim rowCount As Integer = 0
         getRowsFromMultiRowString(decHeader.encodeAsKeyedInfo(True, "", Not withoutSyreniaTags), rows, rowCount)
         For i As Integer = 1 To rowCount
-            If Trim(rows(i)) <> "" Then PrintLine(fileNo, "#C " & rows(i))
+            ' The raw writer's own first line is read back as a comment: it is not written twice.
+            If Trim(rows(i)) <> "" AndAlso Not rows(i).StartsWith("BeeWing data created with") Then PrintLine(fileNo, "#C " & rows(i))
         Next
     End Sub
 

@@ -483,6 +483,7 @@ Public Class CoreLoopTests
                                                                                    f.AcceptButton.PerformClick()
                                                                                End Sub))
         Assert.Equal({"110 65  150 75  190 70 #wing1", "310 75  350 85  D390 80 #wing2"}, DataLines(moved).Select(Function(s) s.Trim()).ToArray())
+        Assert.Single(IO.File.ReadAllLines(moved), Function(l) l.Contains("BeeWing data created with"))
         Assert.Equal(raw, ProgramHarness.OnUI(Function() CooRparameters.dataPOSFilename))
     End Sub
 
