@@ -5,8 +5,16 @@ export MONO_IOMAP=all
 out=$(mktemp -d)
 status=0
 for p in CooRecorder94TRIAL CDendro94TRIAL; do
-  xvfb-run -a -s "-screen 0 1280x1024x24" dotnet test "tests/$p.Tests/$p.Tests.vbproj" \
-    --logger "trx;LogFileName=$p.trx" --results-directory "$out" -v q -clp:ErrorsOnly || status=1
+  for try in 1 2; do
+    xvfb-run -a -s "-screen 0 1280x1024x24" dotnet test "tests/$p.Tests/$p.Tests.vbproj" \
+      --logger "trx;LogFileName=$p.trx" --results-directory "$out" -v q -clp:ErrorsOnly 2>&1 | tee "$out/$p.log"
+    [ "${PIPESTATUS[0]}" -eq 0 ] && break
+    # Mono's native drawing libraries now and then crash the test host itself: run that project once more then.
+    if [ "$try" -eq 1 ] && grep -q "Test host process crashed\|test run was aborted" "$out/$p.log"; then
+      echo "The test host crashed; running $p's tests again"; rm -f "$out/$p.trx"; continue
+    fi
+    status=1; break
+  done
 done
 passed=0; failed=0
 for f in "$out"/*.trx; do
