@@ -79,23 +79,18 @@ Friend Module CollectionTestHelpers
         Return String.Join(",", f.LstVSamples.Items.Cast(Of ListViewItem).Select(Function(i) i.Text & ":" & i.Checked))
     End Function
 
-    ''' <summary>Closes all windows as Window ▸ Close all does (unsaved data is ignored).</summary>
-    Friend Sub CloseAll()
-        Dim m As mdiDendro = MainForm
-        ProgramHarness.OnUI(Sub() m.mnuCloseAll_Click(Nothing, EventArgs.Empty))
-    End Sub
+    ''' <summary>A copy of the sample files in a new temporary folder, that folder.</summary>
+    Friend Function Dir(ParamArray names() As String) As String
+        Return IO.Path.GetDirectoryName(ProgramHarness.SampleCopy("cdendro", names))
+    End Function
 
 End Module
 
 Public Class CollectionJobsTests
 
     Public Sub New()
-        CloseAll()
+        CloseAllWindows(MainForm)
     End Sub
-
-    Private Shared Function Dir(ParamArray names() As String) As String
-        Return IO.Path.GetDirectoryName(ProgramHarness.SampleCopy("cdendro", names))
-    End Function
 
     Private Shared Function SetReference(ByVal file As String) As ringChain
         Dim m As mdiDendro = MainForm
@@ -146,7 +141,7 @@ Public Class CollectionJobsTests
                 End Sub)
             Assert.Contains("2 samples copied.", msgs)
         Finally
-            CloseAll()
+            CloseAllWindows(MainForm)
         End Try
     End Sub
 
@@ -164,7 +159,7 @@ Public Class CollectionJobsTests
                                     Assert.Equal("TST001:True,TST002:True,TST003:False", Checks(f))
                                 End Sub)
         Finally
-            CloseAll()
+            CloseAllWindows(MainForm)
         End Try
     End Sub
 
@@ -196,7 +191,7 @@ Public Class CollectionJobsTests
                     Assert.Contains("NewMean", f.myCollection.myRingchain.frm.Text)
                 End Sub)
         Finally
-            CloseAll()
+            CloseAllWindows(MainForm)
         End Try
     End Sub
 
@@ -214,7 +209,7 @@ Public Class CollectionJobsTests
                                     Assert.Equal(2010, m.refChain.yearDated)
                                 End Sub)
         Finally
-            CloseAll()
+            CloseAllWindows(MainForm)
         End Try
     End Sub
 
@@ -243,7 +238,7 @@ Public Class CollectionJobsTests
                     Assert.Equal(2010, ref.yearDated)
                 End Sub)
         Finally
-            CloseAll()
+            CloseAllWindows(MainForm)
         End Try
     End Sub
 
@@ -271,7 +266,7 @@ Public Class CollectionJobsTests
                     Assert.False(f.panSelectBestMembers.Visible)
                 End Sub)
         Finally
-            CloseAll()
+            CloseAllWindows(MainForm)
         End Try
     End Sub
 
@@ -286,7 +281,7 @@ Public Class CollectionJobsTests
                                     Assert.Contains("TST003    60     10   59   0.97  27.9", rep)
                                 End Sub)
         Finally
-            CloseAll()
+            CloseAllWindows(MainForm)
         End Try
     End Sub
 
@@ -311,7 +306,7 @@ Public Class CollectionJobsTests
                     Assert.Contains("<td>REF01</td><td nowrap bgcolor=""#693122"" align=""right""><font color=""#C0C0C0"">&nbsp;&nbsp;0.95&nbsp;31.3&nbsp;&nbsp;104&nbsp;2005T", Report(f))
                 End Sub)
         Finally
-            CloseAll()
+            CloseAllWindows(MainForm)
         End Try
     End Sub
 
@@ -346,7 +341,7 @@ Public Class CollectionJobsTests
                     Assert.Matches("TST003 +not added: Olap", Report(f))
                 End Sub)
         Finally
-            CloseAll()
+            CloseAllWindows(MainForm)
         End Try
     End Sub
 
@@ -374,7 +369,7 @@ Public Class CollectionJobsTests
                     Assert.Contains("NEXT CANDIDATE FOR ADDITION  TTest=33.2 at offset 0", m.ActiveMdiChild.Text)
                 End Sub)
         Finally
-            CloseAll()
+            CloseAllWindows(MainForm)
         End Try
     End Sub
 

@@ -3,12 +3,8 @@ Imports CDendro94TRIAL
 Public Class CollectionReportsTests
 
     Public Sub New()
-        CloseAll()
+        CloseAllWindows(MainForm)
     End Sub
-
-    Private Shared Function Dir(ParamArray names() As String) As String
-        Return IO.Path.GetDirectoryName(ProgramHarness.SampleCopy("cdendro", names))
-    End Function
 
     ''' <summary>True when the image holds the grey of the trial text.</summary>
     Private Shared Function HasTrialGrey(ByVal img As Bitmap) As Boolean
@@ -47,7 +43,7 @@ Public Class CollectionReportsTests
                 End Sub)
             Assert.Contains(IO.Path.Combine(d, "rep.txt") & " written!", msgs)
         Finally
-            CloseAll()
+            CloseAllWindows(MainForm)
         End Try
     End Sub
 
@@ -82,7 +78,7 @@ Public Class CollectionReportsTests
                     tl.Close()
                 End Sub)
         Finally
-            CloseAll()
+            CloseAllWindows(MainForm)
         End Try
     End Sub
 
@@ -94,7 +90,7 @@ Public Class CollectionReportsTests
             Assert.Contains("A time lines diagram can only be created for a DATED collection!", msgs)
             Assert.Empty(ProgramHarness.OnUI(Function() Application.OpenForms.OfType(Of frmTimeLine).ToList()))
         Finally
-            CloseAll()
+            CloseAllWindows(MainForm)
         End Try
     End Sub
 
@@ -121,7 +117,7 @@ Public Class CollectionReportsTests
             Assert.True(IO.File.Exists(IO.Path.Combine(d, "COLL.GIF")))
             Assert.True(IO.File.Exists(IO.Path.Combine(d, "MYCOLL.GIF")))
         Finally
-            CloseAll()
+            CloseAllWindows(MainForm)
         End Try
     End Sub
 
@@ -135,7 +131,7 @@ Public Class CollectionReportsTests
                                                      End Sub)
             Assert.Contains(msgs, Function(s) s.StartsWith("You first have to save Unsaved"))
         Finally
-            CloseAll()
+            CloseAllWindows(MainForm)
         End Try
     End Sub
 
@@ -164,7 +160,7 @@ Public Class CollectionReportsTests
                                     Assert.Equal("TST001:0 -  104,TST003:45 -  104", String.Join(",", f.LstVSamples.Items.Cast(Of ListViewItem).Select(Function(i) i.Text & ":" & i.SubItems(2).Text.Trim())))
                                 End Sub)
         Finally
-            CloseAll()
+            CloseAllWindows(MainForm)
         End Try
     End Sub
 
