@@ -10,56 +10,6 @@ Module syrenia
     ''' </summary>
     Private source As _source
 
-#Region "UnManaged Code"
-    ' GDI functions used to stretch HBitmaps onto a device context.
-
-    Public Declare Function BitBlt Lib "gdi32.dll" (ByVal hdcDest As IntPtr, ByVal nXDest As Integer, ByVal nYDest As Integer, _
-            ByVal nWidth As Integer, ByVal nHeight As Integer, ByVal hdcSrc As IntPtr, _
-            ByVal nXSrc As Integer, ByVal nYSrc As Integer, _
-            ByVal dwRop As TernaryRasterOperations) As Boolean
-
-    Public Declare Function StretchBlt Lib "gdi32.dll" (ByVal hdcDest As IntPtr, ByVal nXDest As Integer, ByVal nYDest As Integer, ByVal ndestWidth As Integer, ByVal ndestHeight As Integer, _
-      ByVal hdcSrc As IntPtr, ByVal nXSrc As Integer, ByVal nYSrc As Integer, ByVal nSrcWidth As Integer, ByVal nSrcHeight As Integer, _
-      ByVal dwRop As TernaryRasterOperations) As Boolean
-
-    Public Declare Function CreateCompatibleDC Lib "gdi32.dll" (ByVal hdc As IntPtr) As IntPtr
-
-    Public Declare Function DeleteDC Lib "gdi32.dll" (ByVal hdc As IntPtr) As Boolean
-
-    Public Declare Function SelectObject Lib "gdi32.dll" (ByVal hdc As IntPtr, ByVal hgdioobj As IntPtr) As IntPtr
-
-    Public Declare Function SetStretchBltMode Lib "gdi32.dll" (ByVal HDC As IntPtr, ByVal iStretchMode As stretchMode) As Integer
-
-    ' use DeleteObject to release an HBitMap
-    Public Declare Function DeleteObject Lib "gdi32.dll" (ByVal hObject As IntPtr) As Boolean
-
-    Public Enum TernaryRasterOperations As Integer
-        SRCCOPY = &HCC0020
-        SRCPAINT = &HEE0086
-        SRCAND = &H8800C6
-        SRCINVERT = &H660046
-        SRCERASE = &H440328
-        NOTSRCCOPY = &H330008
-        NOTSRCERASE = &H1100A6
-        MERGECOPY = &HC000CA
-        MERGEPAINT = &HBB0226
-        PATCOPY = &HF00021
-        PATPAINT = &HFB0A09
-        PATINVERT = &H5A0049
-        DSTINVERT = &H550009
-        BLACKNESS = &H42
-        WHITENESS = &HFF0062
-    End Enum
-
-    Public Enum stretchMode As Integer
-        BLACKONWHITE = 1
-        WHITEONBLACK = 2
-        COLORONCOLOR = 3
-        HALFTONE = 4
-        MAXSTRETCHBLTMODE = 4
-    End Enum
-
-#End Region
     ''' <summary>
     ''' The requested source rectangle reduced to the slicing axis: X/Width when tooWideImg, else
     ''' Y/Height.
