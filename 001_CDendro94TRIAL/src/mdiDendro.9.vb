@@ -246,7 +246,11 @@ ErrorHandler:
     End Sub
 
     Private Sub mnuSyreniaWebHelp_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles mnuSyreniaWebHelp.Click
+        On Error GoTo Error_Renamed
         openHelp("http://www.vendor.example/forfun/dendro")
+        Exit Sub
+Error_Renamed:
+        MsgBox("Could not start your browser" & vbCrLf & Err.Description)
 
     End Sub
 

@@ -455,7 +455,11 @@ L0:     errMsg = "Could not transform that image!"
     End Sub
 
     Private Sub OpenSyreniaWebHelpInNewBrowserWindow_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuOpenSyreniaHelp.Click, mnuOpenCybisHelp.Click
+        On Error GoTo OpenErr
         openHelp("http://help.example/dendro/helpcoorecorder7")
+        Return
+OpenErr:
+        MsgBox("Could not start your browser" & vbCrLf & Err.Description)
 
     End Sub
     '-----
