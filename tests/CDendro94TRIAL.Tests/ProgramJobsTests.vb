@@ -64,6 +64,15 @@ Public Class ProgramJobsTests
     End Sub
 
     <Fact>
+    Public Sub Job31_WebHelpWithoutABrowserIsReportedAndTheProgramGoesOn()
+        ' Help > Open SyreniaWebHelp: this machine has nothing that opens a web address
+        Dim msgs = ProgramHarness.MessagesDuring(Sub() main.mnuSyreniaWebHelp.PerformClick())
+
+        Assert.Contains(msgs, Function(m) m.StartsWith("Could not start your browser" & vbCrLf))
+        Assert.True(ProgramHarness.OnUI(Function() main.Visible))
+    End Sub
+
+    <Fact>
     Public Sub Job32_AnOptionIsWrittenToTheParameterFileAndAnOldParameterFileIsReadBack()
         ' Settings > Options for matching and normalization: least overlap 30, OK
         WhenShown(Of frmAlgoritm)(

@@ -159,6 +159,15 @@ Public Class SampleInfoTests
     End Sub
 
     <Fact>
+    Public Sub WebHelpWithoutABrowserIsReportedAndTheProgramGoesOn()
+        Dim main As frmMain = Program.Main()
+        ' Help > Open SyreniaWebHelp on CooRecorder in new browser window: nothing here opens a web address
+        Assert.Contains(ProgramHarness.MessagesDuring(Sub() main.mnuOpenSyreniaHelp.PerformClick()),
+                        Function(m) m.StartsWith("Could not start your browser" & vbCrLf))
+        Assert.True(ProgramHarness.OnUI(Function() main.Visible))
+    End Sub
+
+    <Fact>
     Public Sub TheCurveConverterProgramIsLookedForBesideTheProgram()
         Dim main As frmMain = Program.Main()
         Assert.Contains(ProgramHarness.MessagesDuring(Sub() main.StartRingWidthCurveConverterProgramToolStripMenuItem.PerformClick()),
