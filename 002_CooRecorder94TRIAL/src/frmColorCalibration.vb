@@ -843,10 +843,6 @@ L0:
     End Sub
 
     ''' <summary>
-    ''' This copies the global enable flag onto the ON/OFF buttons. It does nothing while the form
-    ''' is not loaded.
-    ''' </summary>
-    ''' <summary>
     ''' A user close only hides the form, so displayColorCalibration shows the same instance, with
     ''' its holder and unsaved state, again.
     ''' </summary>
@@ -867,6 +863,10 @@ L0:
         frmDensitometer.synchronizeDensitometer()
     End Sub
 
+    ''' <summary>
+    ''' This copies the global enable flag onto the ON/OFF buttons. It does nothing while the form
+    ''' is not loaded.
+    ''' </summary>
     Public Sub synchronizeCalibration()
         If Not IAmLoaded() Then Exit Sub
         Select Case CooRparameters.p_CI_CalibrationEnable

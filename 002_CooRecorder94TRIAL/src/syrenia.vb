@@ -131,8 +131,8 @@ Module syrenia
         End Property
         ''' <summary>
         ''' Converts the source rectangle to slice-local coordinates along the slicing axis; the
-        ''' cross axis keeps image coordinates. Example with slices of 32767: a source at X = 30000,
-        ''' Width = 5000 gives slice 0 offset 30000 and length 32767 - 30000 = 2767.
+        ''' cross axis keeps image coordinates. Example with slices of 32766: a source at X = 30000,
+        ''' Width = 5000 gives slice 0 offset 30000 and length 32766 - 30000 = 2766.
         ''' </summary>
         Public Function setupSliceSourceRectangle() As Boolean
             If dataWithinSlice Then
@@ -251,7 +251,7 @@ terr:
         Dim sliceArr() As imgSlice
         Dim ix As Integer
         imgSize = Math.Max(img.Width, img.Height)
-        ' The Double is rounded into the Integer. Example: 70000 / 32767 + 0.5 = 2.64 gives 3
+        ' The Double is rounded into the Integer. Example: 70000 / 32766 + 0.5 = 2.64 gives 3
         ' slices.
         numSlices = imgSize / MAXBUF + 0.5
         ReDim sliceArr(numSlices - 1)
