@@ -302,6 +302,7 @@ L1:
             If Not .selectForNormalization Then
                 myRingchain.selectDeTrendForRW(.detrendMethodForRW)
                 myRingchain.detrendShow = .detrendCurveToShow
+                saidShowDeTrendingCurve = myRingchain.deTrenders(.detrendCurveToShow).deTrendingCurves
                 If myRingchain.deTrenders(.detrendMethodForRW).deTrendOrderUsed Then myRingchain.deTrenders(.detrendMethodForRW).setOrder(.orderToUse, .useOldCorridorMethod)
                 If .detrendCurveToShow <> eDETRENDED.eNODETREND Then
                     If myRingchain.deTrenders(.detrendCurveToShow).deTrendOrderUsed Then myRingchain.deTrenders(.detrendCurveToShow).setOrder(.orderToUse, .useOldCorridorMethod)

@@ -123,6 +123,24 @@ Public Class SampleJobsTests
                             End Sub)
     End Sub
 
+    ''' <summary>Counts the pixels of the sample's plot on the screen, in every second column, that are of the colour asked.</summary>
+    Private Shared Function PlotPixels(ByVal smp As ringChain, ByVal colour As Func(Of Color, Boolean)) As Integer
+        Threading.Thread.Sleep(500)
+        Return ProgramHarness.OnUI(Function()
+                                       Dim r As Rectangle = smp.frm.pBox.RectangleToScreen(smp.frm.pBox.ClientRectangle)
+                                       Dim n As Integer = 0
+                                       Using bmp As New Bitmap(r.Width, r.Height), g As Graphics = Graphics.FromImage(bmp)
+                                           g.CopyFromScreen(r.Location, Point.Empty, r.Size)
+                                           For x As Integer = 0 To bmp.Width - 1 Step 2
+                                               For y As Integer = 0 To bmp.Height - 1
+                                                   If colour(bmp.GetPixel(x, y)) Then n += 1
+                                               Next
+                                           Next
+                                       End Using
+                                       Return n
+                                   End Function)
+    End Function
+
     ' ---- Job 9: cross-dating against the reference ----
 
     <Fact>
@@ -204,21 +222,7 @@ Public Class SampleJobsTests
                              Assert.StartsWith("0.91", ProgramHarness.OnUI(Function() smp.frm.lblCorrCoff.Text))
                              Assert.StartsWith("10  (2000)", ProgramHarness.OnUI(Function() smp.frm.lbl_isOffset.Text))
                              ' What the plot shows on the screen: the red sample curve among the rest.
-                             Threading.Thread.Sleep(500)
-                             Dim red As Integer = ProgramHarness.OnUI(Function()
-                                                                          Dim r As Rectangle = smp.frm.pBox.RectangleToScreen(smp.frm.pBox.ClientRectangle)
-                                                                          Dim n As Integer = 0
-                                                                          Using bmp As New Bitmap(r.Width, r.Height), g As Graphics = Graphics.FromImage(bmp)
-                                                                              g.CopyFromScreen(r.Location, Point.Empty, r.Size)
-                                                                              For x As Integer = 0 To bmp.Width - 1 Step 2
-                                                                                  For y As Integer = 0 To bmp.Height - 1
-                                                                                      Dim c As Color = bmp.GetPixel(x, y)
-                                                                                      If c.R > 200 AndAlso c.G < 80 AndAlso c.B < 80 Then n += 1
-                                                                                  Next
-                                                                              Next
-                                                                          End Using
-                                                                          Return n
-                                                                      End Function)
+                             Dim red As Integer = PlotPixels(smp, Function(c) c.R > 200 AndAlso c.G < 80 AndAlso c.B < 80)
                              Assert.True(red > 100, "red pixels in the plot: " & red)
                          End Sub)
     End Sub
@@ -381,6 +385,32 @@ Public Class SampleJobsTests
             Assert.Equal(eDETRENDED.ePOLYNOMDETREND, smp.detrendRequestRW)
             Assert.StartsWith("Polynom", ProgramHarness.OnUI(Function() smp.frm.lblDetrendingNameRW.Text))
             Assert.NotEqual(smp.Rwidth(5), ProgramHarness.OnUI(Function() smp.isRWidthDetrended()(5)))
+        Finally
+            CloseWindows(smp)
+        End Try
+    End Sub
+
+    <Fact>
+    Public Sub TheDetrendingCurveChosenToShowIsDrawnOverTheRingWidths()
+        Dim smp As ringChain = OpenSample(ProgramHarness.Sample("cdendro", "S02.wid"))
+        Try
+            Dim isBlack As Func(Of Color, Boolean) = Function(c) c.R < 60 AndAlso c.G < 60 AndAlso c.B < 60
+            Dim black = Function(curve As String) As Integer
+                            Using New DialogAnswer("frmDeTrend", Sub(f)
+                                                                     CType(f, frmDeTrend).chkShowDetrendingCurve.Checked = curve <> "No detrend"
+                                                                     AllControls(f).OfType(Of RadioButton).First(Function(r) r.Text.StartsWith(curve)).Checked = True
+                                                                     CType(f, frmDeTrend).cmdOK.PerformClick()
+                                                                 End Sub)
+                                ProgramHarness.OnUI(Sub() smp.frm.btnRWDisplay.PerformClick())
+                            End Using
+                            Return PlotPixels(smp, isBlack)
+                        End Function
+            Dim atOpen As Integer = PlotPixels(smp, isBlack)
+            Dim withCurve As Integer = black("Polynom")
+            Assert.StartsWith("No detrend" & vbCrLf & "(curve: Polynom", ProgramHarness.OnUI(Function() smp.frm.lblDetrendingNameRW.Text))
+            ' The curve is a black line across the plot over the unchanged ring widths; with no curve chosen it is gone.
+            Assert.True(withCurve > atOpen + 100, "black pixels with the curve: " & withCurve & ", at open: " & atOpen)
+            Assert.Equal(atOpen, black("No detrend"))
         Finally
             CloseWindows(smp)
         End Try
