@@ -17,7 +17,7 @@ Public Function setYear() As Boolean
     ' Prefill with the ring's current year if dated, else the reference tree's year less the
     ' offset, else leave empty.
     If dated Then
-        yearOfDatedData = pointYear(selectedRing)
+        yearOfDatedData = pointYear(IIf(selectedRing > 0, frmMain.selectedData, 0))
         txtdate.Text = yearOfDatedData.ToString()
     ElseIf frmMain.refTree.dated Then
         txtdate.Text = CStr(frmMain.refTree.yearDatedTree - frmMain.offset)

@@ -405,6 +405,24 @@ Public Class CoreLoopTests
     End Sub
 
     <Fact>
+    Public Sub SetYearOffersTheYearOfTheSelectedPoint()
+        Dim main As frmMain = Program.Main()
+        RecordEightRings(main)
+        ProgramHarness.OnUI(Sub()
+                                DataBox.setYearDatedByDatabox(2019)
+                                Key(main, Keys.S)
+                                ClickImage(main, 380, 100)
+                            End Sub)
+        Dim offered As String = Nothing
+        Answering(Sub() Key(main, Keys.Y), Answer(Of frmSetYear)(Sub(d)
+                                                                    offered = d.txtdate.Text
+                                                                    d.btnCancel.PerformClick()
+                                                                End Sub))
+        ' The third point, ring 2, is two years older than ring 0.
+        Assert.Equal("2017", offered)
+    End Sub
+
+    <Fact>
     Public Sub OpenAPosFileWithItsImageAndItsExtras()
         Dim main As frmMain = Program.Main()
         Reset(main)
