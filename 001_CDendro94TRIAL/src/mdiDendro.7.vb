@@ -561,10 +561,9 @@ IOerror: '2016-08.10 Tillfällig, lösning hitta ut vad problem enligt klagomål
 
         Dim activeChild As Form = ActiveMdiChild
 
-        ' Deactivating and reactivating the same child makes the MDI window list pick up a
+        ' Reactivating the same child makes the MDI window list pick up a
         ' changed caption. The static value limits this to when the active child's text
         ' differs from the last one handled.
-        ActivateMdiChild(Nothing)
         ActivateMdiChild(activeChild)
 
         sLastWindowItem = activeChild.Text

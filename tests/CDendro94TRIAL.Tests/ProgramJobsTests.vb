@@ -121,6 +121,19 @@ Public Class ProgramJobsTests
         ProgramHarness.OnUI(Sub() list.Visible = False)
     End Sub
 
+    <Fact>
+    Public Sub Job33_TheWindowMenuListsTheOpenWindowsByTheirCaptions()
+        Dim a As frmSample = OpenSample(ProgramHarness.SampleCopy("cdendro", "S01.pos"))
+        Dim b As frmSample = OpenSample(ProgramHarness.SampleCopy("cdendro", "S02.wid"))
+
+        ' Window: the menu opens and lists each open window as "&<number> <caption>"
+        ProgramHarness.OnUI(Sub() main.mnuWindows.ShowDropDown())
+        Dim listed = ProgramHarness.OnUI(Function() main.mnuWindows.DropDownItems.Cast(Of ToolStripItem).Select(Function(i) i.Text.Substring(i.Text.IndexOf(" ") + 1)).ToList())
+        ProgramHarness.OnUI(Sub() main.mnuWindows.HideDropDown())
+
+        Assert.Equal(ProgramHarness.OnUI(Function() {a.Text, b.Text}), listed)
+    End Sub
+
     <Theory>
     <InlineData(Keys.Left)>
     <InlineData(Keys.Right)>
