@@ -53,9 +53,9 @@ Partial Friend Class dendroCollection
                 keepOnReading = False
             End If
             If keepOnReading Then
-                ' Names that are not absolute (drive "X:", "\\" or "//") and not marked with "#"
-                ' or "!" are taken relative to the collection's own path.
-                If Len(s1) > 0 And Mid(s1, 1, 1) <> "#" And Mid(s1, 1, 1) <> "!" AndAlso (Mid(s1, 2, 1) <> ":" And Mid(s1, 1, 2) <> "\\" And Mid(s1, 1, 2) <> "//") Then
+                ' Names that are not absolute (drive "X:", "\\", or rooted at "/" as Mono gives it) and
+                ' not marked with "#" or "!" are taken relative to the collection's own path.
+                If Len(s1) > 0 And Mid(s1, 1, 1) <> "#" And Mid(s1, 1, 1) <> "!" AndAlso (Mid(s1, 2, 1) <> ":" And Mid(s1, 1, 2) <> "\\" And Mid(s1, 1, 1) <> "/") Then
                     s1 = path & s1
                 End If
                 If analyzeMemberSpec(s1, ampl, ts, tstamp, chainId, sampleStart, pithEnd, jline) Then

@@ -267,6 +267,29 @@ Public Class PropertiesAndSaveTests
     End Sub
 
     <Fact>
+    Public Sub AFilSavedInAnotherFolderThanItsMembersOpensWithAllOfThem()
+        Dim rwl As String = ProgramHarness.SampleCopy("cdendro", "COLL.rwl")
+        Dim fil As String = IO.Path.Combine(IO.Directory.CreateDirectory(IO.Path.Combine(IO.Path.GetDirectoryName(rwl), "lists")).FullName, "COLL.fil")
+        Dim coll As frmCollection = H.OpenCollection(rwl)
+        Try
+            Using H.DialogAnswer.FileDialog(fil)
+                ProgramHarness.MessagesDuring(Sub()
+                                                  coll.Activate()
+                                                  Program.Main().mnuWriteAsFil_format_Click(Nothing, EventArgs.Empty)
+                                              End Sub)
+            End Using
+            ' Members in another folder are named by their full path, which begins with "/" here.
+            Assert.Contains(IO.File.ReadAllLines(fil), Function(l) l.StartsWith(rwl & ":TST001  5 - 109  #C#"))
+            H.CloseCollection(coll)
+            Dim msgs = ProgramHarness.MessagesDuring(Sub() coll = H.OpenCollection(fil))
+            Assert.Empty(msgs)
+            Assert.Equal(3, coll.myCollection.actualMembers)
+        Finally
+            H.CloseCollection(coll)
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub UncheckedMembersAreLeftOutOfTheFilWhenTheUserSaysSo()
         Dim rwl As String = ProgramHarness.SampleCopy("cdendro", "COLL.rwl")
         Dim fil As String = IO.Path.Combine(IO.Path.GetDirectoryName(rwl), "CHECKED.fil")
