@@ -525,9 +525,9 @@ outtaHere:
                          ByRef requestAnotherImage As Boolean, ByVal allowRequestAnotherImage As Boolean, _
                          ByVal warnForDuplicates As Boolean, ByRef cancelled As Boolean, ByRef errMsg As String) As String
         On Error GoTo giveUp
-        ' Only a drive-letter form such as C:\ counts as a full path; any other name is looked up
-        ' relative to the .pos folder.
-        Dim fullPathGiven As Boolean = Mid(requestedImageName, 2, 1) = ":"
+        ' A drive-letter form such as C:\, or a name rooted at "/" as Mono gives it, counts as a full
+        ' path; any other name is looked up relative to the .pos folder.
+        Dim fullPathGiven As Boolean = Mid(requestedImageName, 2, 1) = ":" Or Mid(requestedImageName, 1, 1) = "/"
         Dim imgPath As String = ""
         Dim imgName As String = removePath(requestedImageName, imgPath)
         Dim posPath As String = ""

@@ -440,6 +440,33 @@ Public Class CoreLoopTests
     End Sub
 
     <Fact>
+    Public Sub APosSavedInAnotherFolderThanItsImageReopensWithItsImageAndPoints()
+        Dim main As frmMain = Program.Main()
+        Dim img As String = RecordEightRings(main)
+        Dim before As String = Chain()
+        Dim pos As String = IO.Path.Combine(IO.Directory.CreateDirectory(IO.Path.Combine(IO.Path.GetDirectoryName(img), "coords")).FullName, "S9.pos")
+        UserActions.OnForm("frmDistToPith", Sub(d) CType(d, frmDistToPith).btnCancel.PerformClick())
+        UserActions.FileName(pos)
+        ProgramHarness.OnUI(Sub() main.mnuSaveas.PerformClick())
+        ' An image in another folder is named by its full path, which begins with "/" here.
+        Assert.Equal("#Imagefile " & img, IO.File.ReadAllLines(pos)(1))
+        ' Should the image be asked for, the question is refused, so no file dialog waits for an answer.
+        SyncLock ProgramHarness.Answers
+            ProgramHarness.Answers.Enqueue(DialogResult.Cancel)
+        End SyncLock
+        Dim msgs = ProgramHarness.MessagesDuring(Sub()
+                                                     main.mnuClose.PerformClick()
+                                                     main.openPosFile(pos, False)
+                                                 End Sub)
+        SyncLock ProgramHarness.Answers
+            ProgramHarness.Answers.Clear()
+        End SyncLock
+        Assert.Empty(msgs)
+        Assert.Equal(img, ProgramHarness.OnUI(Function() CooRparameters.imgFilename))
+        Assert.Equal(before, Chain())
+    End Sub
+
+    <Fact>
     Public Sub APosFileNamedOnTheCommandLineOpensWithItsImage()
         Dim main As frmMain = Program.Main()
         Reset(main)
