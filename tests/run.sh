@@ -7,10 +7,12 @@ status=0
 for p in CooRecorder94TRIAL CDendro94TRIAL; do
   for try in 1 2; do
     xvfb-run -a -s "-screen 0 1280x1024x24" dotnet test "tests/$p.Tests/$p.Tests.vbproj" \
-      --logger "trx;LogFileName=$p.trx" --results-directory "$out" -v q -clp:ErrorsOnly 2>&1 | tee "$out/$p.log"
+      --logger "trx;LogFileName=$p.trx" --results-directory "$out" \
+      --blame-hang-timeout 3m --blame-hang-dump-type none -v q -clp:ErrorsOnly 2>&1 | tee "$out/$p.log"
     [ "${PIPESTATUS[0]}" -eq 0 ] && break
-    # Mono's native drawing libraries now and then crash the test host itself: run that project once more then.
-    if [ "$try" -eq 1 ] && grep -q "Test host process crashed\|test run was aborted" "$out/$p.log"; then
+    # Mono's native drawing libraries now and then crash the test host itself, and Mono's crash report may then hang
+    # (the blame collector ends a test host that stays silent 3 minutes): run that project once more then.
+    if [ "$try" -eq 1 ] && grep -qi "Test host process crashed\|test run was aborted" "$out/$p.log"; then
       echo "The test host crashed; running $p's tests again"; rm -f "$out/$p.trx"; continue
     fi
     status=1; break
