@@ -651,7 +651,7 @@ closeReport:
                                 End If
                             Else
                                 If ccMatrix(i, j_target).corr_coeff < 0.2 And ccMatrix(i, j_target).overlap > 40 Then
-                                    warnChar = "*"
+                                    ccMatrix(i, j_target).warnChar = "*"
                                 End If
                             End If
                             ' Cells with a correlation of 0.985 or more are printed empty.
@@ -1208,10 +1208,10 @@ ErrorHandler:
 
         Dim kk As String
 
-        ' ct2 only grows when the uncheck option is on. So this message appears only when members
-        ' were actually disconnected here.
-        If frmCCToTarget.chkExcludeLowTMaxMembers.Checked And ct2 > 0 Then
-            kk = ct2.ToString & " members excluded from table"
+        ' ct2 only grows when the uncheck option is on. ct counts the members hidden from the
+        ' table.
+        If frmCCToTarget.chkExcludeLowTMaxMembers.Checked And ct > 0 Then
+            kk = ct.ToString & " members excluded from table"
             If frmCCToTarget.chkUncheckExcludedMembers.Checked And ct2 > 0 Then
                 kk &= " and " & ct2.ToString & " also unchecked!"
             End If
