@@ -254,7 +254,7 @@ L0:
 
         'take the same block on both series and check that are not perm in tidtabellen(0)
 
-        maxIx = ix1 + usedLng - 1
+        maxIx = ix1 + usedLng - 2
 
 
         For lng = ix1 To maxIx
