@@ -137,7 +137,7 @@ Partial Friend Class frmSample
                     ' zooming in steps to the previous entry and zooming out to the next. For
                     ' example, 10 becomes 8 or 12.
                     For f = 1 To g
-                        If readValue = p_timeScale(f) Then
+                        If readValue = p_timeScale(f) And Not (increase And f = 1) Then
                             valueIx = True
                             If increase Then
                                 sRd = f - 1 : lastCorrect = f - 1 : newCorrect = f
@@ -576,6 +576,7 @@ BadValues:
     End Sub
 
     Private Sub txtBlockDist_TextChanged(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles txtBlockDist.TextChanged
+        On Error GoTo BadValues
         If txtBlockDist.Text <> "" Then
             If Not (isDigits(txtBlockDist.Text)) Then
                 txtBlockDist.Text = "0" : Call BeepNow()
@@ -583,6 +584,9 @@ BadValues:
                 dBlockDist = CInt(txtBlockDist.Text)
             End If
         End If
+        Exit Sub
+BadValues:
+        txtBlockDist.Text = "0" : Call BeepNow()
     End Sub
 
     Private Function validateBlockData() As Boolean
@@ -593,8 +597,8 @@ BadValues:
         If isDigits(txtBlockStart.Text) And isDigits(txtBlockLng.Text) And isDigits(txtBlockDist.Text) Then
             start = CInt(txtBlockStart.Text) : length = CInt(txtBlockLng.Text) : dist = CInt(txtBlockDist.Text)
             ' The length is clipped to fit the sample. For example, with dWn 100, start 80 and
-            ' length 30, the test gives 111 > 100, so the length becomes 21.
-            If start + length + 1 > myRingchain.dWn Then length = myRingchain.dWn - start + 1
+            ' length 30, the test gives 110 > 100, so the length becomes 20.
+            If start + length > myRingchain.dWn Then length = myRingchain.dWn - start
             If length < p_minOverlap Then
                 If MsgBox("Warning! Blocklength less than minimum overlap!", MsgBoxStyle.Question + MsgBoxStyle.OKCancel) = MsgBoxResult.Cancel Then Exit Function
             End If
@@ -625,6 +629,7 @@ ErrorOccured:
             Call BeepNow() : txtBlockLng.Focus() : Exit Sub
         End If
         If Not validateBlockData() Then Exit Sub
+        lng = CInt(txtBlockLng.Text)
         yIsWanted = chkYounger.Checked
 
         Call printNewCorrReport(yIsWanted, start, lng)
