@@ -35,8 +35,8 @@ Friend Class frmAddSpec
     Private isWithBlockChecking As Boolean = False
     Private isBlockLowCorr As Single = 0.5
     ''' <summary>
-    ''' Starts from the shared dBlockLng, which txtBlockLength_TextChanged overwrites on every edit,
-    ''' so a new instance starts with the last length typed.
+    ''' Starts from the shared dBlockLng, which txtBlockLength_TextChanged overwrites on every non-zero
+    ''' edit, so a new instance starts with the last non-zero length typed.
     ''' </summary>
     Private isBlockLength As Integer = dBlockLng
     Private isBlockDist As Integer = dBlockDist
@@ -172,6 +172,7 @@ Friend Class frmAddSpec
             OK = isDigits(txtBlockwiseLag.Text)
             If Not OK Then
                 txtBlockwiseLag.Text = CStr(defBlockMatchingLag)
+                corrected = True
             Else
                 matchBlockLag = CInt(txtBlockwiseLag.Text)
                 If matchBlockLag < 5 Then
@@ -219,6 +220,11 @@ Friend Class frmAddSpec
     End Function
 
     Private Sub cmdOK_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdOK.Click
+        If Not niceValues() Then
+            BeepNow()
+            Exit Sub
+        End If
+
         If rdFindBest.Checked Then
             isFindSampleMode = addBestModeT.eADDBESTMATCH
         ElseIf rdExpandYoungSide.Checked Then
@@ -234,13 +240,6 @@ Friend Class frmAddSpec
         incrementalModeJustEntered = (Not isStopBeforeAdding) And chkStop.Checked
         isStopBeforeAdding = chkStop.Checked
 
-        ' Mode, the sliding frame check, zero acceptance and the stop flag are already stored at
-        ' this point, so they take effect even if this press is rejected.
-        If Not niceValues() Then
-            BeepNow()
-            Exit Sub
-        End If
-
         isAtLeastCorr = CValSng(txtBestCorr.Text)
         isAtLeastTTest = CValSng(txtBestTTest.Text)
         isAtLeastMeanTTest = CValSng(txtBestMeanTTest.Text)
@@ -252,13 +251,13 @@ Friend Class frmAddSpec
         isAtLeastChi2 = CVal(txtChi2.Text)
 
         isWithBlockMatching = chkBlockwiseMatching.Checked
-        isBlockMatchingLength = CInt(txtBlockwiseLength.Text)
-        isBlockMatchingLag = CInt(txtBlockwiseLag.Text)
+        If isDigits(txtBlockwiseLength.Text) Then isBlockMatchingLength = CInt(txtBlockwiseLength.Text)
+        If isDigits(txtBlockwiseLag.Text) Then isBlockMatchingLag = CInt(txtBlockwiseLag.Text)
 
         isWithBlockChecking = chkWithBlockChecking.Checked
         isBlockLowCorr = CValSng(txtBlockCorrLimit.Text)
-        isBlockLength = CInt(txtBlockLength.Text)
-        isBlockDist = CInt(txtBlockDist.Text)
+        If isDigits(txtBlockLength.Text) Then isBlockLength = CInt(txtBlockLength.Text)
+        If isDigits(txtBlockDist.Text) Then isBlockDist = CInt(txtBlockDist.Text)
 
         isExtendedMsg = chkExtendedMg.Checked
         isAddAsCheckedSample = chkAddAsCheckedSample.Checked
@@ -457,7 +456,7 @@ L0:
         If txtBlockLength.Text <> "" Then
             If Not isDigits(txtBlockLength.Text) Then txtBlockLength.Text = "0" : BeepNow() : Exit Sub
 
-            dBlockLng = CInt(txtBlockLength.Text)
+            If CInt(txtBlockLength.Text) <> 0 Then dBlockLng = CInt(txtBlockLength.Text)
         End If
     End Sub
 
@@ -465,7 +464,7 @@ L0:
         If txtBlockDist.Text <> "" Then
             If Not isDigits(txtBlockDist.Text) Then txtBlockDist.Text = "0" : BeepNow() : Exit Sub
 
-            dBlockDist = CInt(txtBlockDist.Text)
+            If CInt(txtBlockDist.Text) <> 0 Then dBlockDist = CInt(txtBlockDist.Text)
         End If
     End Sub
 
