@@ -277,8 +277,8 @@ err_Renamed:
             bringWindowsIntoOrderOnScreen()
         End If
         enableMenues()
-        doing = False
 err_Renamed:
+        doing = False
     End Sub
 
     Public Sub bringWindowsIntoOrderOnScreen()
@@ -368,7 +368,7 @@ err_Renamed:
         Dim last, i, j As Integer
 
         last = registeredWindows - 1
-        For i = 0 To last
+        For i = last To 0 Step -1
             If cWindows(i) IsNot Nothing Then
                 If cWindows(i).frm IsNot Nothing Then
                     If cWindows(i).frm.IsDisposed Then
