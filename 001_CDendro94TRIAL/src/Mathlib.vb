@@ -366,9 +366,9 @@ err_:
             Next i
         End If
 
-        If isZero < lastIx Then
+        If isZero <= lastIx Then
             Dim mi As Single = arr(isZero)
-            Dim mx As Single = arr(firstIx)
+            Dim mx As Single = arr(isZero)
             ' this one performs faster than Max(), Min(), for big arrays (Bmp.)
             For i As Integer = firstIx To lastIx
                 If (Not ignoreZero) Or (arr(i) <> 0) Then
@@ -450,7 +450,7 @@ L0:
         ' At most nine digits are used, so highNumber = 10^9 - 1 still fits an Integer.
         nextToLast = Math.Min(nextToLast, 9)
         frontString = Mid(t, 1, t.Length - nextToLast)
-        lowNumber = CInt(Mid(t, i))
+        lowNumber = CInt(Mid(t, t.Length - nextToLast + 1))
         ' highNumber is the largest number with as many digits as the number found. Example:
         ' "abc0042" gives frontString "abc", lowNumber 42, highNumber 9999.
         highNumber = CInt(10 ^ (nextToLast) - 1)
@@ -1283,9 +1283,11 @@ err_:
         G.SmoothingMode = Drawing2D.SmoothingMode.HighQuality
         G.FillPath(brush, gPath)
 
-        gPath.Dispose()
-
 err_:
+        If gPath IsNot Nothing Then gPath.Dispose()
+        If matrix IsNot Nothing Then matrix.Dispose()
+        If afnt IsNot Nothing Then afnt.Dispose()
+        If G IsNot Nothing Then G.Dispose()
     End Sub
 
     Public Sub drawTRIALVersionOverImage(ByVal img As Drawing.Image)
@@ -1417,12 +1419,17 @@ err_:
                 Dim streamWriter As IO.StreamWriter = process.StandardInput
                 Dim StreamReader As IO.StreamReader = process.StandardOutput
                 Dim StreamError As IO.StreamReader = process.StandardError
+                Dim outText As System.Threading.Tasks.Task(Of String) = StreamReader.ReadToEndAsync()
+                Dim errText As System.Threading.Tasks.Task(Of String) = StreamError.ReadToEndAsync()
 
-                ' Output is read only after the process has ended. A process still running after
-                ' 15 seconds is killed and the call returns False.
+                ' Output is collected while the process runs and parsed after it has ended. A
+                ' process still running after 15 seconds is killed and the call returns False.
                 process.WaitForExit(15000) ' (Utilizes At most 15 seconds for "process" to run)
                 If Not process.HasExited Then
                     process.Kill()
+                    StreamReader.Close()
+                    StreamError.Close()
+                    process.Dispose()
                     Return False
                 ElseIf process.HasExited AndAlso process.ExitCode = 0 Then
                     Try
@@ -1430,9 +1437,10 @@ err_:
                         ' full.
                         buffStr = New String(19) {}
                         Dim strLine As String = ""
+                        Dim outLines As New IO.StringReader(outText.Result)
                         Dim k As Integer = -1
                         Do
-                            strLine = StreamReader.ReadLine()
+                            strLine = outLines.ReadLine()
                             ' gotData turns True after the first ReadLine even if no line is kept.
                             ' In that case the call returns True and result is left as the caller
                             ' passed it.
@@ -1460,6 +1468,7 @@ err_:
                 StreamReader.Close()
                 StreamError.Close()
             End If
+            process.Dispose()
             Return gotData
         Catch ex As Exception
             errMsg = "Could not run " & executableName & " " & param
