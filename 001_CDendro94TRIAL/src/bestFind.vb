@@ -60,7 +60,8 @@ Friend Class bestFind
                 lowestPossibleYearEver = -highOffset - refLng
             End If
             ' One for each year ( + 1)
-            checkWidth = highestPossibleYearEver - lowestPossibleYearEver + 1
+            ' With no checked member the arrays are left empty.
+            checkWidth = Math.Max(highestPossibleYearEver - lowestPossibleYearEver + 1, -1)
         End With
 
         ' ReDim takes an upper bound, so each array has checkWidth + 1 slots.
