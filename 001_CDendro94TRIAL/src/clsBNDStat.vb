@@ -35,7 +35,7 @@ Friend Class clsBNDStat
     Private meanCorrValue(2, BNDLng) As Single
     ''' <summary>
     ''' Row 1 counts best matches by the best-to-next-best gap, row 2 next-best matches by the
-    ''' next-best-to-third gap. meanCorrValue holds score sums until BNDiffInfo divides them.
+    ''' next-best-to-third gap. meanCorrValue holds score sums; BNDiffInfo divides them into a local copy.
     ''' </summary>
     Private BNDiffIntvCount(2, BNDLng) As Integer
     Private highestCorrValue(2, BNDLng) As Single
@@ -317,8 +317,8 @@ Friend Class clsBNDStat
             szMinOverlapLine = "  Shortest block used: " & shortestBlock.ToString
         End If
 
-        ' Both tables are built before the sort test. The in-place averaging in each therefore
-        ' runs on every call, whether the table is printed or not.
+        ' Both tables are built before the sort test. The
+        ' averaging in each therefore runs on every call, whether the table is printed or not.
         Dim BNDiffInfo As String = Me.BNDiffInfo
         Dim CorrInfo As String = Me.CorrInfo
         corrStatInfo = hd & System.Environment.NewLine _
@@ -330,13 +330,14 @@ Friend Class clsBNDStat
 
     End Function
     ''' <summary>
-    ''' Turns the sums in meanCorrValue into means in place, so after a report the array no longer
+    ''' Turns the sums in meanCorrValue into means in a local copy, so after a report the array still
     ''' holds sums. On any runtime error the function jumps to Stop_Renamed and returns the
     ''' unassigned result, Nothing.
     ''' </summary>
     Private Function BNDiffInfo() As String
         Dim accCount(BNDLng) As Integer
         Dim isTrue(2, BNDLng) As Boolean
+        Dim meanCorr(2, BNDLng) As Single
 
         Dim ixRow As Short
         Dim ixCol As Short
@@ -344,11 +345,11 @@ Friend Class clsBNDStat
         On Error GoTo Stop_Renamed
         If Me.blockstested = 0 Then Return ""
 
-        'set meanCorrValue
+        'set meanCorr
         For ixRow = 1 To 2
             For ixCol = 1 To BNDLng
                 If Me.BNDiffIntvCount(ixRow, ixCol) > 0 Then
-                    Me.meanCorrValue(ixRow, ixCol) = Me.meanCorrValue(ixRow, ixCol) / Me.BNDiffIntvCount(ixRow, ixCol)
+                    meanCorr(ixRow, ixCol) = Me.meanCorrValue(ixRow, ixCol) / Me.BNDiffIntvCount(ixRow, ixCol)
                     isTrue(ixRow, ixCol) = True
                 End If
             Next ixCol
@@ -401,7 +402,7 @@ Friend Class clsBNDStat
         cmt = cmt & System.Environment.NewLine & Mathlib.frontFill("MeanCorrValue", leftCol, " "c)
         For ixCol = 1 To BNDLng
             If isTrue(1, ixCol) Then
-                cmt = cmt & Mathlib.frontFill(Mathlib.CRound(Me.meanCorrValue(1, ixCol), 2), 7, " "c)
+                cmt = cmt & Mathlib.frontFill(Mathlib.CRound(meanCorr(1, ixCol), 2), 7, " "c)
             Else
                 cmt = cmt & noValue
             End If
@@ -436,7 +437,7 @@ Friend Class clsBNDStat
         cmt = cmt & System.Environment.NewLine & Mathlib.frontFill("MeanCorrValue", leftCol, " "c)
         For ixCol = 1 To BNDLng
             If isTrue(2, ixCol) Then
-                cmt = cmt & Mathlib.frontFill(Mathlib.CRound(Me.meanCorrValue(2, ixCol), 2), 7, " "c)
+                cmt = cmt & Mathlib.frontFill(Mathlib.CRound(meanCorr(2, ixCol), 2), 7, " "c)
             Else
                 cmt = cmt & noValue
             End If
@@ -500,12 +501,13 @@ Friend Class clsBNDStat
 Stop_Renamed:
     End Function
     ''' <summary>
-    ''' Divides the meanBNDiffValue sums by their counts in place, as BNDiffInfo does. Any runtime
+    ''' Divides the meanBNDiffValue sums by their counts into a local copy, as BNDiffInfo does. Any runtime
     ''' error ends at Stop_Renamed with a Nothing result.
     ''' </summary>
     Private Function CorrInfo() As String
         Dim accCount(CorrLng) As Integer
         Dim isTrue(CorrLng) As Boolean
+        Dim meanBNDiff(CorrLng) As Single
         Dim iy As Short
         Dim cmt As String
         Dim percIntBest As String
@@ -517,7 +519,7 @@ Stop_Renamed:
 
         For iy = 1 To CorrLng
             If Me.corrIntvCount(iy) > 0 Then
-                Me.meanBNDiffValue(iy) = Me.meanBNDiffValue(iy) / Me.corrIntvCount(iy)
+                meanBNDiff(iy) = Me.meanBNDiffValue(iy) / Me.corrIntvCount(iy)
                 isTrue(iy) = True
             End If
         Next iy
@@ -606,7 +608,7 @@ Stop_Renamed:
         cmt = cmt & System.Environment.NewLine & Mathlib.frontFill("MeanBNDiffValue", leftCol, " "c)
         For iy = 1 To CorrLng
             If isTrue(iy) Then
-                cmt = cmt & Mathlib.frontFill(Mathlib.CRound(Me.meanBNDiffValue(iy), 2), 7, " "c)
+                cmt = cmt & Mathlib.frontFill(Mathlib.CRound(meanBNDiff(iy), 2), 7, " "c)
             Else
                 cmt = cmt & noValue
             End If
