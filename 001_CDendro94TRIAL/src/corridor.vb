@@ -334,7 +334,7 @@ L0:
                     extraRimUp_Start += 1
 
                 ElseIf extraRimLow_Start < filledInRings And _
-                        ceiledRW(ix) < corridorTrend(ix) Then
+                        ceiledRW(ix) > 0 And ceiledRW(ix) < corridorTrend(ix) Then
                     firstDevi_Low += corridorTrend(ix) - ceiledRW(ix)
 
                     extraRimLow_Start += 1
@@ -352,7 +352,7 @@ L0:
                     extraRimUp_End += 1
 
                 ElseIf extraRimLow_End < filledInRings And _
-                       ceiledRW(ix) < corridorTrend(ix) Then
+                       ceiledRW(ix) > 0 And ceiledRW(ix) < corridorTrend(ix) Then
                     lastDevi_Low += corridorTrend(ix) - ceiledRW(ix)
 
                     extraRimLow_End += 1
