@@ -344,6 +344,7 @@ Module deTrendDef
             'First check if setup is needed and changed
             If (myRingchain.last_HeavyDetrendParameters Is Nothing) OrElse parameters.p_heavyDetrendParameters.changedParam(myRingchain.last_HeavyDetrendParameters) Then
                 doSetup = True
+                deTrendedRwidth = Nothing
             End If
             ' Stored so the next call can compare against the parameters used now.
             myRingchain.last_HeavyDetrendParameters = parameters.p_heavyDetrendParameters.getcopy(myRingchain.last_HeavyDetrendParameters)
