@@ -168,6 +168,7 @@ Partial Friend Class decadalFile
             currentSampleNumber = foundIx
             ret_realName = sampleId(currentSampleNumber)
             ret_Comment = sample(foundIx).Comment
+            ret_WithLatewood = sample(foundIx).withLateWood
             openSampleName = True
         End If
 err_:
@@ -988,7 +989,7 @@ err_:
                                 ' filled. For example, if fYear is 1900 with 10 rings and 1920 is
                                 ' found instead of 1910, tMultip becomes -10. After 20 rings the
                                 ' next expected year is 1900 + 20 + 10 = 1930.
-                                tMultip = diffYears - firstYear
+                                tMultip = tMultip + diffYears - firstYear
                             Case MsgBoxResult.Cancel
                                 cancelled = True
                                 toldUser = True
