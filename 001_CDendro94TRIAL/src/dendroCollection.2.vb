@@ -622,8 +622,8 @@ MemSpecIsBad:
     End Function
 
     ''' <summary>
-    ''' Shifts all enabled members so the smallest offset becomes 0. Disabled members are neither
-    ''' used for the minimum nor shifted. yearDated drops by the same amount, so every member keeps
+    ''' Shifts all enabled members so the smallest offset becomes 0. Disabled members are not used
+    ''' for the minimum and are shifted only when the collection is dated. yearDated drops by the same amount, so every member keeps
     ''' its absolute years. Example: offsets 5 and 8 with yearDated 1990 become 0 and 3 with
     ''' yearDated 1985.
     ''' </summary>
@@ -649,7 +649,7 @@ MemSpecIsBad:
 
         For ix = 1 To Me.actualMembers
             With Me.members(ix)
-                If Not .disabled Then
+                If Not .disabled Or Me.dated Then
                     .offset = .offset - minOffset
                 End If
             End With
