@@ -404,6 +404,7 @@ ErrorExit:
         Exit Function
 
 ErrorRoutine:
+        Resume ErrorExit
     End Function
     ''' <summary>
     ''' Lists members by their correlation at the collection's set dating rather than at each
