@@ -313,7 +313,7 @@ err_:
             samples = 0
             'Another member was found not previously added to a family!
             SEARCHOffset = members(dataStemFound).offset 'init the offset
-            j = 0
+            j = members(dataStemFound).offset + members(dataStemFound).years
 
             ' Earlier indices are already disconnected, so scanning from dataStemFound finds the
             ' whole family.
@@ -327,11 +327,12 @@ err_:
                         'Find first year this family was set to be included
                         SEARCHOffset = Min(SEARCHOffset, .offset)
                         ' j becomes the summed stem's length. It covers ix + years for every
-                        ' sample only while the smallest offset is not negative.
+                        ' sample once the smallest offset is subtracted below.
                         j = Max(j, .offset + .years)
                     End If
                 End With
             Next i
+            j = j - SEARCHOffset
             ' A lone sample is written unchanged, and only in all-data mode. Otherwise it is just
             ' consumed.
             If samples = 1 Then
@@ -458,7 +459,7 @@ err_:
                     Else
                         wasAdded = wasAdded + 1
                         If member.coreId <> coreIdFound Then
-                            longestcoreId = longestcoreId & "" & coreId & " -> " & coreIdFound & vbCrLf
+                            longestcoreId = longestcoreId & "" & member.coreId & " -> " & coreIdFound & vbCrLf
                         End If
 
                         If fType = fileTypeT.HEIDELBERG Then first = True
@@ -707,9 +708,9 @@ err_:
 
         coreId = getLongestMemberIdent(member, memberIdent, fType)
 
-        ' The collection dating always decides the written years, even when the sample's own
-        ' dating differs.
-        rc.yearDated = Me.yearDated - member.offset
+        ' When the collection is dated, its dating decides the written years, even when the
+        ' sample's own dating differs.
+        If Me.dated Then rc.yearDated = Me.yearDated - member.offset
         rc.dated = True
 
         If fType = fileTypeT.TABULARFORMAT Or fType = fileTypeT.MARKERFORMAT Then
@@ -771,6 +772,7 @@ err_:
 
         If dateKey <> "" Then
             PrintLine(file, dateKey)
+            writeEncodedInfo = True
         End If
 
 err_:
