@@ -80,10 +80,12 @@ Partial Friend Class dendroCollection
         End If
         samMC = dated
         If useOneRef And mdiDendro.refChain Is Nothing Then
+            Call treelib.setNoTabMessage(False)
             Exit Sub
         End If
         ' checking for best misMatches requires one reference and a block check
         If saveBestMisMatch And (Not useOneRef Or Not blockCheck) Then
+            Call treelib.setNoTabMessage(False)
             Exit Sub
         End If
         If saveBestMisMatch Then ReDim bestPosCorrOfRef(mdiDendro.refChain.years())
@@ -108,6 +110,7 @@ Partial Friend Class dendroCollection
         Call stepJobCount(prgBar, lblTimeLeft)
         If Not normalize(False, 1, False, True, False, False) Then
             mcTempInfo = "Could not normalize any data!"
+            MsgBox(mcTempInfo)
             GoTo noCorrelation
         End If
         noInCollection = goodMembers()
@@ -265,6 +268,7 @@ Partial Friend Class dendroCollection
                         Else
                             tmpMb.blocked = True
                         End If
+                        bnActive = False
                         If normalizeMembers(False, 1, False, True, useFileDateForNew, False, False, cancelCommand) Then
                             refChainToUse = myRingchain
                             bnActive = True
@@ -311,7 +315,7 @@ Partial Friend Class dendroCollection
                                         argTT = Mathlib.CRound(.TTest(), treelib.selectorsGlobal(treelib.p_sortBy).decimals(1))
                                         Call updateTT_Column(members(k_first), argTT)
                                     End If
-                                    If treelib.selectorsGlobal(treelib.p_sortBy)(1) Or treelib.selectorsGlobal(treelib.p_sortBy)(1) Then
+                                    If treelib.selectorsGlobal(treelib.p_sortBy)(0) Or treelib.selectorsGlobal(treelib.p_sortBy)(1) Then
                                         argOVL = .overlap.ToString
                                         Call updateOVL_Column(members(k_first), argOVL)
                                         If newEnter <> "" Then
