@@ -168,6 +168,8 @@ badEnd:
 eh:
         MsgBox("CDendro could not carry out that command." & vbCrLf & _
             "The error message was: " & Err.Description)
+        closeJobCount(prgBar, lblTimeLeft)
+        Resume badEnd
 
     End Function
 
