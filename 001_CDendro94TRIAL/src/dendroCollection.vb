@@ -354,8 +354,8 @@ errHand:
         ' If no member qualifies, these sentinels reach the header unchanged.
         newFromOffs = -99999
         newToOffset = 99999
-        frm.checkedMembers = 0
         If Not frm Is Nothing Then
+            frm.checkedMembers = 0
             If Actualmembers > 0 Then
                 Dim c As Integer
                 Dim m As memberFile
@@ -605,6 +605,7 @@ errHand:
                                         With members(j)
                                             If .stemNumber = numberOfUniqueStems Then
                                                 If j <> lowestJ Then .sameStem = True
+                                                .membersOfSameStem = mbrCount
                                                 .familyId = stemFamiliyName
                                             Else
                                                 If .stemNumber = 0 Then
@@ -851,9 +852,13 @@ errHand:
 cancel:
         inUse = False
         useWaitCursorReset()
+        If Not frm Is Nothing AndAlso frm.formInfo.IAmLoaded Then
+            frm.lstSamplesItemCheckBlock = False
+            frm.LstVSamples.Visible = True
+        End If
 
-        ' Returns False when cancelled or when the form has been unloaded.
-        updateListView = Not cancelCommand And frm.formInfo.IAmLoaded
+        ' Returns False when cancelled, on an error, or when the form has been unloaded.
+        updateListView = Not cancelCommand And Err.Number = 0 AndAlso (frm Is Nothing OrElse frm.formInfo.IAmLoaded)
     End Function
     Public Sub updateListViewScale()
 
