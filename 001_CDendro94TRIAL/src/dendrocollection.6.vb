@@ -464,7 +464,7 @@ err_Renamed:
             End With
         Next
         FileClose(k1)
-        frm.formInfo.unSaved = False
+        If Not frm Is Nothing Then frm.formInfo.unSaved = False
         ' False whenever inactive members exist, even if they were included.
         allWasWritten = Not hasInactive
         Return True
