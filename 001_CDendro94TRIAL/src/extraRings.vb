@@ -308,7 +308,7 @@ err_:
                                      extraPar, _
                                      actualOverlap, _
                                      theQuality_)
-            corrArr(4) = theSelector.qualityOfSideMatch(theQuality_, +1, blockLng)
+            corrArr(4) = theSelector.qualityOfSideMatch(theQuality_, +2, blockLng)
 
         End If
 
