@@ -316,7 +316,7 @@ Class formInfoCollection
         Dim commentLine As String = ""
         coll = myCollection()
         Dim firstLineOnly As Boolean = False
-        If Not coll Is Nothing Then
+        If Not coll Is Nothing AndAlso Not coll.decHeader Is Nothing Then
             ' Only the first line of the header comment is returned.
             commentLine = line1Of(coll.decHeader.comment)
         End If
