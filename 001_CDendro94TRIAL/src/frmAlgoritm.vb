@@ -26,6 +26,7 @@ Friend Class frmAlgoritm
     Const collec_BlockDistConst As Integer = 20
     Private cancelled As Boolean
     Private disableCHKSettings As Boolean = False
+    Private resetAcceptDistance As Boolean = False
 
     ''' <summary>
     ''' 13 entries, one per selector index 0..12. The sizes here, and the hard-coded 0 To 12 loops,
@@ -120,7 +121,7 @@ Friend Class frmAlgoritm
         collec_BlockLng = collec_BlockLngConst
         collec_BlockDist = collec_BlockDistConst
         CCBNDIFF = 0
-        p_acceptDistance = 0
+        resetAcceptDistance = True
         _selectorDisplaySettings = selectorDisplaySettingsDefault(setSmall)
         sortBy = p_SORTBYDEFAULT
         corrStdDevEnable = False
@@ -325,6 +326,7 @@ L0:
         offsetToAsDated_Lookfor = p_offsetToAsDated_LookFor
         CCBNDIFF = p_CCBNDIFF
         sortBy = p_sortBy
+        resetAcceptDistance = False
 
     End Sub
 
@@ -347,6 +349,7 @@ L0:
         p_collec_BlockLng = collec_BlockLng
         p_collec_BlockDist = collec_BlockDist
         p_CCBNDIFF = CCBNDIFF
+        If resetAcceptDistance Then p_acceptDistance = 0
         p_sortBy = sortBy
         p_stdDevCutoffPeaks = stdDevCutoffPeaks
         exportSelectorDisplaySettings(_selectorDisplaySettings)
@@ -549,7 +552,7 @@ L0:
         End If
         Dim word As String = ""
         Dim ix As Integer = 1
-        Do While ix < s.Length
+        Do While ix <= s.Length
             ' getword advances ix past the word it returns. Without that the loop would not end.
             word = getword(s, ix)
             If Not aNumber(word) Or Not isDigits(word) Then
