@@ -336,6 +336,8 @@ Friend Class frmCCSpec
 
         lblSortByN.Text = NBestForSort.ToString
         chkSortByTTest.Checked = sortByTTestSelected
+        chkIncludeSortkey.Checked = includeSortKey
+        txtMinOverlap.Text = minOverlapForDisplay.ToString
 
         chkFramedMatrix.Checked = framedMatrixFormat
         chkUseChocolateColor.Checked = useChocolateColor
@@ -400,7 +402,7 @@ Friend Class frmCCSpec
             _groupsAre = _groupsAre & "Overlap"
             tex2 = tex2 + 1
         End If
-        If showBNDiff Then
+        If _showBNDiff() Then
             If tex2 > 0 Then
                 _groupsAre = _groupsAre & ", "
             End If
