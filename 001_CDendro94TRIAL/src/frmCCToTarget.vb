@@ -337,7 +337,7 @@ Friend Class frmCCToTarget
             reply = reply & "Overlap"
             groupCount = groupCount + 1
         End If
-        If showBNDiff Then
+        If _showBNDiff() Then
             If groupCount > 0 Then
                 reply = reply & ", "
             End If
