@@ -84,8 +84,11 @@ Friend Class frmClearProperties
                 clearSomeProperties(myCollection, chk)
             End If
 
-            ' Boxes are removed so the next call rebuilds them for that collection.
+            ' Boxes are removed and disposed so the next call rebuilds them for that collection.
             targetPanel.Controls.Clear()
+            For ii As Integer = 1 To chk.Length - 1
+                chk(ii).Dispose()
+            Next
         End If
 
     End Sub
