@@ -296,7 +296,7 @@ badExit:
 		If myCollection.goodMembers() = 0 And _
 			frmAddSpec.withBlockChecking() = True Then
 			If MsgBoxResult.Cancel = _
-				MsgBox("You have to do the blockchecking ""by hand"" for the first two samples added together!") Then _
+				MsgBox("You have to do the blockchecking ""by hand"" for the first two samples added together!", MsgBoxStyle.OkCancel) Then _
 				Exit Sub
 		End If
 
@@ -513,7 +513,9 @@ badExit:
 	Private Sub cmdOpenMembers_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdOpenMembers.Click
 		On Error GoTo badExit
 		openSelectedMembers()
+		Exit Sub
 badExit:
+		MsgBox("cmdOpenMembers_Click: " & Err.Description)
 	End Sub
 
 	Public Sub openSelectedMembers()
@@ -552,6 +554,7 @@ badExit:
 
 		If Not computing Then
 			computing = True
+			On Error GoTo badExit
 
 			Dim memberOffset As Integer
 			Dim memberPath As String = ""
@@ -572,6 +575,7 @@ badExit:
 			End If
 			For memberCounter As Integer = 0 To memberArr.Length - 1
 				member = memberArr(memberCounter)
+				warningDiffDatingString = ""
 				If myCollection.findMember(member, memberOffset, memberPath, memberName, offset, memberComment) Then ' found ok!
 					' Returns True when the sample is already open. In that case nothing is loaded
 					' again and no dating or offset is applied.
@@ -653,6 +657,10 @@ badExit:
 				End If
 			Next
 			mdiDendro.enableMenues()
+			computing = False
+			Exit Sub
+badExit:
+			MsgBox("openMembers: " & Err.Description)
 			computing = False
 		End If
 	End Sub
