@@ -70,6 +70,10 @@ Partial Friend Class frmCollection
                     Else
                         returnVal = 0
                     End If
+                Else
+                    returnVal = System.String.Compare(
+                        str1,
+                        str2, True, System.Globalization.CultureInfo.InvariantCulture)
                 End If
             ElseIf col > 0 And isInteger(pielistX, intX) And isInteger(pielistY, intY) Then
                 ' Column 0 never reaches this branch, so it always compares as text.
