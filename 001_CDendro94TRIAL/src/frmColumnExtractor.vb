@@ -407,7 +407,7 @@ L0:
             End If
         End If
 
-        Dim scalefactor As Double = 0
+        Dim scalefactor As Double = 1
 
         If Me.txtScaleFactor.Text <> "" Then
             If isIntOrFloatPosOrNeg(Me.txtScaleFactor.Text) Then
@@ -523,6 +523,7 @@ L0:
         Return True
 
 L0:
+        If outf <> 0 Then FileClose(outf)
         MsgBox("Error description: " & Err.Description)
     End Function
     Private Sub rdSeparator_CheckedChanged(ByVal sender As Object, ByVal e As System.EventArgs) Handles rdSeparatorComma.CheckedChanged, rdSeparatorTab.CheckedChanged, rdSeparatorSpace.CheckedChanged
