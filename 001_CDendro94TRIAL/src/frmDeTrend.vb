@@ -152,7 +152,11 @@ Friend Class frmDeTrend
             ''Since we have loaded updatedMsg from originalMsg (in getDetrendingData) we
             ''are now displaying the original settings
             ''The order to use is given by originalMsg.orderToUse
-            lblOrder.Text = .orderToUse.ToString
+            If .orderToUse = -1 Then
+                lblOrder.Text = ""
+            Else
+                lblOrder.Text = .orderToUse.ToString
+            End If
 
             If .detrendCurveToShow <> eDETRENDED.eNODETREND Then
                 chkShowDetrendingCurve.Checked = True
@@ -173,6 +177,8 @@ Friend Class frmDeTrend
             If (doUseForNormalization) Then
                 chkUseForNormalization.Checked = True
                 .sameDeTrendForNormalization = True
+            Else
+                chkUseForNormalization.Checked = False
             End If
         End With
         Me.Owner = mdiDendro
@@ -202,7 +208,7 @@ Friend Class frmDeTrend
 
         ' The dialog edits a copy. _originalMsg stays untouched so that Cancel can restore it.
         _updatedMsg.copyFrom(_originalMsg)
-        cancelled = False
+        cancelled = True
 
         'Closes the setting parameters dialog - if set
         frmSetHeavyDetrend.Close()
@@ -297,6 +303,7 @@ Friend Class frmDeTrend
 
             'mark corrQuality's as obsolete before saying that the form is OK!
             _myRingChain.frm.markCorrQualityDataAsObsolete()
+            cancelled = False
             Me.Close()
         End If
     End Sub
