@@ -22,6 +22,7 @@ Friend Class frmEditHdInfo
 			originalSettings = _decHdr.encodeAsKeyedInfo(True)
 		End If
 		
+		If _decHdr Is Nothing Then Return False
 		' This runs after the snapshot, so any header change it makes counts as a change at 558
 		' and is undone on Cancel.
 		myCollection.tryUpdateStartAndEndYearOfHeader(yearUpdate)
