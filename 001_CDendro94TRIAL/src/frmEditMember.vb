@@ -208,6 +208,7 @@ errHandler:
         ' closes.
         originalComment = member.decHeader.encodeAsKeyedInfo(True)
         originalOffset = CStr(member.offset)
+        currentOffset = member.offset
         originalNewId = member.newCoreId
         startingDisplay = True
         pressedOK = False
@@ -271,6 +272,7 @@ errHandler:
     Public Function getEditedComment(ByVal sampleId As String, ByVal decHdr As clsTextBlock) As Boolean
         currentDecHeader = decHdr
         originalComment = decHdr.encodeAsKeyedInfo(True)
+        idToShow = sampleId
         startingDisplay = True
         pressedOK = False
         '
@@ -290,6 +292,9 @@ errHandler:
             Call decHdr.decodeKeyedInfoAndComments(txtComment.Text)
             ' Both sides are re-encoded, so only a change in content counts, not in layout.
             If decHdr.encodeAsKeyedInfo(True) <> originalComment Then getEditedComment = True
+        Else
+            Call decHdr.clearPropertyvalues()
+            Call decHdr.decodeKeyedInfoAndComments(originalComment)
         End If
         '
     End Function
