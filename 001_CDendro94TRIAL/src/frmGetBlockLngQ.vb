@@ -138,7 +138,7 @@ Public Class frmGetBlockLngQ
                 txtOverlap.Text = Math.Min(localBlockOverlap, blockSize).ToString
                 txtOverlap.Enabled = True
             Else
-                chkBlockLngAsMinOverlap.Checked = False
+                chkBlockLngAsMinOverlap.Checked = True
             End If
         Else
             txtOverlap.Enabled = False
