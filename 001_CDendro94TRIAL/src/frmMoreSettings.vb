@@ -152,8 +152,8 @@ Friend Class frmMoreSettings
         s = getParameter(pNameT.eCOUNTONLYMATCHESGE)
         If s <> "" AndAlso isIntOrFloat(s) Then
             CountOnlyMatchesGE = CVal(s)
-            ' A stored value below 2, or 70 and above, is ignored and the current value kept.
-            If CountOnlyMatchesGE >= 2 And CountOnlyMatchesGE < 70 Then
+            ' A stored value below 1, or above 90, is ignored and the current value kept.
+            If CountOnlyMatchesGE >= 1 And CountOnlyMatchesGE <= 90 Then
                 p_CountOnlyMatchesGEX = CountOnlyMatchesGE
             End If
         End If
