@@ -55,6 +55,9 @@ Friend Class frmMsg
         Dim space As Integer
 
         resetForOrigVersion()
+        ' Set initial left and top position
+        leftPos = x
+        topPos = y
         ' Cancel is preset so that closing by the title bar counts as cancel; every button handler
         ' except Cancel clears it.
         Me._cancel = True
@@ -117,8 +120,10 @@ Friend Class frmMsg
         Me.Text = title
         ' A topmost dialog gets no owner; otherwise it is owned by mdiDendro.
         If makeTopMost = True Then
+            Me.Owner = Nothing
             Me.TopMost = True
         Else
+            Me.TopMost = False
             Me.Owner = mdiDendro
         End If
         Me.ShowDialog()
@@ -178,6 +183,7 @@ Friend Class frmMsg
         ' Now make it visible or modal:
         Me.Text = title
 
+        Me.TopMost = False
         Me.Owner = mdiDendro
 
         Me.ShowDialog()
