@@ -232,7 +232,7 @@ L0:
             Dim goHere As String = Me.linkAddress
             ' A relative link is joined to frmAbout.webServer with exactly one slash, whether or
             ' not either part already has one there.
-            If Not goHere.StartsWith("http://") Then
+            If Not goHere.StartsWith("http://") AndAlso Not goHere.StartsWith("https://") Then
                 If Mid(goHere, 1, 1) = "/" Then goHere = Mid(goHere, 2)
                 Dim server As String = frmAbout.webServer
                 If Mid(server, server.Length, 1) = "/" Then server = Mid(server, 1, server.Length - 1)
@@ -244,11 +244,12 @@ L0:
             ' nothing, yet the form still closes.
             If Uri.TryCreate(goHere, UriKind.Absolute, target) AndAlso _
                (target.Scheme = Uri.UriSchemeHttp OrElse target.Scheme = Uri.UriSchemeHttps) Then
-                Dim aProcess As New System.Diagnostics.Process()
+                Using aProcess As New System.Diagnostics.Process()
                 aProcess.StartInfo.FileName = target.AbsoluteUri
                 aProcess.StartInfo.UseShellExecute = True
                 aProcess.Start()
                 aProcess.Refresh()
+                End Using
             End If
             Me.Close()
 
