@@ -153,8 +153,8 @@ Class frmOpenAsFileType
         ' ticked before Ok.
         If withRememberCheck Then
             remember = False
-            chkRemember.Checked = False
         End If
+        chkRemember.Checked = False
         ' Preselect the previous choice, but only if that button is part of the set shown now.
         If last_rdButtonCheckedIx >= 0 Then
             If setVisible(last_rdButtonCheckedIx) Then _
@@ -315,7 +315,9 @@ Class frmOpenAsFileType
         ftype = say_ftype(filename)
         Return True
 extensionNotUnambigous:
-        If extension_Remembered(filename, ftype) Then
+        Dim rememberedType As fileTypeT = ftype
+        If extension_Remembered(filename, rememberedType) AndAlso isCollectionFormat(rememberedType) Then
+            ftype = rememberedType
             Return True
         End If
         Dim labelText As String
@@ -333,6 +335,14 @@ extensionNotUnambigous:
         extract_result(filename, bindCollectionExtensionTo_FileFormat, ftype)
         _skipOption = False
 
+    End Function
+
+    Private Function isCollectionFormat(ByVal fType As fileTypeT) As Boolean
+        setup()
+        For j As Integer = ixOfFirstCollectionType To maxIxOf_CollectionFormats
+            If CType(rd_button(j).Tag, fileTypeT) = fType Then Return True
+        Next
+        Return False
     End Function
 
     Private Sub extract_result(ByVal filename As String, ByRef result As Boolean, ByRef fType As fileTypeT)
