@@ -365,11 +365,11 @@ L0:
 		slidRelRWHeight = trbRelRWHeight.Value
 		slidRelDWHeight = trbRelDWHeight.Value
 		withYears = chkWithYears.CheckState = System.Windows.Forms.CheckState.Checked
-		' A non-numeric entry raises an error that ends this routine, and the fields after it are
-		' not read.
-		yearGap = CInt(txtYearsGap.Text)
+		' A non-numeric entry keeps the gap value already held, and the fields after it are
+		' still read.
+		If IsNumeric(txtYearsGap.Text) Then yearGap = CInt(txtYearsGap.Text)
 		If yearGap <= 0 Then yearGap = 25
-		indexGap = CInt(txtIndexGap.Text)
+		If IsNumeric(txtIndexGap.Text) Then indexGap = CInt(txtIndexGap.Text)
 		' Here a gap of zero is kept; only a negative gap falls back to 10.
 		If indexGap < 0 Then indexGap = 10
 		p_scaleForRWStdDev = chkScaleForRWStdDev.CheckState = System.Windows.Forms.CheckState.Checked
