@@ -112,6 +112,9 @@ Partial Friend Class frmRenamePropertyKeys
         ' the dialog stays open.
         Me.ShowDialog()
         ' the rest is done in OK - button - code: cmdOK_Click
+        For c As Integer = targetPanel.Controls.Count - 1 To 0 Step -1
+            targetPanel.Controls(c).Dispose()
+        Next c
         targetPanel.Controls.Clear()
 
     End Sub
