@@ -308,6 +308,7 @@ ErrHandler:
         ' The GoTo ErrHandler paths skip this call and only reset the wait cursor.
         mdiDendro.enableMenues()
 ErrHandler:
+        If Err.Number <> 0 Then MsgBox("Failed to reload!" & vbCrLf & Err.Description)
         useWaitCursorReset()
     End Sub
 	Private Sub rdSeasonFull_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles rdSeasonFull.CheckedChanged
@@ -603,6 +604,7 @@ ErrHandler:
                 'The goal is to search the best alignment in the immediate area around the doted point while trying to increase maximal accumulated qualities:
                 Dim tmpLeft, tmpMatch, tmpRight As Integer
                 Dim qualityVariation As Single
+                Dim offsetKnown As Boolean = False
                 tmpLeft = 0
                 tmpRight = 0
                 qualityVariation = 0
@@ -623,6 +625,7 @@ ErrHandler:
                     ElseIf rightQuality.TTest > leftQuality.TTest Then
                         rightOffset = rightOffset + 1
                     End If
+                    offsetKnown = True
                     myRingchain.corrAndTTestId = myRingchain.corrAndTTestId + 1
                 End If
                 ' A zero ring is tried first. Only a remove request that this cannot serve goes on
@@ -637,7 +640,7 @@ ErrHandler:
                         MsgBox("To remove a ring in a season wood data file you might edit your data in a .wid file or" & vbCrLf & "create a collection containing the two side segments around the superfluous ring.")
                     Else
                         '20090521:
-                        Me.txtOffset.Text = CStr(rightOffset)
+                        If offsetKnown Then Me.txtOffset.Text = CStr(rightOffset)
                         ' A failed or cancelled removal falls back to leftOffset. offsetWanted is
                         ' still set, so the display is refreshed either way.
                         If Not frmRemoveNonZeroRing.removeNonZeroRing(myRingchain, CInt(tmpRingIndex)) Then
@@ -647,7 +650,7 @@ ErrHandler:
                     End If
                 End If
                 If offsetWanted Then
-                    Me.txtOffset.Text = CStr(rightOffset)
+                    If offsetKnown Then Me.txtOffset.Text = CStr(rightOffset)
                     Calc_Display_CorrCoff(True)
                     updateDrawData(True)
                     Me.formInfo.unSaved = True
