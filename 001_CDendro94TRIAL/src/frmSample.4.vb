@@ -510,7 +510,7 @@ L0:
         End If
 
         '--- Calc block cor/chi2
-        corrAtSample = myRingchain.selectors(p_sortBy).qualityOfPosGetExtendedObj(My.Forms.mdiDendro.refChain, BlockStart(1), currentOffset + BlockStart(1), BlockLng(1), n, nOverlap, False)
+        corrAtSample = myRingchain.selectors(p_sortBy).qualityOfPosGetExtendedObj(My.Forms.mdiDendro.refChain, BlockStart(1), atOffset + BlockStart(1), BlockLng(1), n, nOverlap, False)
 
         ' Each field shows the correlation of the normalized curve, then "/", then the t-test.
         txt1BlockCorr.Text = Mathlib.cround(corrAtSample.corrOfNormCurve, selectorsGlobal(p_sortBy)._displayFieldDecimals(0))
@@ -518,7 +518,7 @@ L0:
 
         txt1BlockOverlap.Text = CStr(nOverlap)
 
-        corrAtBlock = myRingchain.selectors(p_sortBy).qualityOfPosGetExtendedObj(My.Forms.mdiDendro.refChain, BlockStart(2), currentOffset + BlockStart(2), BlockLng(2), n, nOverlap, False)
+        corrAtBlock = myRingchain.selectors(p_sortBy).qualityOfPosGetExtendedObj(My.Forms.mdiDendro.refChain, BlockStart(2), atOffset + BlockStart(2), BlockLng(2), n, nOverlap, False)
         txt2BlockCorr.Text = Mathlib.cround(corrAtBlock.corrOfNormCurve, selectorsGlobal(p_sortBy)._displayFieldDecimals(0))
         txt2BlockCorr.Text &= "/" & Mathlib.cround(corrAtBlock.TTestWhenCalculated, selectorsGlobal(p_sortBy)._displayFieldDecimals(1))
         txt2BlockOverlap.Text = CStr(nOverlap)
