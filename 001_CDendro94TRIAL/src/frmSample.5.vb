@@ -433,7 +433,7 @@ L0:
             If chainDetrendMax > 0 Then
                 scaleMyYDw = ydw / chainDetrendMax
                 If refForPlotExist Then
-                    scaleRefYDw = ydw / refDetrendMax
+                    If refDetrendMax > 0 Then scaleRefYDw = ydw / refDetrendMax
                     If mdiDendro.refChainSecondary IsNot Nothing Then scaleRefSecYDw = ydw / refSecDetrendMax
                 End If
                 ' With base = ydw + min * scale, base - v * scale puts min at ydw and max at 0.
@@ -501,11 +501,18 @@ L0:
             ' The offset is kept within 3 positions beyond either end of the other curve.
             If offset > refPoints + 3 Then
                 offset = refPoints + 3
+                disableCalculationFromOffsetText = True
                 txtOffset.Text = CStr(offset)
+                disableCalculationFromOffsetText = False
+                myNPoints = Max(offset + myPoints, maxYearsOnScreen)
             ElseIf offset < -myPoints - 3 Then
                 offset = -myPoints - 3
+                disableCalculationFromOffsetText = True
                 txtOffset.Text = CStr(offset)
+                disableCalculationFromOffsetText = False
+                myNPoints = Max(refPoints - offset, maxYearsOnScreen)
             End If
+            leftMostYears = Min(0, -offset)
             ' A manual scroll keeps the scroller layout so that dragging does not reset it, unless
             ' a new maximum is explicitly requested.
             If Not manualscroll Or updateScrollerMaximum Then
