@@ -24,7 +24,8 @@ Partial Friend Class frmSample
         Dim myBgOb As BufferedGraphicsContext = BufferedGraphicsManager.Current
 
         'Allocates a graphics buffer the same size as the display.
-        Dim myBG As BufferedGraphics = myBgOb.Allocate(Me.pBox.CreateGraphics(), Me.pBox.DisplayRectangle)
+        Dim pBoxGraphics As Graphics = Me.pBox.CreateGraphics()
+        Dim myBG As BufferedGraphics = myBgOb.Allocate(pBoxGraphics, Me.pBox.DisplayRectangle)
 
         'sets a reference to the graphics buffer
         Dim g As Graphics = myBG.Graphics
@@ -120,6 +121,7 @@ Partial Friend Class frmSample
             ' Collection members are drawn by plotMultiCurves. The last argument is true unless a
             ' reference exists and its mean or deviation is shown.
             plotMultiCurves(g, myRingchain, ywidth, heightForRings, yDWBaseMy, scaleMyYDw, scaleMyYRw, xStep, myPoints, Me.plotWithWidths, (Not (refForPlotExist And (showRefMeanV Or showRefStdDev))))
+            plyMy2 = ywidth
         Else
             For i = leftYears + 1 To myPoints - 1
 
@@ -296,7 +298,7 @@ Partial Friend Class frmSample
         ' stopped.
         yearLimitReached = 0
 
-        ' plyMy2 holds the ywidth baseline set in the sample loop. This draws it across the full
+        ' plyMy2 holds the ywidth baseline set above. This draws it across the full
         ' width as the zero line of the width curves.
         If plotWithWidths And myRingchain.rings > 0 And plyMy2 < Me.pBox.Height Then
             g.DrawLine(Pens.Black, xOnDisplay(0), plyMy2, xOnDisplay(Me.pBox.Width), plyMy2)
@@ -322,7 +324,7 @@ Partial Friend Class frmSample
             ' same x as sample ring i - offset. With offset 5 and leftYears 0, reference ring 6
             ' sits above sample ring 1.
             For i = leftYears + 1 + Me.offset To refSPoint
-                If Me.plotRefYears Then printYear(g, 7, sX, i - 1, myRefChain.yearDated - i + 1, Me.brushWidthREF)
+                If Me.plotRefYears AndAlso myRefChain IsNot Nothing Then printYear(g, 7, sX, i - 1, myRefChain.yearDated - i + 1, Me.brushWidthREF)
 
                 If i > 0 And i < refPoints Then
                     'print index of ring
@@ -506,6 +508,9 @@ mistake:
             myBG.Dispose()
 
 
+        End If
+        If (Not (pBoxGraphics Is Nothing)) Then
+            pBoxGraphics.Dispose()
         End If
         busy = False
 
