@@ -37,6 +37,8 @@ Partial Friend Class frmSample
 		vLinesPenOffset = 0
 		For i = 0 To rCh.verticalLine.Length - 1
 			If Not rCh.verticalLine(i) Is Nothing Then
+                plotRingValueTexts = False
+                plotYearText = False
                 With rCh.verticalLine(i)
                     If .active AndAlso .curveType = currentCurveType Then
                         If currentCurveType = treelib.curveTypeT.RINGNORMDATA Then
@@ -79,15 +81,16 @@ Partial Friend Class frmSample
                             Else
                                 plotRingValueTexts = plotCurve_X_ofRingIx(.curveIx - useOffsetCalc, xVal)
                                 If Not mdiDendro.refChain Is Nothing Then
-                                    yearText = mdiDendro.refChain.yearDated - .curveIx + leftExtendedCurveYears + 1
+                                    If mdiDendro.refChain.dated Then
+                                        yearText = mdiDendro.refChain.yearDated - .curveIx + leftExtendedCurveYears + 1
+                                        plotYearText = True
+                                    End If
                                 Else
                                     If myRingchain.dated Then
                                         yearText = myRingchain.yearDated - .curveIx + leftExtendedCurveYears + 1
+                                        plotYearText = True
                                     End If
                                 End If
-                                ' Set even when no chain is dated, so yearText may keep the value
-                                ' from an earlier line.
-                                plotYearText = True
                             End If
                         End If
                     End If
