@@ -79,10 +79,10 @@ Partial Friend Class frmSample
             PrintLine(fnum, "All correlations calculated on ring width data which has first been transformed according to " & myRingchain.transformInfo)
             PrintLine(fnum)
 
-            ixC = 0
+            ixC = 1
             ' The year column is listed only for a dated reference. This matches the Year
             ' field that is written at the start of each data row.
-            If mdiDendro.refChain.dated Then ixC += 1 : PrintLine(fnum, "Col 1: When Offset >= 0: Growth year of that ring in the reference where the youngest ring of the sample is positioned for this comparison.") : ixC += 1
+            If mdiDendro.refChain.dated Then PrintLine(fnum, "Col 1: When Offset >= 0: Growth year of that ring in the reference where the youngest ring of the sample is positioned for this comparison.") : ixC += 1
             PrintLine(fnum, "Col " & ixC.ToString & ": Position of youngest ring of sample relative to youngest ring of reference when comparing.") : ixC += 1
             PrintLine(fnum, "Col " & ixC.ToString & ": Number of overlapping ring widths in calculation.") : ixC += 1
             For ixCol = 0 To p_maxSelectorIndex
@@ -236,7 +236,7 @@ Partial Friend Class frmSample
         updateLeftYearsByScroll(yearsPerLngCorrCurves, firstIxQ, lastIxQ, ixStart)
 
         heightToUse = pBox.Height - 27
-        Dim bg As BufferedGraphicsContext, bgGraphics As BufferedGraphics
+        Dim bg As BufferedGraphicsContext, bgGraphics As BufferedGraphics, pBoxCG As Graphics
         Dim doLocalRefresh As Boolean
 
         ' Without a Graphics passed in, drawing goes to an off-screen buffer for pBox and is
@@ -244,7 +244,8 @@ Partial Friend Class frmSample
         ' rendered here.
         If pboxG Is Nothing Then
             bg = BufferedGraphicsManager.Current
-            bgGraphics = bg.Allocate(pBox.CreateGraphics(), pBox.DisplayRectangle)
+            pBoxCG = pBox.CreateGraphics()
+            bgGraphics = bg.Allocate(pBoxCG, pBox.DisplayRectangle)
             pboxG = bgGraphics.Graphics
             doLocalRefresh = True
         End If
@@ -341,6 +342,7 @@ Partial Friend Class frmSample
         ' bgGraphics is allocated only when no Graphics was passed in, and is disposed after
         ' rendering.
         If Not bgGraphics Is Nothing Then bgGraphics.Dispose()
+        If Not pBoxCG Is Nothing Then pBoxCG.Dispose()
 
 
     End Sub
