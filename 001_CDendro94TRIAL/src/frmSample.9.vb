@@ -166,6 +166,7 @@ Partial Friend Class frmSample
             qStart = curPos + myOffsetInRef - acceptDistance
             highestCorr = -1 'initialize to a suspicously low value
             highestTt = 0 'initialize
+            highestCorrPos = -1 'no in-window reference position seen yet for this block
             For myix = refUniqueStartIx To refUniqueEndIx
 
                 If doStop Then Exit For
@@ -204,7 +205,7 @@ Partial Friend Class frmSample
 dontBother:
 
             Next myix
-            If useExternRefChain Then
+            If useExternRefChain AndAlso highestCorrPos >= 0 Then
                 ' highestCorrPos is the last in-window reference position seen for this block, so
                 ' the best misplaced value of the block is stored at its correct position.
                 highestNextBestCorr(highestCorrPos) = highestCorr
@@ -217,11 +218,14 @@ dontBother:
             prgbarCrossDiag.Visible = False
         End If
         cmdCalcNew.Text = currentButtonText
-        ' doStop is ByRef, so clearing it also clears the caller's cancel flag. A cancelled run
+        ' doStop is ByRef and left as is, so the caller can still see a cancel. A cancelled run
         ' still returns True.
-        doStop = False
         Return True
 errHand:
+        prgbarCrossDiag.Visible = False
+        If currentButtonText IsNot Nothing Then
+            cmdCalcNew.Text = currentButtonText
+        End If
         MsgBox("Program error in getUniquenessdata" & vbCrLf & Err.Description)
         Return False
     End Function
@@ -302,7 +306,8 @@ errHand:
                 Dim graph As BufferedGraphics = Nothing
                 Dim bufferedGraphicsContext As BufferedGraphicsContext
                 bufferedGraphicsContext = BufferedGraphicsManager.Current
-                graph = bufferedGraphicsContext.Allocate(Me.pBox.CreateGraphics, pBox.DisplayRectangle)
+                Dim pBoxScreenG As Graphics = Me.pBox.CreateGraphics
+                graph = bufferedGraphicsContext.Allocate(pBoxScreenG, pBox.DisplayRectangle)
                 pBoxG = graph.Graphics
                 pBoxG.Clear(White) 'select backgroundcolor
 
@@ -440,6 +445,7 @@ errHand:
                 If graph IsNot Nothing Then
                     graph.Dispose()
                 End If
+                pBoxScreenG.Dispose()
             End If
         End If
 
