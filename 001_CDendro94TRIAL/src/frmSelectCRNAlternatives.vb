@@ -109,10 +109,17 @@ Public Class frmSelectCRNAlternatives
                     RemoveHandler chk(i).CheckedChanged, AddressOf checkedChanged
                 Next
                 grpSelectTags.Controls.Clear()
+                For i = 0 To tags - 1
+                    chk(i).Dispose()
+                Next
+                chk = Nothing
                 Return usedTag
             End If
         End If
         grpSelectTags.Controls.Clear()
+        For i = 0 To tags - 1
+            chk(i).Dispose()
+        Next
         chk = Nothing
         cancel = cancelled
     End Function
