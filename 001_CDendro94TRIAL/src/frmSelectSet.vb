@@ -122,6 +122,7 @@ Public Class frmSelectSet
 
     Public Sub showSelectSet()
         If _IAmLoaded Then
+            If Me.WindowState = FormWindowState.Minimized Then Me.WindowState = FormWindowState.Normal
 
             calcPositionAsVisible()
 
