@@ -174,6 +174,7 @@ L0:
 
         ' restore old parameters
         p_heavyDetrendParameters.restoreOld()
+        doRefresh()
 
         ' close the window
         Close()
