@@ -128,7 +128,7 @@ Public Class frmTTestCalc
 
         If isDigits(txtOverlap.Text) = False Then Return False
 
-        r = CInt(txtOverlap.Text)
+        If Not Integer.TryParse(txtOverlap.Text, r) Then Return False
         ' Overlaps below 2 are rejected.
         If r < 2 Then Return False
 
