@@ -121,6 +121,8 @@ L0:
                     If colIx < columnIx Then
                         If delimitorPos > 0 Then
                             i = delimitorPos + ctrl.delimiter.Length
+                        Else
+                            Exit Function
                         End If
                     End If
                 Next
@@ -603,12 +605,14 @@ L0:
 
         FileOpen(FileNum, fileNameString, OpenMode.Output)
         PrintLine(FileNum, dataString)
-
-L0:
         FileClose(FileNum)
 
         MsgBox(dataString.Length.ToString & _
                " characters have been written to " & fileNameString)
+        Exit Sub
+L0:
+        MsgBox("Nothing was written: " & Err.Description)
+        FileClose(FileNum)
     End Sub
 
     Private Function get_fh_Output_filename() As String
