@@ -116,6 +116,7 @@ err_:
                     index = 1
                     For colNo As Integer = 0 To columnIx
                         col_i = InStr(index, txtLine(rowIx), .delimiter, CompareMethod.Text)
+                        If colNo < columnIx And col_i = 0 Then Exit Function
                         If colNo < columnIx And col_i > 0 Then index = col_i + .delimiter.Length
                     Next
                 End With
@@ -295,6 +296,7 @@ err_:
         Loop
         fileContent = DataString
 err_:
+        If Err.Number <> 0 Then MsgBox("Could not read " & fileName & ":" & vbCrLf & Err.Description)
         FileClose(FileNo)
     End Function
 
@@ -530,11 +532,17 @@ err_:
         FileNo = FreeFile()
         FileOpen(FileNo, fileName, OpenMode.Output)
         PrintLine(FileNo, wholeHeidelbergFileContent)
-' Normal completion also falls through to here, so the file is closed and the message is shown
-' both after success and after an error.
+' Normal completion also falls through to here, so the file is closed both after success and
+' after an error, and the message tells which of the two happened.
 err_:
+        Dim failed As Boolean = (Err.Number <> 0)
+        Dim failText As String = Err.Description
         FileClose(FileNo)
-        MsgBox(wholeHeidelbergFileContent.Length.ToString & " characters have been written to " & fileName)
+        If failed Then
+            MsgBox("The data could not be written to " & fileName & ":" & vbCrLf & failText)
+        Else
+            MsgBox(wholeHeidelbergFileContent.Length.ToString & " characters have been written to " & fileName)
+        End If
     End Sub
 
     Private Function get_fh_Output_filename() As String
