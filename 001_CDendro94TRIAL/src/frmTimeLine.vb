@@ -287,7 +287,7 @@ L0:
                     If heightPerSprout > 10 Then
                         txtHeightPerSprout.Text = "10"
                         invalidInput = True
-                    ElseIf heightPerSprout * reqOfFrm.maxSproutsEver < 1 Then
+                    ElseIf reqOfFrm.maxSproutsEver > 0 AndAlso heightPerSprout * reqOfFrm.maxSproutsEver < 1 Then
                         txtHeightPerSprout.Text = "1"
                         invalidInput = True
                     ElseIf heightPerSprout < 0.098 Then
@@ -361,7 +361,7 @@ L0:
     End Sub
     '######################################Start Save functions
     Private Sub btnSave_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnSave.Click
-        ' Any error while choosing a name or writing the file ends at L1 without a message.
+        ' Any error while choosing a name or writing the file ends at L1, which shows a message.
         On Error GoTo L1
         Dim filDialog As New SaveFileDialog()
         Dim extension As Object
@@ -402,7 +402,9 @@ L0:
             End Select
         Loop
         reqOfFrm.imageBitmap.Save(filename, fFormat)
+        Exit Sub
 L1:
+        MsgBox("The diagram could not be saved." & vbCrLf & Err.Description)
     End Sub
 
     '######################################End Save functions
@@ -552,7 +554,7 @@ L1:
     ''' already redrawn.
     ''' </summary>
     Private Sub txtHeightPerSample_KeyPress(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyPressEventArgs) Handles txtYearLength.KeyPress, _
-                        txtLineSpacing.KeyPress, txtHeightPerSample.KeyPress, txtBinWidthForSprouts.KeyPress, txtHeightPerSprout.KeyPress
+                        txtLineSpacing.KeyPress, txtHeightPerSample.KeyPress, txtBinWidthForSprouts.KeyPress, txtHeightPerSprout.KeyPress, txtLineWidth.KeyPress
         If e.KeyChar = Chr(13) Then
             e.Handled = True
         End If
@@ -566,7 +568,9 @@ L1:
     End Sub
 
     Private Sub btnCopyToClipboard_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnCopyToClipboard.Click
-        My.Computer.Clipboard.SetImage(reqOfFrm.imageBitmap)
+        If reqOfFrm.imageBitmap IsNot Nothing Then
+            My.Computer.Clipboard.SetImage(reqOfFrm.imageBitmap)
+        End If
     End Sub
 
     Private Sub chkShowEndYears_CheckedChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles chkShowEndYears.CheckedChanged
