@@ -185,13 +185,13 @@ Friend Class frmToolbox
             ' Only an exact "T" sets withMe. Anything else, including an empty word, clears it.
             .withMe = (w = "T")
 
-            ' A non-numeric word keeps the previous divisor length. Only 0 to 9 is accepted,
-            ' although the text box allows up to 20.
+            ' A non-numeric word keeps the previous divisor length. Only 0 to 20 is accepted,
+            ' as in the text box.
             s2 = getword(s, i)
             If isDigits(s2) Then
                 .divisorFrameLng = CInt(s2)
             End If
-            If .divisorFrameLng > 9 Or .divisorFrameLng < 0 Then GoTo L1
+            If .divisorFrameLng > 20 Or .divisorFrameLng < 0 Then GoTo L1
 
             s2 = getword(s, i)
             If isInteger(s2, minimumOverlap) Then
@@ -503,6 +503,8 @@ L0:
                         MsgBox("Excluding min and max values from the divisor frame only available when frame length is at least 5")
                         GoTo L0
                     End If
+                Else
+                    .besanconExceptions = False
                 End If
                 readAndAcceptSettings = True
             End If
