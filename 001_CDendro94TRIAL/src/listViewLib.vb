@@ -116,10 +116,10 @@ errH:
                 setColWidth(listV, col, w)
             End If
         Next col
-        For col = 0 To columnsCount - 1
+        For col = 0 To columnsCount - 2
             totalWidth += listV.Columns(col).Width
         Next col
-        ' Example: listV is 400 wide and the columns total 300, so the residual is 100. A last
+        ' Example: listV is 400 wide and the columns before the last total 300, so the residual is 100. A last
         ' column narrower than 100 is set to 100.
         lastColResidualWidth = listV.Width - totalWidth
         ' on expand que la dernière colonne ...
