@@ -351,8 +351,8 @@ bck:
                 c.decHeader.decodeKeyedInfoAndComments(asInfo)
             End If
             c.frm.setHeaderUpdate(c.decHeader)
+            MsgBox("OK!")
         End If
-        MsgBox("OK!")
 
 bck:
     End Sub
