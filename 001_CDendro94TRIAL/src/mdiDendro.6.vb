@@ -141,8 +141,7 @@ extensionKnownAsNormalizedFiletype:
     Private Function loadCollectionFile_dotFil(fullFilename As String, _
                                                aliasName As String, ByRef ret_c As dendroCollection) As Boolean
 
-        ' Any error jumps to the end and returns False, and ret_c may then already hold a new,
-        ' unopened collection.
+        ' Any error jumps to the end, shows a message and returns False with ret_c cleared.
         On Error GoTo fail0
         ret_c = New dendroCollection
         Dim wasAlreadyOpen As Boolean
@@ -160,12 +159,14 @@ extensionKnownAsNormalizedFiletype:
 
         Exit Function
 fail0:
+        MsgBox("Could not load" & vbCrLf & fullFilename & vbCrLf & Err.Description)
+        ret_c = Nothing
     End Function
 
     Private Function alreadyOpen(fileName As String) As Boolean
 
-        ' Only collection windows are counted here, so this reports a file shown in one or more
-        ' collection windows.
+        ' Collection windows and a single sample window of the file are counted here, so this
+        ' reports a file already shown in either.
         If isAlreadyOpened(fileName) > 0 Then
             MsgBox(fileName & " is already open!")
             alreadyOpen = True
@@ -188,6 +189,7 @@ fail0:
                 If rc.fullFileName = fileName And rc.coreId = "" Then
                     'getting here it's a single file which is already open:
                     ret = True
+                    nRet = nRet + 1
                     Exit While
                 End If
             End If
@@ -322,6 +324,7 @@ fail:
             Me.mnuWriteCollectionInTabularFormat.Enabled = False
             Me.mnuWriteHeidelbergFormat.Enabled = False
             Me.mnuWriteHeidelbergFormat_NC.Enabled = False
+            Me.mnuWriteHeidelbergFormatWithRingComments.Enabled = False
             Me.mnuWriteCollectionAsCroppedMembersToA_fh_File.Enabled = False
             Me.mnuWriteBesanconFormat.Enabled = False
             Me.mnuWriteFilLbl.Enabled = False
