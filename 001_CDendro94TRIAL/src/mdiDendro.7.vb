@@ -80,11 +80,11 @@ Partial Friend Class mdiDendro
                 fType = fileTypeT.HEIDELBERG) AndAlso
                 Not winOnTop.myCollection.dated Then
                 MsgBox("An undated collection cannot be written as a decadal (or Heidelberg) file! You have to first date it!")
-                Exit Sub
+                GoTo doneSaveAs
             End If
             If (fType = fileTypeT.TABULARFORMAT Or fType = fileTypeT.MARKERFORMAT) AndAlso Not winOnTop.myCollection.dated Then
                 MsgBox("An undated collection cannot be written in tabular format!")
-                Exit Sub
+                GoTo doneSaveAs
             End If
         End If
         If winOnTop.isFrmSample Then
@@ -197,7 +197,7 @@ Partial Friend Class mdiDendro
                                   "To change this, click Cancel and then Date your sample properly and try again!" & vbCrLf & vbCrLf &
                                    "OK to continue?"
                             If MsgBox(hmsg, MsgBoxStyle.OkCancel, "WARNING: Undated sample will be given its length as EndYear") = MsgBoxResult.Cancel Then
-                                Exit Sub
+                                GoTo doneSaveAs
                             End If
                             With winOnTop.myRingchain
                                 .yearDated = .rings
@@ -493,7 +493,7 @@ IOerror: '2016-08.10 Tillfällig, lösning hitta ut vad problem enligt klagomål
         If IAmLoaded Then
             maxFlag = IIf(Me.WindowState = FormWindowState.Maximized, "M", "N").ToString
         Else
-            maxFlag = CStr(initialWindowStateMax)
+            maxFlag = IIf(initialWindowStateMax, "M", "N").ToString
         End If
         Call setParameter(pNameT.INITWINDOWSTATEMAX, maxFlag, False)
     End Sub
