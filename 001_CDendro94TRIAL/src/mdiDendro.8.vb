@@ -108,6 +108,10 @@ Partial Friend Class mdiDendro
         End If
 
 endAddData:
+        If Err.Number <> 0 Then
+            MsgBox("The collection group could not be opened completely, because" & vbCrLf & CStr(Err.Number) & " " & Err.Description)
+            If lineCount > 0 Then MsgBox("The following file(s) could not be opened:" & vbCrLf & vbCrLf & msg)
+        End If
         ofd.Dispose()
         FileClose(itemNo)
         enableMenues()
@@ -598,6 +602,10 @@ endOfLoop:
             End If
         End If
 errHandler:
+        If Err.Number <> 0 Then
+            MsgBox("Adding files stopped, because" & vbCrLf & CStr(Err.Number) & " " & Err.Description & vbCrLf & errCount.ToString & " samples copied.")
+            getTargetCollection().updateListView()
+        End If
         If Not ofd Is Nothing Then ofd.Dispose()
     End Sub
 
@@ -744,6 +752,8 @@ errHandler:
         mdiDendro_ResizeAllWindows()
         Exit Sub
 errHandler:
+        MsgBox("Could not open " & theFile & vbCrLf & CStr(Err.Number) & " " & Err.Description)
+        enableMenues()
     End Sub
 
     ''' <summary>
@@ -777,7 +787,8 @@ errHandler:
         ofd = New System.Windows.Forms.OpenFileDialog
         ofd.Title = header
         Dim fType As fileTypeT = fileTypeT.NOTYPE
-        ofd.InitialDirectory = lastPath(fType)
+        dirToOpen = lastPath(fType)
+        ofd.InitialDirectory = dirToOpen
         theFilter = "All Files (*.*)|*.*"
         fullFilter = theFilter
         If specialFilter <> "" Then
