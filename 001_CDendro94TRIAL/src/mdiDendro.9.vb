@@ -389,6 +389,7 @@ Error_Renamed:
 ' Reached on normal completion as well as on error, so the dialog is disposed and the cursor reset
 ' either way. It is skipped only by the early exit before the dialog is created.
 ErrorHandler:
+        If Err.Number <> 0 Then MsgBox("mnuSelectDirectoryTreeToAddFrom_Click: Could not add all files, because" & vbCrLf & Err.Number & " " & Err.Description)
         If FD IsNot Nothing Then FD.Dispose()
         useWaitCursorReset()
 
