@@ -521,7 +521,7 @@ Failed:
                 ofd.FilterIndex = 1
                 ofd.Title = "Try open an old version CDendro parameter file"
                 ofd.FileName = paramFileAdmin.fullParamFilename
-                If Not (ofd.ShowDialog = DialogResult.OK) Then Exit Sub
+                If Not (ofd.ShowDialog = DialogResult.OK) Then ofd.Dispose() : Exit Sub
                 paramFullFilename = ofd.FileName
                 ofd.Dispose()
                 oldFileFound = lookfile(paramFullFilename)
@@ -685,7 +685,7 @@ Failed:
             i = 1
             word = ""
             labelPositions_length = labelPositions.Length
-            While i < labelPositions_length
+            While i <= labelPositions_length
                 word = getword(labelPositions, i)
                 If aNumber(word) Then
                     If isDigits(word) Then
