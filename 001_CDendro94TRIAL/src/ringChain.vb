@@ -1024,6 +1024,8 @@ ender:
             End If
             If isZeroWidth Then
                 removeRWidthAtIx(zeroIx)
+                blockCorrelation = Nothing
+                blockCorrelationExist = False
                 For i = 0 To 12
                     selectors(i).removeRingAtIx(zeroIx, True)
                 Next
@@ -2035,7 +2037,7 @@ ender:
             If Not found Then
                 frm.printReport(lineStart)
             Else
-                For x = 1 To 3
+                For x = 1 To Math.Min(best.Length, 3)
                     ' The whole-sample offset implied by the match, and refYear - offset is the
                     ' year it sets the sample to. Example: reference 1800 and offset 60 give 1740.
                     offsets(x) = best(x - 1).offsetInRef - best(x - 1).offsetInSample
@@ -2126,6 +2128,10 @@ ender:
                 Exit Do
             End If
             If cancelCommand Then
+                If limited Then
+                    selectorDef.limitedSearchSetInterval(limFirst, limEnd, limFlag, mdiDendro.refChain)
+                    selectorDef.limitedSearchReset()
+                End If
                 GoTo ender
             End If
             treelib.syrenia_DoEvents(0)
