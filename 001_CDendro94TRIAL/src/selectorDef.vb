@@ -713,6 +713,7 @@ Module selectorDef
             dW(insertAtIx + 1) = 0
             dWLowArr(insertAtIx + 1) = 0
             dWHighArr(insertAtIx + 1) = 0
+            _dWn += 1
 
         End Sub
 
@@ -1562,8 +1563,8 @@ Module selectorDef
             Next i
 
 
-            ' True only when two or more results are kept. A single result still fills best(0).
-            Return lastNegativ > 0
+            ' True when at least one result is kept in best.
+            Return lastNegativ >= 0
 
         End Function
 
