@@ -240,9 +240,9 @@ Friend Class skeleton
         For i = 1 To owner.rings
             ' Divides depths by the largest one, so the deepest narrow ring becomes 1. stddev is
             ' at least fctr here, so the divisor is never zero. The wide, ordinary and no-data
-            ' codes must lie outside (0, 1] or they are rescaled too.
+            ' codes are not positive, so they are skipped.
             fctr = skeletonDestination(i)
-            If (fctr > 0) And (fctr <= 1) Then
+            If (fctr > 0) Then
                 skeletonDestination(i) = fctr / stddev
             End If
         Next
