@@ -204,7 +204,7 @@ err_:
     ''' </summary>
     Public Function readAtLine(ByVal rowNumber As Integer) As String
         '
-        If rowNumber < rows Then
+        If rowNumber <= rows Then
             readAtLine = txtLine(rowNumber)
         Else
             readAtLine = ""
