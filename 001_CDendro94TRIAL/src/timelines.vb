@@ -94,8 +94,7 @@ Public Class timeLinesRequest
         initialize(Nothing)
 
         imageBitmap = Nothing
-        plotImage(Nothing)
-        If Not (imageBitmap Is Nothing) Then
+        If plotImage(Nothing) AndAlso Not (imageBitmap Is Nothing) Then
             imageBitmap.Save(fullGifFileName, System.Drawing.Imaging.ImageFormat.Gif)
             Return True
         End If
@@ -252,6 +251,7 @@ ErrLine:
     Private Sub makeBitmap(ByVal width As Integer, ByVal height As Integer)
         On Error GoTo ErrLine
         If imageBitmap Is Nothing OrElse imageBitmap.Width <> width OrElse imageBitmap.Height <> height Then
+            If Not imageGraphics Is Nothing Then imageGraphics.Dispose()
             If Not imageBitmap Is Nothing Then imageBitmap.Dispose()
             imageBitmap = New Bitmap(width, height, System.Drawing.Imaging.PixelFormat.format32bppArgb)
             imageGraphics = Graphics.FromImage(imageBitmap)
@@ -402,6 +402,7 @@ err1:
         Dim lengths() As Single = {1, 4}        ' dashes and spaces length
         stm = lengths
         If Me.useDottedCenturyLines Then
+            If Not (dottedPen Is Nothing) Then dottedPen.Dispose()
             dottedPen = New Pen(Color.Black, 1)
             dottedPen.DashPattern = stm
             pn = dottedPen
@@ -410,8 +411,8 @@ err1:
         End If
         ' Reset on every plot so the extra 30 pixels below is not added again on each redraw.
         Me.sideMargin = 10
+        calculateStemDistribution()
         If showTimeLines Then
-            calculateStemDistribution()
             ' Pixel positions depend on sideMargin, so this must follow the margin being set.
             calculateSamplesLeftAndRightPixelPos()
         Else
