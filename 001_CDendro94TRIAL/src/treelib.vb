@@ -752,7 +752,7 @@ ErrorExit:
         If c_rings = 0 Or c_zeroValues = 0 Then
 
             If rC Is Nothing Then
-                rC = mdiDendro.loadDataFile(Filename, ringChainToAdd.fType, coreId, False, False, False, target, decHeaderToUse)
+                rC = mdiDendro.loadDataFile(Filename, say_ftype(Filename), coreId, False, False, False, target, decHeaderToUse)
                 If rC Is Nothing Then Exit Function
             End If
 
@@ -1424,15 +1424,13 @@ NoHelp:
 
     End Function
     ''' <summary>
-    ''' Both values are written whenever the Chi2 display is on; with it off, "" is returned.
+    ''' Each value is written only when its display is on; with neither on, "" is returned.
     ''' </summary>
     Public Function skeletonTxt(ByVal skeletonChi2 As Single, ByVal skeletonCorr As Single) As String
 
         skeletonTxt = ""
-        If selectorDef.p_SkeletonChi2Display Then
-            Return Mathlib.frontFill(CRound(skeletonChi2, 1), 6, " "c) _
-                & Mathlib.frontFill(CRound(skeletonCorr, 2), 5, " "c)
-        End If
+        If selectorDef.p_SkeletonChi2Display Then skeletonTxt = Mathlib.frontFill(CRound(skeletonChi2, 1), 6, " "c)
+        If selectorDef.p_SkeletonCorrDisplay Then skeletonTxt &= Mathlib.frontFill(CRound(skeletonCorr, 2), 5, " "c)
     End Function
     ''' <summary>
     ''' Extracts a "#B#&lt;number&gt;#" value: "150#B#0.35#" gives blueChannel 0.35 and leftover
@@ -1787,7 +1785,7 @@ KeyLessTagCheck:
                     If ix2 = 0 OrElse nextTag <> prevTag Then
                         prevTag = nextTag : ix += 1
                         ReDim Preserve crnObjects(ix)
-                        crnObjects(ix) = file_ & CType(IIf(prevTag = "", "", "-" & prevTag), String)
+                        crnObjects(ix) = file_ & CType(IIf(Trim(prevTag) = "", "", "-" & prevTag), String)
                         ix2 += 1
                     End If
                 End If
