@@ -384,7 +384,7 @@ bad:
 
     Public Function CIDataValue(ByVal ix As Integer) As Double
         ' Out-of-range and unset indexes read as 0.
-        Return If(ix < _CIData.Length AndAlso _CIData(ix) IsNot Nothing, _CIData(ix).origOrCalibratedColor, 0)
+        Return If(ix >= 0 AndAlso ix < _CIData.Length AndAlso _CIData(ix) IsNot Nothing, _CIData(ix).origOrCalibratedColor, 0)
     End Function
 
     Default Public Property CIData(ByVal ix As Integer) As CColor
@@ -400,9 +400,9 @@ bad:
             Return Nothing
         End Get
         Set(ByVal Value As CColor)
-            ' Grows by 51 slots at a time; _CIDatas, not the array length, marks the used part, so
+            ' Grows by at least 51 slots at a time; _CIDatas, not the array length, marks the used part, so
             ' skipped indexes stay Nothing and are written as missing values.
-            If ix > _CIData.Length - 1 Then ReDim Preserve _CIData(_CIData.Length + 50)
+            If ix > _CIData.Length - 1 Then ReDim Preserve _CIData(Math.Max(ix, _CIData.Length + 50))
             ' Only the first value stored at an index is kept; later assignments to an already
             ' filled slot are ignored until clearData.
             If _CIData(ix) Is Nothing Then _CIData(ix) = Value
