@@ -454,7 +454,7 @@ err_:
             ix = CInt(mean / n)
         Next
         ' The tail positions take the mean of the last complete window.
-        For k = arrl - n + 2 To arrl
+        For k = arrl - n + 1 To arrl
             thresholdV(k) = ix
         Next
 
