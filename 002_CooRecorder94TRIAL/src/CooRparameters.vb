@@ -424,6 +424,7 @@ L0:
                 d2.FileName = paramFileAdmin.fullParamFilename()
                 Dim dr As System.Windows.Forms.DialogResult = d2.ShowDialog()
                 If dr <> System.Windows.Forms.DialogResult.OK Then
+                    d2.Dispose()
                     Exit Sub
                 End If
                 readF = d2.FileName()
@@ -538,6 +539,7 @@ L0:
             Return False
         End If
 lblBad:
+        If filNo <> 0 Then FileClose(filNo)
         Return False
     End Function
 
