@@ -117,7 +117,7 @@ terr:
             End If
 
             ' The value is stored at the block centre iy. The call overwrites r and n.
-            arrayForBlockCorr(iy) = PearsonCorrCoff(frmMain.sampleTree.DW, frmMain.refTree.DW, ix1 + 1, ix1 + 1 + frmMain.offset, 20, r, n)
+            arrayForBlockCorr(iy) = PearsonCorrCoff(frmMain.sampleTree.DW, frmMain.refTree.DW, ix1 + 1, y + 1, ix2 - ix1 + 1, r, n)
             ' meaning the correlation at a Single height..
 
             If samLng - iy < blockLng And samLng - iy > 5 Then
