@@ -1230,7 +1230,7 @@ LoadErr:
                                     starterTxt = CStr(selectedStarter)
                                 End If
                                 If bestMatchDiffX = 0 And bestMatchDiffY = 0 Then
-                                    If MsgBoxResult.Cancel = MsgBox("Warning: zero distance between points at " & pointsTxt) Then
+                                    If MsgBoxResult.Cancel = MsgBox("Warning: zero distance between points at " & pointsTxt, MsgBoxStyle.OkCancel) Then
                                         cancelledWithMsg = True
                                         ok = False
                                     End If
