@@ -140,17 +140,17 @@ Public Class frmProjects
     Private Sub txtImageFileDirectories_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles txtImageFilesDirectories.Click
         Dim project1 As String
         Dim lastDir As String
-        cancelled = False
+        Dim localCancel As Boolean = False
         lastDir = p_projectImgPath
         ' With no image path yet, the dialog starts in the .pos tree.
         If lastDir = "" Then lastDir = p_projectPosPath
-        project1 = getDirectory("image", lastDir, cancelled)
-        If project1 <> "" And Not cancelled Then
+        project1 = getDirectory("image", lastDir, localCancel)
+        If project1 <> "" And Not localCancel Then
             p_projectImgPath = project1
             txtImageFilesDirectories.Text = project1
         Else
             'Setting back to previous last directory if user cancels the choice made or nothing has been selected
-            txtImageFilesDirectories.Text = IIf(lastDir <> "", lastDir, clickToSpecify).ToString
+            txtImageFilesDirectories.Text = IIf(p_projectImgPath <> "", p_projectImgPath, clickToSpecify).ToString
         End If
     End Sub
 
@@ -172,7 +172,7 @@ Public Class frmProjects
                 txtPosFilesDirectories.Text = project1
             Else
                 'Setting back to previous last directory if user cancels the choice made or nothing has been selected
-                txtPosFilesDirectories.Text = IIf(lastDir <> "", lastDir, clickToSpecify).ToString
+                txtPosFilesDirectories.Text = IIf(p_projectPosPath <> "", p_projectPosPath, clickToSpecify).ToString
             End If
         End If
     End Sub
@@ -213,6 +213,7 @@ Public Class frmProjects
     Private Sub cmdOK_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles cmdOK.Click
 
         p_projectName = Trim(txtProjectName.Text)
+        cancelled = False
         Me.Close()
 
     End Sub
@@ -834,6 +835,7 @@ ende:
         End If
 ende:
         If textProblem <> "" Then MsgBox("Internal error message was: " & textProblem)
+        If Err.Number <> 0 Then MsgBox("Error info: " & Err.Description)
     End Sub
 
     ''' <summary>
