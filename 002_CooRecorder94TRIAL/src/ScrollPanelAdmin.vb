@@ -607,6 +607,7 @@ Friend Module spotRectangle
                 gPath.AddLine(pt(2), pt(3))
                 gPath.AddLine(pt(3), pt(0))
                 g.DrawPath(pens, gPath)
+                gPath.Dispose()
             End If
         End Sub
     End Class
@@ -688,7 +689,7 @@ L0:
         'read the data line from the leftpoint to right point
         'transfer to a CN diagram, dark side (== middle = key side) or light side (no key side)
         Dim ex As Boolean = False
-        Dim resetFrameDisplay As Boolean
+        Dim resetFrameDisplay As Boolean = p_CIFrameDisplay
         Dim row As Integer
         Dim col As Integer
         On Error GoTo L0
@@ -724,6 +725,7 @@ L0:
         p_CIFrameDisplay = resetFrameDisplay
         ex = True
 L0:
+        p_CIFrameDisplay = resetFrameDisplay
         Return ex
     End Function
     Public Sub plotSpotRectangles(ByRef g As Drawing.Graphics)
