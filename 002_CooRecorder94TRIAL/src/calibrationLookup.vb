@@ -68,7 +68,7 @@ Module calibrationLookup
     ''' Returns True only when a collector that requests output shows a calibration mismatch or has
     ''' no data. Messages are appended to errMsg rather than replacing it.
     ''' </summary>
-    Public Function calibrationProblemOrNoCIDataForWidfiles(ByRef errMsg As String, ByRef CIDataForWid As Boolean, ByRef CIDataForPos As Boolean, ByVal CIDataForDeltaFile As Boolean) As Boolean
+    Public Function calibrationProblemOrNoCIDataForWidfiles(ByRef errMsg As String, ByRef CIDataForWid As Boolean, ByRef CIDataForPos As Boolean, ByRef CIDataForDeltaFile As Boolean) As Boolean
         'the main idea is to return true if there seems to be a calibration problem
         'in this is true also if there is a problem with CI-measurement without CI-calibration
         '
