@@ -237,6 +237,7 @@ Module calibrationPoints
         thisColor = "K"
         If setupToRetrieveAndSaveCalibrationPoints(file, offset, thisColor) Then txt &= thisColor
         If file >= 0 Then FileClose(file)
+        allSaved = (txt <> "")
         If fileName <> "" Then
             If txt <> "" Then
                 myMessage = "Calibration points for " & txt & " color(s) saved in" & vbCrLf &
