@@ -589,7 +589,7 @@ err_Handler:
                 isComment = (UCase(key) = "COMMENT")
                 If Not isComment And value <> "" Then
                     If Not isRWLKey(key) Then
-                        If outs.Length > 70 Then
+                        If Len(outs) - InStrRev(outs, vbLf) > 70 Then
                             outs &= vbCrLf
                         End If
                         outs &= key & "=" & value & "; "
