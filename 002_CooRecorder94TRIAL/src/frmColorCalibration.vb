@@ -463,8 +463,7 @@ Public Class frmColorCalibration
                     Else
                         pn = linePenForScale
                     End If
-                    linePenForScale = New Pen(System.Drawing.Color.Blue, 1)
-                    g.DrawLine(linePenForScale, pSep, 0, pSep, pBox.Height)
+                    g.DrawLine(pn, pSep, 0, pSep, pBox.Height)
                 End If
             Next
 
@@ -651,15 +650,25 @@ L0:
         fullFilename = ""
 
         Dim ix As Integer
+        Dim loadedAny As Boolean = False
 
         For ix = 0 To filenames.Length - 1
-            calibrationPoints.loadCalibrationPointsFromFile(myCalibrationHolder, filenames(ix), msg)
+            If Not calibrationPoints.loadCalibrationPointsFromFile(myCalibrationHolder, filenames(ix), msg) Then
+                If msg <> "" Then MsgBox(msg)
+                Continue For
+            End If
+            loadedAny = True
             ' currentPointFileName ends up holding the last file's name. lblInfo joins all the
             ' names with " + " and keeps growing until the points are emptied.
             Mathlib.takeFileNameIntoPieces(filenames(ix), fullFilename, currentPointFileName, xtension) 'see lib library
             If Trim(lblInfo.Text) <> "" Then lblInfo.Text &= " + "
             lblInfo.Text &= currentPointFileName
         Next
+
+        If Not loadedAny Then
+            CooRparameters.p_CI_CalibrationEnable = cIsOn
+            Exit Sub
+        End If
 
         ' The regression runs once, after every file is loaded, using the current order and
         ' end-points setting.
