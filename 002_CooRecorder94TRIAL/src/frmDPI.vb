@@ -222,7 +222,7 @@ ErrorHandler:
 	End Sub
 	
 	Private Sub selectCurveData()
-           CooRparameters.p_singlePointsMode = True
+           singlePoints = True
 		dendro = False
            seasonWood = False
            asCurveData = True
