@@ -414,6 +414,8 @@ L0:
         If HistogramDrawSpectra() Then
             ' The pens are rebuilt on each paint so they follow the collector's current usage
             ' colors.
+            If bluePen IsNot Nothing Then bluePen.Dispose()
+            If unUsedPen IsNot Nothing Then unUsedPen.Dispose()
             bluePen = New Pen(usageColorFromCode(myCICollector, CICollData.usageT.eBORDERFRAME), readyScale)
             unUsedPen = New Pen(usageColorFromCode(myCICollector, CICollData.usageT.eCALIBRATING), readyScale)
             If chkSpatialDistribution.Checked Then
@@ -465,6 +467,7 @@ L0:
                     End If
                 Next
             Else
+                If stdPen IsNot Nothing AndAlso stdPen IsNot Pens.White Then stdPen.Dispose()
                 stdPen = New Pen(Color.White, readyScale)
                 For i = 10 To 255 Step 10
                     If 50 * (i \ 50) = i Then
@@ -516,6 +519,7 @@ L0:
             boldFont = New Font("Helvetica", 10, FontStyle.Bold)
             g.DrawString("Please set two points to draw", boldFont, Brushes.Black, 30, 20)
             g.DrawString("a rectangle on your image!", boldFont, Brushes.Black, 30, 40)
+            boldFont.Dispose()
         End If
         Exit Sub
 L0:
@@ -530,11 +534,14 @@ L0:
         ' The plot is drawn into a buffer and rendered in one step, which avoids flicker. The
         ' static flag stops nested paints.
         Dim myCurrentBufferedGraphics As BufferedGraphicsContext = BufferedGraphicsManager.Current
-        Dim g As BufferedGraphics = myCurrentBufferedGraphics.Allocate(densPict.CreateGraphics(), densPict.DisplayRectangle)
+        Dim cg As Graphics = densPict.CreateGraphics()
+        Dim g As BufferedGraphics = myCurrentBufferedGraphics.Allocate(cg, densPict.DisplayRectangle)
         Dim h As Graphics = g.Graphics
         densPict_Paint(h)
         g.Render()
 L1:
+        If g IsNot Nothing Then g.Dispose()
+        If cg IsNot Nothing Then cg.Dispose()
         inHere = False
         Exit Sub
 
