@@ -142,8 +142,12 @@ Friend Class frmDisplaySettings
 
     Private Sub cmdRestore_Click(ByVal eventSender As System.Object, ByVal eventArgs As System.EventArgs) Handles cmdRestore.Click
 
+        ' Exports are held off until every control shows the restored settings.
+        IAmLoaded = False
         restoreFontSettings()
         displayStatus()
+        IAmLoaded = True
+        updateColors()
 
     End Sub
 
