@@ -47,10 +47,12 @@ Friend Class frmEditMemberProperties
         Public Function Compare(x As Object, y As Object) As Integer Implements IComparer.Compare
             Dim stringX As String = UCase(CStr(x))
             Dim stringY As String = UCase(CStr(y))
-            ' Only x is tested here, so the isSyreniaTag ordering depends on the argument order
-            ' the sort uses.
+            ' Both arguments are tested, so the isSyreniaTag ordering does not depend on the
+            ' argument order the sort uses.
             If (isSyreniaTag(stringX) And Not isSyreniaTag(stringY)) Then
                 Return -1 * thisForm.sortOrder
+            ElseIf (isSyreniaTag(stringY) And Not isSyreniaTag(stringX)) Then
+                Return 1 * thisForm.sortOrder
             Else
                 ' With sortOrder 1 a smaller string compares as greater, giving descending order;
                 ' with -1 the order is ascending.
@@ -135,7 +137,7 @@ Friend Class frmEditMemberProperties
         For j As Integer = 1 To decHeader.propertyKeys
             aKey = decHeader.propertyKey(j)
             uKey = UCase(aKey)
-            If InStr(uEncodedKeys, uKey & "#") = 0 Then
+            If InStr("#" & uEncodedKeys, "#" & uKey & "#") = 0 Then
                 encodedKeys = encodedKeys & aKey & "#"
             End If
         Next
@@ -406,7 +408,9 @@ Done:
         Dim uText As String
         Dim freeWidth As Integer
 
-        If panelToUse.Controls.Count > 0 Then panelToUse.Controls.Clear()
+        Do While panelToUse.Controls.Count > 0
+            panelToUse.Controls(0).Dispose()
+        Loop
 
 
         freeTop = 15
