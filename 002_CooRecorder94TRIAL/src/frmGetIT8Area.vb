@@ -60,7 +60,7 @@ Public Class frmGetIT8Area
                 ' The last row index is start + count - 1. For example, A with 12 rows gives 11,
                 ' the highest RGB index. C with 12 rows gives 13, which is rejected.
                 _endRowIx = _startRowIx + CInt(numberOfRows_s) - 1
-                showColMessage = (_endRowIx < 0 Or _endRowIx > numberOfRows_i)
+                showColMessage = (_endRowIx < _startRowIx Or _endRowIx > numberOfRows_i)
             End If
             If showColMessage Then GoTo ShowMessages
 
@@ -78,7 +78,7 @@ Public Class frmGetIT8Area
                 ' This uses the start column checked above. For example, 17 with 3 columns gives
                 ' 19, inside 1 to 22.
                 _endColIx = _startColIx + CInt(numberOfCols_s) - 1
-                showNumColMessage = (_endColIx < minStartCol Or _endColIx > maxStartCol)
+                showNumColMessage = (_endColIx < _startColIx Or _endColIx > maxStartCol)
             End If
             If showNumColMessage Then GoTo ShowMessages
             ' Set before Close so getIT8AreaParameters reads it once ShowDialog returns.
