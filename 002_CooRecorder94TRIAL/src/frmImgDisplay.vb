@@ -552,9 +552,9 @@ dAna1:
         Dim panePossible As Boolean = p_curveData = False
         frmMain.topHScroll.Visible = panePossible And imageLoaded And frmMain.chkTopScroll.Checked And panelX > imgX
         frmMain.TopVScroll.Visible = panePossible And imageLoaded And frmMain.chkTopScroll.Checked And panelY > imgY
-        ' And binds tighter than Or here, so a panel taller than the image shows the checkbox even
-        ' when panePossible is False.
-        frmMain.chkTopScroll.Visible = panePossible And panelX > imgX Or panelY > imgY
+        ' The checkbox is shown only when panePossible is True and the panel is wider or taller
+        ' than the image.
+        frmMain.chkTopScroll.Visible = panePossible And (panelX > imgX Or panelY > imgY)
     End Sub
     Private Sub updScalingAndPosData()
         If imageLoaded Then
@@ -792,9 +792,11 @@ dAna2:
 
         Dim scrollRelPos As Double
         Dim HsNew As Double = HScroller.Value
-        ' oldV is kept across calls, so a repeated value causes no repaint. makeHScrollerChange
-        ' calls this handler itself, because setting Value in code does not raise Scroll.
-        If HsNew = oldV Then Exit Sub
+        ' oldV is kept across calls, so a repeated value with the image already in place causes
+        ' no repaint. makeHScrollerChange calls this handler itself, because setting Value in code
+        ' does not raise Scroll.
+        Dim leftForValue As Integer = minMaxEnclose(CInt(-(HsNew / SMAX) * (imgX - panelX)), 0 - (imgX - panelX), 0)
+        If HsNew = oldV And imgLeft = leftForValue Then Exit Sub
         oldV = HsNew
         scrollRelPos = HsNew / SMAX
         ' Maps 0 to SMAX onto 0 to -(imgX - panelX). With imgX 2000 and panelX 468, a value of 500
@@ -1521,7 +1523,8 @@ Eh:
         On Error GoTo Eh
         Dim bufGrContext As BufferedGraphicsContext = BufferedGraphicsManager.Current
         ' Curves are drawn into an off-screen buffer and rendered at once.
-        Dim buff As BufferedGraphics = bufGrContext.Allocate(pBoxCooR.CreateGraphics(), pBoxCooR.DisplayRectangle)
+        Dim pBoxGraphics As Graphics = pBoxCooR.CreateGraphics()
+        Dim buff As BufferedGraphics = bufGrContext.Allocate(pBoxGraphics, pBoxCooR.DisplayRectangle)
         Dim g As Graphics = buff.Graphics
         g.Clear(Color.White)
 
@@ -1546,6 +1549,8 @@ Eh:
         buff.Render()
 
 Eh:
+        If buff IsNot Nothing Then buff.Dispose()
+        If pBoxGraphics IsNot Nothing Then pBoxGraphics.Dispose()
         busy = False
     End Sub
 
