@@ -306,8 +306,10 @@ GotErr:
     Private Sub mnuOpenImg_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuOpenImg.Click
         Dim erMsg As String = ""
         Dim Cancelled As Boolean = False
-        ' With unsaved data changes the image is not opened and no message is shown.
+        ' With unsaved data changes the image is not opened, and a message tells so, as in
+        ' OpenCoordFile.
         If DataBox.changedData Then
+            MsgBox("Your data has changed, either save your data file or close it before trying to open a new file!")
             Exit Sub
         End If
 
