@@ -568,9 +568,10 @@ Finished:
                     ' point whose seasonWoodErased flag is True.
                     connectGroup = Not seasonWoodErased Or (groupedData And DataBox.inUnClosedGroup(pntIx))
                     firstPoint = False
+                    last_pntIx = -1
                 End If
-                ' last_pntIx starts at -1, so no segment is drawn to the first point of the walk.
-                If chkConnectPoints.Checked And last_pntIx > 0 Then
+                ' last_pntIx is -1 at the start of each run, so no segment is drawn to its first point.
+                If chkConnectPoints.Checked And connectGroup And last_pntIx > 0 Then
                     Me.drawSegment(last_pntIx, _
                                    pntIx)
                 End If
@@ -716,9 +717,9 @@ Finished:
                     And Not DataBox.p(ix).disabled And Not isSeasonWood Then
                         thisYearInt = DataBox.p(ix).year
                         ' The year is shown on decades, date holders, the selected point and point
-                        ' 1. Integer division drops the last digit: 1990 \ 10 * 10 = 1990 matches,
+                        ' 1. Integer division drops the last digit: (1990 \ 10) * 10 = 1990 matches,
                         ' while 1987 gives 1980 and does not.
-                        If thisYearInt \ 10 * 10 = thisYearInt Or isadate Or isSelected _
+                        If (thisYearInt \ 10) * 10 = thisYearInt Or isadate Or isSelected _
                         Or ix = 1 Then
                             thisYear = thisYearInt.ToString()
                         End If
