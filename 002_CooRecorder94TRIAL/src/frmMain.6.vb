@@ -236,12 +236,13 @@ err_:
                 curveScroller.Value = 0
             End If
 
-            ' With a reference series, the sample is matched and the correlation is computed, then
-            ' the first point is selected and shown on the curve.
+            ' With a reference series, an undated sample is matched unless an earlier match already
+            ' reported a failure, and the correlation is computed, then the first point is selected
+            ' and shown on the curve.
             If p_enableRingWidthCurveDisplay Then
                 If refTree.years > 0 Then
                     '20141008
-                    If Not setAtBestCorrMatch(msg) Then
+                    If Not dated AndAlso msg = "" AndAlso Not setAtBestCorrMatch(msg) Then
                         If msg <> "" Then MsgBox(msg)
                     End If
                     cmdCorr_Click()
@@ -427,7 +428,8 @@ err_:
                     saveParam(posFileName)
                     dataXMLFilename = posFileName
                     newImgFileName = xmlReader.polygons.imageFileName
-
+                Else
+                    GoTo err_
                 End If
 
             End If
@@ -550,7 +552,7 @@ err_:
         msg = ""
 
         '20110307
-        If dataPOSFilename <> "" And Mid(dataPOSFilename, 1, 8) = "Untitled" Then
+        If dataPOSFilename = "" Or Mid(dataPOSFilename, 1, 8) = "Untitled" Then
             ok = doSaveAs(False, False, msg)
 
         Else
@@ -711,7 +713,7 @@ err_:
             ' In dendro-compatible mode, the distance-to-pith reminder may replace the save
             ' entirely.
             If frmDistToPith.insteadDefineDistanceToPithByRemind() Then
-                Exit Function
+                GoTo err_
             End If
 
             '20170329
@@ -730,7 +732,7 @@ err_:
                             If yearRefatSampDate <> sampleTree.yearDatedTree Then
 
                                 If MsgBox("Warning if sample is not positioned as dated on the reference curve" & vbNewLine & "WARNING: Your sample is dated to " & sampleTree.yearDatedTree & " but positioned at xxx on the reference curve" & vbNewLine & "Ok to continue?", MsgBoxStyle.OkCancel) = MsgBoxResult.Cancel Then
-                                    Exit Function
+                                    GoTo err_
                                 End If
                             End If
 
