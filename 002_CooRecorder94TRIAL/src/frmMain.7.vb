@@ -79,6 +79,7 @@ Partial Public Class frmMain
             openHelp(path)
             Return
         End If
+        Return
 
 OpenErr:
         MsgBox("Could not start your browser" & vbCrLf & Err.Description)
@@ -133,6 +134,9 @@ OpenErr:
         Return True
 ' Any runtime error while reading ends here with False.
 Unavail:
+        If f_help <> 0 Then
+            FileClose(f_help)
+        End If
         MsgBox("Could not find the help files! - Not installed yet?")
         Return False
     End Function
@@ -160,9 +164,6 @@ Unavail:
             ' Matching ignores case and looks at the whole name passed in, including any folder
             ' part.
             If UCase(fileName).Contains("_NEW") Then
-                ' The current work is closed before the question, whatever the answer.
-                closeDown(True)
-
                 myReply = MsgBox("WARNING!" & vbCrLf & vbCrLf _
                                  & "The string ""_NEW"" within your image file name might mean that this image" & vbCrLf _
                                  & "is already calibrated by CooRecorder." & vbCrLf _
@@ -631,6 +632,7 @@ SaveError:
 
         If Not p_enableRingWidthCurveDisplay Then
             MsgBox("You have to first Enable Ring width curve display in the Settings menu!")
+            Return
         End If
         Static widPath As String = ""
         On Error GoTo SaveErrorWid
