@@ -136,7 +136,7 @@ Partial Public Class frmMain
         ext = ""
         While True
             myOpenF.FileName = CIDataFilename
-            If myOpenF.ShowDialog <> DialogResult.OK Then Exit Function
+            If myOpenF.ShowDialog <> DialogResult.OK Then GoTo L1
 
             If Not myOpenF.FileName = "" Then
                 CIDataFilename = myOpenF.FileName
@@ -422,6 +422,13 @@ L0:     errMsg = "Could not transform that image!"
             errMsg = errMsg & vbCrLf & "Error code: " & Err.Number.ToString & " " & Err.Description
         End If
         MsgBox(errMsg)
+        mnuCancelTurnOFF()
+        ProgressBar1.Visible = False
+        Me.Cursor = System.Windows.Forms.Cursors.Default
+        If DataBox.imageDestroyed Then
+            MsgBox("CooRecorder will now reload the original image!")
+            reloadDestroyedImage()
+        End If
     End Sub
 
     Private Sub mnuSaveCurrentImage_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuSaveCurrentImage.Click
