@@ -36,6 +36,8 @@ Friend Class frmMsg
             ' Load reads these fields, so they must be set before ShowDialog.
             pButtons = buttons
             asMsg = Msg
+            ' Closing the window without a button counts as Cancel when Cancel is offered.
+            If buttons <> MsgBoxStyle.OkOnly Then Reply = MsgBoxResult.Cancel
             Me.ShowDialog()
         End If
         Box = Reply
@@ -92,7 +94,7 @@ Friend Class frmMsg
             cmdOK.Left = (Space / 2 - cmdOK.Width - 7)
             cmdCancel.Left = (Space / 2 + 7)
         End If
-        Me.Left = (frmMain.Width - Me.Width) / 2
-        Me.Top = (frmMain.Height - Me.Height) / 2
+        Me.Left = frmMain.Left + (frmMain.Width - Me.Width) / 2
+        Me.Top = frmMain.Top + (frmMain.Height - Me.Height) / 2
     End Sub
 End Class
