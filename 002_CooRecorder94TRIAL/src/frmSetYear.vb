@@ -5,7 +5,7 @@ Dim wasCancelled As Boolean
 Dim selectedRing As Integer = -1
 Public Function setYear() As Boolean
     Dim yearOfDatedData As Integer = 0
-    wasCancelled = False
+    wasCancelled = True
     selectedRing = p(frmMain.selectedData).familyNumber
     ' A family number above 0 means a point is selected; otherwise the year applies to ring 0, the
     ' outermost ring.
@@ -26,7 +26,7 @@ Public Function setYear() As Boolean
     End If
     txtdate.Focus()
     ShowDialog()
-    ' Only btnCancel, which Escape also clicks, sets wasCancelled; a rejected year or a declined
+    ' Only a completed OK clears wasCancelled; a rejected year or a declined
     ' warning keeps the dialog open.
     Return Not wasCancelled
 End Function
@@ -76,6 +76,7 @@ Else
     setYearDatedByDatabox(newYearOfDatedTree, frmMain.selectedData)
 End If
 frmMain.setlblFilenames("", frmMain.dataPOSFilenameWithYear(), "", "", "")
+wasCancelled = False
 Me.Close()
 End Sub
 Private Sub txtdate_KeyDown(ByVal sender As System.Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles txtdate.KeyDown
