@@ -14,6 +14,7 @@ Friend Class frmSetting
     Dim oldNoRingsAtNodes As Boolean
     Dim oldDendroSortEnabled As Boolean
     Dim oldShowAllFeatures As Boolean
+    Dim okPressed As Boolean
 
 
     ''' <summary>
@@ -30,6 +31,12 @@ Friend Class frmSetting
     End Sub
     Private Sub frmSetting_FormClosing(ByVal sender As System.Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
         ' This runs on every close, whether from OK, Cancel or the title bar.
+        If Not okPressed Then
+            restoreOldSettings()
+            frmMain.setupForUndocumentedFeatures()
+            frmMain.repaint()
+        End If
+        okPressed = False
         frmMain.enableMenues(frmImgDisplay.enableMenusStatus.NONE)
     End Sub
 
@@ -95,6 +102,7 @@ Friend Class frmSetting
             ' The globals are written before saveParam so that it stores the new values.
             exportSettings()
             saveParam("")
+            okPressed = True
             Me.Close()
         End If
 L0:
