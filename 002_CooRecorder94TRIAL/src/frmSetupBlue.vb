@@ -44,6 +44,10 @@ Public Class frmSetupBlue
     End Sub
 
     Private Sub frmSetupBlue_FormClosing(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosingEventArgs) Handles Me.FormClosing
+        ' OK clears tmpCurrentCICollector before closing; any other close restores the saved values.
+        If (tmpCurrentCICollector IsNot Nothing) Then
+            restoreOldSettings()
+        End If
         frmMain.enableMenues(frmImgDisplay.enableMenusStatus.NONE)
     End Sub
 
@@ -1044,8 +1048,10 @@ End Sub
             End If
         Next i
 
+        Dim spectraFont As New Font("Helvetica", 10, FontStyle.Bold)
         g.DrawString("Mean: " & SpectraIntMean.ToString & "  Stddev: " & CRound(SpectraStdDev, 1) & _
-            "   " & tmpCurrentCICollector.CIDatas.ToString & " values", New Font("Helvetica", 10, FontStyle.Bold), Brushes.Black, 10, 5)
+            "   " & tmpCurrentCICollector.CIDatas.ToString & " values", spectraFont, Brushes.Black, 10, 5)
+        spectraFont.Dispose()
         Exit Sub
 
 EndError:
