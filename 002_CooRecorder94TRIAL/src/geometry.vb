@@ -92,7 +92,7 @@ err_:
     Public Function unitVector(ByVal p1 As PointF, ByVal p2 As PointF) As Drawing.PointF
         On Error GoTo err_
         Dim d As Single
-        d = pointDistance(p1, p2)
+        d = CSng(Math.Sqrt((p2.X - p1.X) * (p2.X - p1.X) + (p2.Y - p1.Y) * (p2.Y - p1.Y)))
         Dim p As New Drawing.PointF((p2.X - p1.X) / d, (p2.Y - p1.Y) / d)
         Return p
 err_:
