@@ -157,8 +157,8 @@ ERR_ROUTINE:
         remain = listV.Width - totColWidth
         ' AndAlso prevents the Columns(-1) lookup when there are no columns; a negative remain,
         ' from columns wider than the list, leaves the last column as it is.
-        If nCol > 0 AndAlso listV.Columns(nCol - 1).Width < remain Then
-            setColWidth(listV, nCol - 1, remain)
+        If nCol > 0 AndAlso remain > 0 Then
+            setColWidth(listV, nCol - 1, listV.Columns(nCol - 1).Width + remain)
         End If
     End Sub
 
