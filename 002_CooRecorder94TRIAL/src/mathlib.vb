@@ -52,7 +52,7 @@ Module Mathlib
     End Function
 
     Public Function degrees(ByVal x As Integer, ByVal y As Integer) As Double
-        If Math.Abs(x) < 0.01 Then
+        If Math.Abs(y) < 0.01 Then
             If x > 0 Then Return 0
             Return 180
         End If
@@ -314,7 +314,7 @@ Err_:
         If n >= lastIx Then Exit Function
 
         v = arr(n)
-        h = arr(firstIx)
+        h = arr(n)
         For i = firstIx To lastIx
             If Not ignoreZero Or arr(i) <> 0 Then
                 If arr(i) < v Then v = arr(i)
@@ -767,7 +767,7 @@ L1:
         If scanback(fName, p, ".") Then
             p -= 1
         Else
-            p = 1
+            p = fName.Length
         End If
 
         Return Mid(fName, 1, p)
@@ -1152,10 +1152,12 @@ Err_:
                 'Waits for the process to finish and optionally waits until the process is switched.
 
                 'Wait for process to finish
+                Dim outputTask = StandardOutputOfConsoleProcess.ReadToEndAsync()
                 SourceConsoleProc.WaitForExit(15000)
 
                 ' A process still running after the 15 s wait is killed and the call returns
-                ' False. Output is read only after the process has exited.
+                ' False. Output is collected while the process runs and split into lines after it
+                ' has exited.
                 If Not SourceConsoleProc.HasExited Then
                     SourceConsoleProc.Kill()
                     Return False
@@ -1170,8 +1172,9 @@ Err_:
                         Dim ConsoleResultArrayIndex As Integer = -1
                         ' At most 20 lines are kept; reading stops once ConsoleResultArray is
                         ' full.
+                        Dim outputReader As New StringReader(outputTask.Result)
                         Do
-                            ConsoleResult = StandardOutputOfConsoleProcess.ReadLine()
+                            ConsoleResult = outputReader.ReadLine()
                             readOK = True      ' 03-03-2019 preliminary solution
                             If ConsoleResult IsNot Nothing AndAlso
                                 (ConsoleResult <> "" Or Not suppressEmptyLines) Then
