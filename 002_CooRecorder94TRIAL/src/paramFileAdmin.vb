@@ -79,7 +79,7 @@ errorExit:
         If tryWriteParamToApplicationPath Then
             'try in the usere application data path
             tryWriteParamToApplicationPath = False
-            GoTo writeInAppPath
+            Resume writeInAppPath
         Else
             errorMessage("Could not write parameter file " & _fullParamFilename)
             Return (False)
