@@ -262,7 +262,7 @@ errorExit:
                 Exit For
             End If
         Next i
-        For i = b1 To colorPath.shadeUsed.Length - 1
+        For i = Math.Max(b1, 0) To colorPath.shadeUsed.Length - 1
             If Not colorPath.shadeUsed(i) Then
                 Exit For
             End If
@@ -335,8 +335,8 @@ errorExit:
                 ' Division result is rounded into an Integer. 41/2 gives 20.
                 sum = sum / sumCounter
             End If
-            If (forLateWood And sum < extremesum) Or _
-               (Not forLateWood And sum > extremesum) Then
+            If sumCounter > 0 AndAlso ((forLateWood And sum < extremesum) Or _
+               (Not forLateWood And sum > extremesum)) Then
                 extremesum = sum
                 extremeIndex = i
             End If
