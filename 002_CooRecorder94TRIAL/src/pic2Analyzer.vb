@@ -658,7 +658,7 @@ errHand:
                 highTrans = blackAreaCenter(aLine, topY - 1, 0) + yArrAbs + 2
                 bottTrans = blackAreaCenter(aLine, topY + 1, aLine.Length - 1) + yArrAbs - 1
 
-                If highTrans > yArrAbs Then
+                If highTrans > yArrAbs + 2 Then
                     highX = grayMatrix(startX + shortDistance, startY - (startY - highTrans) * (shortDistance / halfPtrDist)) < 125
                 End If
 
