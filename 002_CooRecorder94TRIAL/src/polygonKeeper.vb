@@ -51,6 +51,8 @@ Public Class polygonKeeper
     Public Function readXMLPolygons() As Boolean
         ' -------------------------------------
         Dim reader As Xml.XmlTextReader ' XmlTextReader         ' XmlTextReader reads in XML for parsing
+        Dim errNum As Integer
+        Dim errDesc As String
         Dim curPolygon As polygon
         Dim i As Integer
         ' Any runtime error jumps to XMLde, which closes the reader and returns False.
@@ -158,9 +160,11 @@ XMLclose:
         reader.Close()
         Exit Function
 ' Resume Next keeps a failing Close from raising a second error.
-XMLde: On Error Resume Next
+XMLde: errNum = Err.Number
+        errDesc = Err.Description
+        On Error Resume Next
         reader.Close()
-        MsgBox("XML Reader error: " & Err.Number & vbCrLf & Err.Description)
+        MsgBox("XML Reader error: " & errNum & vbCrLf & errDesc)
     End Function
 
     Public Function distributePolygons() As Boolean
@@ -170,6 +174,7 @@ XMLde: On Error Resume Next
         Dim comment As String
         Dim n As Integer
 
+        If polygons Is Nothing Then Return False
         For Each curPolygon In polygons
             ' Points are indexed from 0 here, while setupPolygon received numbers from 1.
             For i = 0 To curPolygon.points - 1
