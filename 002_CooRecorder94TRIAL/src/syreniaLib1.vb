@@ -245,8 +245,8 @@ ErrHandler:
             ' An empty result, from no #IMAGEFILE line or an unresolved lookup, matches no image
             ' and is not reported as missing.
             If posFiles(i) <> "" Then
-                ' Only a resolved name whose file does not exist goes into the list of .pos files
-                ' without an image.
+                ' Only a resolved name whose file does not exist, or a read error text, goes into
+                ' the list of .pos files without an image.
                 If Not Mathlib.lookfile(posFiles(i)) Then
                     posmiss = New _missedImage
                     With posmiss
@@ -371,6 +371,7 @@ errfinishing:
 ' Both the normal path (via Exit Do) and the error path reach this label, so the file is closed on
 ' each.
 errorfinish:
+        If Err.Number <> 0 Then resolvedImageNameInPosFile = "Error reading .pos file: " & Err.Description
         FileClose(file)
         Exit Function
 
