@@ -278,6 +278,7 @@ Friend Class frmCCToTarget
         chkShowOverlap.Checked = showOverlap
         chkShowBNDiff.Checked = showBNDiff
         chkShowYear.Checked = showYear
+        txtMinOverlap.Text = minOverlapForDisplay.ToString
         txtLowEndYear.Text = lowEndYear.ToString
         If highEndYear = 9999 Then
             ' 9999 means no upper year has been set yet. It is replaced by the first four
