@@ -55,7 +55,7 @@ Module Mathlib
     End Function
 
     Public Function degrees(ByVal x As Integer, ByVal y As Integer) As Double
-        If Math.Abs(x) < 0.01 Then
+        If Math.Abs(y) < 0.01 Then
             If x > 0 Then
                 degrees = 0
             Else
