@@ -323,6 +323,7 @@ L0:
         fileContent = tmp
 ' The label also runs on the normal path, so the file is closed whether or not reading failed.
 L0:
+        If Err.Number <> 0 Then MsgBox("Could not read " & fileName & ":" & vbCrLf & Err.Description)
         FileClose(FileNum)
 
     End Function
