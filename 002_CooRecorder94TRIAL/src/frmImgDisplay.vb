@@ -811,7 +811,8 @@ dAna2:
         Static oldV As Double
         Dim scrollRelPos As Double
         Dim VsNew As Double = VScroller.Value
-        If VsNew = oldV Then Exit Sub
+        Dim topForValue As Integer = minMaxEnclose(CInt(-(VsNew / SMAX) * (imgY - panelY)), 0 - (imgY - panelY), 0)
+        If VsNew = oldV And imgTop = topForValue Then Exit Sub
         oldV = VsNew
         scrollRelPos = VsNew / SMAX
         imgTop = -scrollRelPos * (imgY - panelY)
