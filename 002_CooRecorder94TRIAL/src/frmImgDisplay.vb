@@ -1951,6 +1951,7 @@ Eh:
         points.AddLine(cornerPoint(2), cornerPoint(3))
         points.AddLine(cornerPoint(3), cornerPoint(0))
         g.DrawPath(myPen, points)
+        points.Dispose()
 
     End Sub
 
