@@ -98,9 +98,9 @@ Friend Class frmEditMemberProperties
             For i = 1 To .propertyKeys
                 extra = .propertyKey(i)
                 sz = UCase(extra)
-                ' Matching is case-insensitive on the key followed by "#". With "Site#Age#" and
+                ' Matching is case-insensitive on the whole key between "#"s. With "Site#Age#" and
                 ' header keys Site and Species, the result is "Site#Age#Species#".
-                If InStr(ucKeys, sz & "#") = 0 Then
+                If InStr("#" & ucKeys, "#" & sz & "#") = 0 Then
                     encodedKeys = encodedKeys & extra & "#"
                 End If
             Next i
@@ -361,7 +361,9 @@ errorhandling:
         Dim i As Integer, amIExtraExtraElement As Boolean, s As String, maxw As Integer
 
         ' Clear existing controls
-        If panelToUse.Controls.Count > 0 Then panelToUse.Controls.Clear()
+        Do While panelToUse.Controls.Count > 0
+            panelToUse.Controls(0).Dispose()
+        Loop
 
         freeTop = 15 'start text 15 distance from top of panel
         ' Arrays are sized keys+1 and index 0 stays unused, matching the 1-based rows.
@@ -671,6 +673,7 @@ leave:
             ' sortOrder is +1 or -1 and flips every result, so one comparer gives both directions.
             ' With sortOrder 1, "Age" against "Site" returns 1, putting Site first.
             If isSyreniaTag(s1) And Not isSyreniaTag(s2) Then Return -1 * thisForm.sortOrder
+            If isSyreniaTag(s2) And Not isSyreniaTag(s1) Then Return 1 * thisForm.sortOrder
             If s1 < s2 Then Return 1 * thisForm.sortOrder
             If s1 = s2 Then Return 0
             Return -1 * thisForm.sortOrder
