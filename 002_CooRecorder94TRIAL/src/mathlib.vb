@@ -299,8 +299,7 @@ Err_:
 
         On Error GoTo Err_
 
-        ' On False, isMin and isMax are untouched. False also comes when the first counted element
-        ' is lastIx, which includes a one-element range.
+        ' On False, isMin and isMax are untouched.
         If lastIx < firstIx Then Return False
         n = firstIx
         If ignoreZero Then
@@ -311,7 +310,7 @@ Err_:
                 End If
             Next
         End If
-        If n >= lastIx Then Exit Function
+        If n > lastIx Then Exit Function
 
         v = arr(n)
         h = arr(n)
@@ -377,12 +376,10 @@ Err_:
         Next
         dimension = t.Length - i + 1
         If dimension = 0 Then Exit Function
-        ' The cap limits only frontString and highNumber. lowNumber still converts the whole digit
-        ' run; a run beyond Integer range raises and returns False after frontString is already
-        ' set.
+        ' At most nine digits are used, so highNumber = 10^9 - 1 still fits an Integer.
         dimension = Math.Min(dimension, 9)
         frontString = Mid(t, 1, t.Length - dimension)
-        lowNumber = CInt(Mid(t, i))
+        lowNumber = CInt(Mid(t, t.Length - dimension + 1))
         highNumber = CInt(10 ^ dimension) - 1
         Return True
 Err_:
