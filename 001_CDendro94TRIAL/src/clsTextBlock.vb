@@ -665,14 +665,14 @@ finish:
         rwlHeaderCore = rwlHeaderCore & t & tt
         tt = ""
         ' The remaining keys that are neither RWL keys nor the comment follow as "key=value; "
-        ' pairs. A break is inserted before a pair once the text so far is longer than 70
+        ' pairs. A break is inserted before a pair once the current line is longer than 70
         ' characters.
         For i = 1 To propertyKeys()
             tagName = propertyKey(i)
             t = propertyValue(tagName, False)
             If UCase(tagName) <> RWLKey(rwlKeyT.eComment) And t <> "" Then
                 If Not isRWLKey(tagName) Then
-                    If tt.Length > 70 Then
+                    If Len(tt) - InStrRev(tt, vbLf) > 70 Then
                         tt = tt & vbCrLf
                     End If
                     tt = tt & tagName & "=" & t & "; "
