@@ -434,7 +434,7 @@ L0:
                 scaleMyYDw = ydw / chainDetrendMax
                 If refForPlotExist Then
                     If refDetrendMax > 0 Then scaleRefYDw = ydw / refDetrendMax
-                    If mdiDendro.refChainSecondary IsNot Nothing Then scaleRefSecYDw = ydw / refSecDetrendMax
+                    If mdiDendro.refChainSecondary IsNot Nothing AndAlso refSecDetrendMax > 0 Then scaleRefSecYDw = ydw / refSecDetrendMax
                 End If
                 ' With base = ydw + min * scale, base - v * scale puts min at ydw and max at 0.
                 ' For example, ydw 200, min -1 and max 3 give scale 50 and base 150.
