@@ -452,20 +452,28 @@ L0:
     End Sub
 
     Private Sub txtBlockLength_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtBlockLength.TextChanged
+        On Error GoTo BadValues
         ' Empty text is left alone, so the user can clear the box and retype.
         If txtBlockLength.Text <> "" Then
             If Not isDigits(txtBlockLength.Text) Then txtBlockLength.Text = "0" : BeepNow() : Exit Sub
 
             If CInt(txtBlockLength.Text) <> 0 Then dBlockLng = CInt(txtBlockLength.Text)
         End If
+        Exit Sub
+BadValues:
+        txtBlockLength.Text = "0" : BeepNow()
     End Sub
 
     Private Sub txtBlockDist_TextChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles txtBlockDist.TextChanged
+        On Error GoTo BadValues
         If txtBlockDist.Text <> "" Then
             If Not isDigits(txtBlockDist.Text) Then txtBlockDist.Text = "0" : BeepNow() : Exit Sub
 
             If CInt(txtBlockDist.Text) <> 0 Then dBlockDist = CInt(txtBlockDist.Text)
         End If
+        Exit Sub
+BadValues:
+        txtBlockDist.Text = "0" : BeepNow()
     End Sub
 
 
