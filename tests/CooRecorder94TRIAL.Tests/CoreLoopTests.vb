@@ -132,6 +132,26 @@ Public Class CoreLoopTests
     End Sub
 
     <Fact>
+    Public Sub OpenImageWithUnsavedChangesTellsToSaveOrCloseFirst()
+        Dim main As frmMain = Program.Main()
+        Reset(main)
+        Dim pos As String = ProgramHarness.SampleCopy("coorecorder", "S1.pos", "sample.png")
+        ProgramHarness.OnUI(Sub() Assert.True(main.openPosFile(pos, False)))
+        ' Erasing points changes the data but leaves File > Open image enabled.
+        Answering(Sub()
+                      Key(main, Keys.E)
+                      ClickImage(main, 400, 100)
+                      ClickImage(main, 200, 100)
+                  End Sub, Answer(Of frmMsg)(Sub(d) d.cmdOK.PerformClick()))
+        Dim msgs = ProgramHarness.MessagesDuring(Sub() main.mnuOpenImg.PerformClick())
+        Assert.Contains(msgs, Function(m) m.StartsWith("Your data has changed"))
+        ProgramHarness.OnUI(Sub()
+                                Assert.Equal(pos, CooRparameters.dataPOSFilename)
+                                Assert.True(DataBox.changedData)
+                            End Sub)
+    End Sub
+
+    <Fact>
     Public Sub DpiDialogTakesAPixelWidthSwitchesToPixelsAndRawAndRefusesABadDpi()
         Dim main As frmMain = Program.Main()
         OpenSampleImage(main)
