@@ -443,6 +443,19 @@ Public Class CoreLoopTests
     End Sub
 
     <Fact>
+    Public Sub ClosingTheSetYearBoxLeavesTheDataUnchanged()
+        Dim main As frmMain = Program.Main()
+        Reset(main)
+        Dim pos As String = ProgramHarness.SampleCopy("coorecorder", "S1.pos", "sample.png")
+        ProgramHarness.OnUI(Sub() Assert.True(main.openPosFile(pos, False)))
+        Answering(Sub() Key(main, Keys.Y), Answer(Of frmSetYear)(Sub(d) d.Close()))
+        ProgramHarness.OnUI(Sub()
+                                Assert.False(DataBox.changedData)
+                                Assert.False(main.mnuSave.Enabled)
+                            End Sub)
+    End Sub
+
+    <Fact>
     Public Sub OpenAPosFileWithItsImageAndItsExtras()
         Dim main As frmMain = Program.Main()
         Reset(main)
