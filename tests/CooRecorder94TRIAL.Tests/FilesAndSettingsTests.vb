@@ -147,6 +147,27 @@ Public Class FilesAndSettingsTests
         ProgramHarness.OnUI(Sub() main.mnuCloseCoord.PerformClick())
     End Sub
 
+    ' Job 17: Save of data read from an XML file asks for a .pos name and writes there.
+    <Fact>
+    Public Sub SaveAfterOpeningXmlAsksForANameAndWritesThere()
+        Dim main As frmMain = Program.Main()
+        Dim xml As String = ProgramHarness.SampleCopy("coorecorder", "X1_coords.xml", "sample.png")
+        Dim pos As String = IO.Path.Combine(IO.Path.GetDirectoryName(xml), "X1_saved.pos")
+        UserActions.FileName(pos)
+        ProgramHarness.MessagesDuring(Sub()
+                                          main.openPosFile(xml, False)
+                                          CoreLoopTests.Key(main, Keys.S)
+                                          CoreLoopTests.ClickImage(main, 140, 60)
+                                          CoreLoopTests.Key(main, Keys.R)
+                                          CoreLoopTests.ClickImage(main, 150, 60)
+                                          main.mnuSave.PerformClick()
+                                      End Sub)
+        Assert.True(IO.File.Exists(pos))
+        Assert.Contains("100 50  150 60  180 55 #wing1", IO.File.ReadAllLines(pos))
+        Assert.Equal(pos, ProgramHarness.OnUI(Function() CooRparameters.dataPOSFilename))
+        ProgramHarness.OnUI(Sub() main.mnuCloseCoord.PerformClick())
+    End Sub
+
     ' A 60-year reference dated 2019 and a .pos of 35 rings on sample.png whose widths (pixels) are the reference's
     ' rings 11..45, so the sample's outermost ring is 10 years older than the reference's.
     Private Shared Function crossDatingFiles(ByRef refFile As String) As String
