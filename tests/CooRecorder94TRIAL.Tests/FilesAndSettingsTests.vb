@@ -317,6 +317,36 @@ Public Class FilesAndSettingsTests
                                       End Sub)
     End Sub
 
+    ' Job 20: a cancelled image folder choice keeps the image tree empty, and OK keeps the new project name.
+    <Fact>
+    Public Sub CancelledImageFolderKeepsTheImageTreeEmptyAndOkTheNewName()
+        Dim main As frmMain = Program.Main()
+        Dim posDir As String = IO.Path.GetDirectoryName(ProgramHarness.SampleCopy("coorecorder", "S1.pos")) & "/"
+        ProgramHarness.MessagesDuring(Sub()
+                                          main.mnuOpenProject.PerformClick()
+                                          Dim f As frmProjects = CooRecorder94TRIAL.My.MyProject.Forms.frmProjects
+                                          f.cmdDefaultSettings.PerformClick()
+                                          f.txtPosFilesDirectories.Text = posDir
+                                          f.cmdOK.PerformClick()
+                                      End Sub)
+        UserActions.OnForm("DialogForm", Sub(d) d.DialogResult = DialogResult.Cancel)
+        ProgramHarness.MessagesDuring(Sub()
+                                          main.mnuOpenProject.PerformClick()
+                                          Dim f As frmProjects = CooRecorder94TRIAL.My.MyProject.Forms.frmProjects
+                                          UserActions.Click(f.txtImageFilesDirectories)
+                                          f.txtProjectName.Text = "Renamed"
+                                          f.cmdOK.PerformClick()
+                                      End Sub)
+        Assert.Equal("", ProgramHarness.OnUI(Function() CooRparameters.p_projectImgPath))
+        Assert.Equal("Renamed", ProgramHarness.OnUI(Function() CooRparameters.p_projectName))
+        ProgramHarness.MessagesDuring(Sub()
+                                          main.mnuOpenProject.PerformClick()
+                                          Dim f As frmProjects = CooRecorder94TRIAL.My.MyProject.Forms.frmProjects
+                                          f.cmdDefaultSettings.PerformClick()
+                                          f.cmdOK.PerformClick()
+                                      End Sub)
+    End Sub
+
     ' Job 21: settings of an old parameter file are taken in; Other settings > Standard settings + OK write crecord5.par.
     <Fact>
     Public Sub OldParameterFileSettingsAreRetrievedAndOtherSettingsSaved()
