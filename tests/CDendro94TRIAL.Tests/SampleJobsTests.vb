@@ -251,6 +251,22 @@ Public Class SampleJobsTests
                          End Sub)
     End Sub
 
+    <Fact>
+    Public Sub ZoomingInFromJustAboveTheFirstStepLandsOnIt()
+        Dim smp As ringChain = OpenSample(ProgramHarness.SampleCopy("cdendro", "S01.pos"))
+        Try
+            Dim zoomed As String = ProgramHarness.OnUI(Function()
+                                                           smp.frm.SSTab1.SelectedIndex = 1
+                                                           Handler(smp.frm, "setYearsPerLng", 1.3F)
+                                                           Handler(smp.frm, "cmdTimeScale0_MouseDown", smp.frm.cmdTimeScale0, LeftClick)
+                                                           Return smp.frm.lblScaleInfo.Text
+                                                       End Function)
+            Assert.Equal("Relative time scale 1:1", zoomed)
+        Finally
+            CloseWindows(smp)
+        End Try
+    End Sub
+
     ' ---- Job 11: crossdating quality functions ----
 
     <Fact>
