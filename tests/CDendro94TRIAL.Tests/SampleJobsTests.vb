@@ -310,6 +310,20 @@ Public Class SampleJobsTests
                          End Sub)
     End Sub
 
+    <Fact>
+    Public Sub ABlockDistanceTooLongForANumberBecomesZero()
+        Dim smp As ringChain = OpenSample(ProgramHarness.SampleCopy("cdendro", "S01.pos"))
+        Try
+            Dim shown As String = ProgramHarness.OnUI(Function()
+                                                          smp.frm.txtBlockDist.Text = "99999999999"
+                                                          Return smp.frm.txtBlockDist.Text
+                                                      End Function)
+            Assert.Equal("0", shown)
+        Finally
+            CloseWindows(smp)
+        End Try
+    End Sub
+
     ' ---- Job 12: skeleton plot and its settings ----
 
     <Fact>
