@@ -346,6 +346,29 @@ Public Class CollectionJobsTests
     End Sub
 
     <Fact>
+    Public Sub Job25_AnEmptyBlockwiseLengthLeftUntickedDoesNotStopTheRun()
+        Dim d As String = Dir("COLL.rwl", "REF01.wid")
+        Dim t As frmCollection = SeedTarget(d)
+        Dim f As frmCollection = OpenCollection(IO.Path.Combine(d, "COLL.rwl"))
+        Try
+            ProgramHarness.OnUI(
+                Sub()
+                    AnswerDialog("frmAddSpec", "cmdOK", Sub(a)
+                                                            CType(a.Controls.Find("chkStop", True)(0), CheckBox).Checked = False
+                                                            Dim blockwise = CType(a.Controls.Find("chkBlockwiseMatching", True)(0), CheckBox)
+                                                            blockwise.Checked = True
+                                                            a.Controls.Find("txtBlockwiseLength", True)(0).Text = ""
+                                                            blockwise.Checked = False
+                                                        End Sub)
+                    f.cmdTryAddMembers.PerformClick()
+                    Assert.Equal("REF01:0 -  119,TST001:5 -  109,TST002:0 -   95", Offsets(t))
+                End Sub)
+        Finally
+            CloseAllWindows(MainForm)
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub Job25_IncrementalModeOpensEachCandidateAndContinuesAfterAdding()
         Dim d As String = Dir("COLL.rwl", "REF01.wid")
         Dim t As frmCollection = SeedTarget(d)
