@@ -297,6 +297,31 @@ Public Class OpenJobsTests
     End Sub
 
     <Fact>
+    Public Sub Job06_AnEmptyScaleFactorKeepsTheColumnValues()
+        Dim csv As String = ProgramHarness.SampleCopy("cdendro", "COLUMN_single.csv")
+        Dim wid As String = IO.Path.Combine(IO.Path.GetDirectoryName(csv), "COL2.wid")
+        WhenShown(Of frmColumnExtractor)(
+            Sub(f)
+                AnswerNextFileDialog(csv)
+                CType(f.Controls.Find("cmdPasteFromFile", True)(0), Button).PerformClick()
+                CType(f.Controls.Find("rdSeparatorComma", True)(0), RadioButton).Checked = True
+                f.Controls.Find("txtFirstDataRowNumber", True)(0).Text = "2"
+                CType(f.Controls.Find("cmdFindColumnsAndRows", True)(0), Button).PerformClick()
+                f.Controls.Find("txtColumnNumber", True)(0).Text = "2"
+                CType(f.Controls.Find("cmdReadInputColumn", True)(0), Button).PerformClick()
+                f.Controls.Find("txtScaleFactor", True)(0).Text = ""
+                AnswerNextFileDialog(wid)
+                CType(f.Controls.Find("cmdConvertAndSave", True)(0), Button).PerformClick()
+            End Sub)
+        ProgramHarness.OnUI(Sub() main.mnuImportASingleColumnOfDataFromATable.PerformClick())
+
+        ' The youngest year comes first in the .wid file.
+        Dim column = IO.File.ReadAllLines(csv).Skip(1).Select(Function(l) CDbl(Val(l.Split(","c)(1)))).Reverse()
+        Dim written = IO.File.ReadAllLines(wid).Where(Function(l) Not l.StartsWith("#")).Select(Function(l) CDbl(Val(l)))
+        Assert.Equal(column, written)
+    End Sub
+
+    <Fact>
     Public Sub Job07_SampleAndDecadalFilesAreAddedToTheTarget()
         Dim dir As String = IO.Path.GetDirectoryName(ProgramHarness.SampleCopy("cdendro", "REF01.wid", "COLL.rwl"))
         Dim c As dendroCollection = ProgramHarness.OnUI(Function() main.mnuNewCollection_Click("ADDTO"))
