@@ -278,6 +278,7 @@ Friend Class frmCCToTarget
         chkShowOverlap.Checked = showOverlap
         chkShowBNDiff.Checked = showBNDiff
         chkShowYear.Checked = showYear
+        txtMinOverlap.Text = minOverlapForDisplay.ToString
         txtLowEndYear.Text = lowEndYear.ToString
         If highEndYear = 9999 Then
             ' 9999 means no upper year has been set yet. It is replaced by the first four
@@ -337,7 +338,7 @@ Friend Class frmCCToTarget
             reply = reply & "Overlap"
             groupCount = groupCount + 1
         End If
-        If showBNDiff Then
+        If _showBNDiff() Then
             If groupCount > 0 Then
                 reply = reply & ", "
             End If

@@ -121,6 +121,8 @@ L0:
                     If colIx < columnIx Then
                         If delimitorPos > 0 Then
                             i = delimitorPos + ctrl.delimiter.Length
+                        Else
+                            Exit Function
                         End If
                     End If
                 Next
@@ -321,6 +323,7 @@ L0:
         fileContent = tmp
 ' The label also runs on the normal path, so the file is closed whether or not reading failed.
 L0:
+        If Err.Number <> 0 Then MsgBox("Could not read " & fileName & ":" & vbCrLf & Err.Description)
         FileClose(FileNum)
 
     End Function
@@ -603,12 +606,14 @@ L0:
 
         FileOpen(FileNum, fileNameString, OpenMode.Output)
         PrintLine(FileNum, dataString)
-
-L0:
         FileClose(FileNum)
 
         MsgBox(dataString.Length.ToString & _
                " characters have been written to " & fileNameString)
+        Exit Sub
+L0:
+        MsgBox("Nothing was written: " & Err.Description)
+        FileClose(FileNum)
     End Sub
 
     Private Function get_fh_Output_filename() As String

@@ -251,6 +251,22 @@ Public Class SampleJobsTests
                          End Sub)
     End Sub
 
+    <Fact>
+    Public Sub ZoomingInFromJustAboveTheFirstStepLandsOnIt()
+        Dim smp As ringChain = OpenSample(ProgramHarness.SampleCopy("cdendro", "S01.pos"))
+        Try
+            Dim zoomed As String = ProgramHarness.OnUI(Function()
+                                                           smp.frm.SSTab1.SelectedIndex = 1
+                                                           Handler(smp.frm, "setYearsPerLng", 1.3F)
+                                                           Handler(smp.frm, "cmdTimeScale0_MouseDown", smp.frm.cmdTimeScale0, LeftClick)
+                                                           Return smp.frm.lblScaleInfo.Text
+                                                       End Function)
+            Assert.Equal("Relative time scale 1:1", zoomed)
+        Finally
+            CloseWindows(smp)
+        End Try
+    End Sub
+
     ' ---- Job 11: crossdating quality functions ----
 
     <Fact>
@@ -292,6 +308,20 @@ Public Class SampleJobsTests
                                                      End Sub)
                              End Try
                          End Sub)
+    End Sub
+
+    <Fact>
+    Public Sub ABlockDistanceTooLongForANumberBecomesZero()
+        Dim smp As ringChain = OpenSample(ProgramHarness.SampleCopy("cdendro", "S01.pos"))
+        Try
+            Dim shown As String = ProgramHarness.OnUI(Function()
+                                                          smp.frm.txtBlockDist.Text = "99999999999"
+                                                          Return smp.frm.txtBlockDist.Text
+                                                      End Function)
+            Assert.Equal("0", shown)
+        Finally
+            CloseWindows(smp)
+        End Try
     End Sub
 
     ' ---- Job 12: skeleton plot and its settings ----

@@ -147,6 +147,27 @@ Public Class FilesAndSettingsTests
         ProgramHarness.OnUI(Sub() main.mnuCloseCoord.PerformClick())
     End Sub
 
+    ' Job 17: Save of data read from an XML file asks for a .pos name and writes there.
+    <Fact>
+    Public Sub SaveAfterOpeningXmlAsksForANameAndWritesThere()
+        Dim main As frmMain = Program.Main()
+        Dim xml As String = ProgramHarness.SampleCopy("coorecorder", "X1_coords.xml", "sample.png")
+        Dim pos As String = IO.Path.Combine(IO.Path.GetDirectoryName(xml), "X1_saved.pos")
+        UserActions.FileName(pos)
+        ProgramHarness.MessagesDuring(Sub()
+                                          main.openPosFile(xml, False)
+                                          CoreLoopTests.Key(main, Keys.S)
+                                          CoreLoopTests.ClickImage(main, 140, 60)
+                                          CoreLoopTests.Key(main, Keys.R)
+                                          CoreLoopTests.ClickImage(main, 150, 60)
+                                          main.mnuSave.PerformClick()
+                                      End Sub)
+        Assert.True(IO.File.Exists(pos))
+        Assert.Contains("100 50  150 60  180 55 #wing1", IO.File.ReadAllLines(pos))
+        Assert.Equal(pos, ProgramHarness.OnUI(Function() CooRparameters.dataPOSFilename))
+        ProgramHarness.OnUI(Sub() main.mnuCloseCoord.PerformClick())
+    End Sub
+
     ' A 60-year reference dated 2019 and a .pos of 35 rings on sample.png whose widths (pixels) are the reference's
     ' rings 11..45, so the sample's outermost ring is 10 years older than the reference's.
     Private Shared Function crossDatingFiles(ByRef refFile As String) As String
@@ -290,6 +311,36 @@ Public Class FilesAndSettingsTests
         Assert.Equal(posDir, ProgramHarness.OnUI(Function() CooRparameters.p_projectPosPath))
         Assert.Equal(root & "/", ProgramHarness.OnUI(Function() CooRparameters.p_projectFilesPath))
         ProgramHarness.MessagesDuring(Sub()
+                                          Dim f As frmProjects = CooRecorder94TRIAL.My.MyProject.Forms.frmProjects
+                                          f.cmdDefaultSettings.PerformClick()
+                                          f.cmdOK.PerformClick()
+                                      End Sub)
+    End Sub
+
+    ' Job 20: a cancelled image folder choice keeps the image tree empty, and OK keeps the new project name.
+    <Fact>
+    Public Sub CancelledImageFolderKeepsTheImageTreeEmptyAndOkTheNewName()
+        Dim main As frmMain = Program.Main()
+        Dim posDir As String = IO.Path.GetDirectoryName(ProgramHarness.SampleCopy("coorecorder", "S1.pos")) & "/"
+        ProgramHarness.MessagesDuring(Sub()
+                                          main.mnuOpenProject.PerformClick()
+                                          Dim f As frmProjects = CooRecorder94TRIAL.My.MyProject.Forms.frmProjects
+                                          f.cmdDefaultSettings.PerformClick()
+                                          f.txtPosFilesDirectories.Text = posDir
+                                          f.cmdOK.PerformClick()
+                                      End Sub)
+        UserActions.OnForm("DialogForm", Sub(d) d.DialogResult = DialogResult.Cancel)
+        ProgramHarness.MessagesDuring(Sub()
+                                          main.mnuOpenProject.PerformClick()
+                                          Dim f As frmProjects = CooRecorder94TRIAL.My.MyProject.Forms.frmProjects
+                                          UserActions.Click(f.txtImageFilesDirectories)
+                                          f.txtProjectName.Text = "Renamed"
+                                          f.cmdOK.PerformClick()
+                                      End Sub)
+        Assert.Equal("", ProgramHarness.OnUI(Function() CooRparameters.p_projectImgPath))
+        Assert.Equal("Renamed", ProgramHarness.OnUI(Function() CooRparameters.p_projectName))
+        ProgramHarness.MessagesDuring(Sub()
+                                          main.mnuOpenProject.PerformClick()
                                           Dim f As frmProjects = CooRecorder94TRIAL.My.MyProject.Forms.frmProjects
                                           f.cmdDefaultSettings.PerformClick()
                                           f.cmdOK.PerformClick()
