@@ -580,23 +580,23 @@ err_:
         '20141128
         Dim problemOrNoCIData As Boolean
         Dim msg As String
-        Dim noCIData As Boolean
-        Dim problemWithCalibration As Boolean
-        Dim problemWithCIBaseline As Boolean
+        Dim CIDataForWid As Boolean
+        Dim CIDataForPos As Boolean
+        Dim CIDataForDeltaFile As Boolean
         Dim commandCompletedOk As Boolean
         Dim msg2 As String
         Dim newFileName As String
 
         msg = ""
-        noCIData = False
-        problemWithCalibration = False
-        problemWithCIBaseline = False
-        problemOrNoCIData = calibrationLookup.calibrationProblemOrNoCIDataForWidfiles(msg, noCIData, problemWithCalibration, problemWithCIBaseline)
+        CIDataForWid = False
+        CIDataForPos = False
+        CIDataForDeltaFile = False
+        problemOrNoCIData = calibrationLookup.calibrationProblemOrNoCIDataForWidfiles(msg, CIDataForWid, CIDataForPos, CIDataForDeltaFile)
         If problemOrNoCIData Then
 
             ' A problem without any of these flags and without unsaved data only shows the message
             ' and stops. Otherwise the user may continue.
-            If noCIData Or problemWithCalibration Or problemWithCIBaseline Or changedData Then
+            If CIDataForWid Or CIDataForPos Or CIDataForDeltaFile Or changedData Then
                 msg = msg & vbNewLine & vbNewLine & "Continue anyhow?"
                 If MsgBox(msg, MsgBoxStyle.OkCancel) = MsgBoxResult.Cancel Then
                     Exit Sub
@@ -623,7 +623,7 @@ err_:
             commandCompletedOk = makeSaveAs(newFileName, msg2)
         End If
 
-        If noCIData Then
+        If CIDataForWid Then
             ' Falls back to the current pos name when no Save As ran or it returned no name.
             If newFileName = "" Then newFileName = dataPOSFilename
 

@@ -248,20 +248,20 @@ Unavail:
                 MsgBox(fN)
             Else
                 Dim fullMessage As String
-                Dim ciData As Boolean
-                Dim calibrationphrase As Boolean
-                Dim isColor As Boolean
-                Dim complete As Boolean
+                Dim CIDataForWid As Boolean
+                Dim CIDataForPos As Boolean
+                Dim CIDataForDeltaFile As Boolean
+                Dim problemOrNoCIData As Boolean
                 Dim suggestToSaveWid As Boolean
 
                 fullMessage = ""
-                ciData = False
-                calibrationphrase = False
-                isColor = False
-                complete = calibrationLookup.calibrationProblemOrNoCIDataForWidfiles(fullMessage, ciData, calibrationphrase, isColor)
-                ' Saving .wid files is offered when CI data exists but the check is incomplete, or
-                ' whenever isColor is set.
-                suggestToSaveWid = (complete = False And ciData = True) Or isColor
+                CIDataForWid = False
+                CIDataForPos = False
+                CIDataForDeltaFile = False
+                problemOrNoCIData = calibrationLookup.calibrationProblemOrNoCIDataForWidfiles(fullMessage, CIDataForWid, CIDataForPos, CIDataForDeltaFile)
+                ' Saving .wid files is offered when CI data exists and no problem was found, or
+                ' whenever CIDataForDeltaFile is set.
+                suggestToSaveWid = (problemOrNoCIData = False And CIDataForWid = True) Or CIDataForDeltaFile
                 If suggestToSaveWid Then
                     If fN <> "" Then
                         fN = fN & vbCrLf & vbCrLf
