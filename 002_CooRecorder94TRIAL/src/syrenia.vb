@@ -48,7 +48,7 @@ Module syrenia
     Public Class imgSlice
         ' the source rectangle in an array of sliced images
         Public tooWideImg As Boolean
-        Public HBitmap As Bitmap ' |the bitmap for this slice
+        Public sliceBitmap As Bitmap ' |the bitmap for this slice
         Public sliceOwnRect As Rectangle
         Public sliceStartsAtSrc As Integer
         Public sliceEndsAtSrc As Integer
@@ -158,28 +158,28 @@ Module syrenia
         End Function
 
         ''' <summary>
-        ''' Zeroing the handle makes a second call do nothing.
+        ''' Clearing sliceBitmap makes a second call do nothing.
         ''' </summary>
         Public Sub release()
             ' releases the bitmap
-            If HBitmap IsNot Nothing Then
-                HBitmap.Dispose()
-                HBitmap = Nothing
+            If sliceBitmap IsNot Nothing Then
+                sliceBitmap.Dispose()
+                sliceBitmap = Nothing
             End If
         End Sub
 
     End Class
     Dim cancelled As Boolean = False
 
-    Private Function getHBitmapSegment(ByVal aBitmap As Bitmap, ByVal x As Integer, ByVal y As Integer) As Bitmap
+    Private Function getBitmapSegment(ByVal aBitmap As Bitmap, ByVal x As Integer, ByVal y As Integer) As Bitmap
         Dim ret As Rectangle
-        Return getHBitmapSegment(aBitmap, x, y, ret)
+        Return getBitmapSegment(aBitmap, x, y, ret)
     End Function
     ''' <summary>
     ''' The caller owns the returned bitmap and must release it with Dispose. rectInImg
     ''' receives the covered rectangle in image coordinates.
     ''' </summary>
-    Private Function getHBitmapSegment(ByVal aBitmap As Bitmap, ByVal x As Integer, ByVal y As Integer, ByRef rectInImg As Rectangle) As Bitmap
+    Private Function getBitmapSegment(ByVal aBitmap As Bitmap, ByVal x As Integer, ByVal y As Integer, ByRef rectInImg As Rectangle) As Bitmap
         ' returns a bitmap of a portion of at most MAXBUF x MAXBUF pixels
         ' of the bitmap (or whatever is left at the end of the bitmap)
         Dim newBitMap As Bitmap
@@ -245,7 +245,7 @@ Module syrenia
 terr:
         MsgBox("An error occurred in SyreniaDrawImage:" & vbCrLf & Err.Description)
     End Function
-    Public Function sliceImageInto_HBitmaps(ByRef img As Bitmap, ByVal tooWide As Boolean) As imgSlice()
+    Public Function sliceImageInto_Bitmaps(ByRef img As Bitmap, ByVal tooWide As Boolean) As imgSlice()
         Dim imgSize As Integer
         Dim numSlices As Integer
         Dim sliceArr() As imgSlice
@@ -259,13 +259,13 @@ terr:
             sliceArr(ix) = New imgSlice
             With sliceArr(ix)
                 If tooWide Then
-                    .HBitmap = getHBitmapSegment(img, ix * MAXBUF, 0, .sliceOwnRect)
+                    .sliceBitmap = getBitmapSegment(img, ix * MAXBUF, 0, .sliceOwnRect)
                 Else
-                    .HBitmap = getHBitmapSegment(img, 0, ix * MAXBUF, .sliceOwnRect)
+                    .sliceBitmap = getBitmapSegment(img, 0, ix * MAXBUF, .sliceOwnRect)
                 End If
                 .tooWideImg = tooWide
                 .sliceStartsAtSrc = ix * MAXBUF
-                ' Inclusive end. The last slice is shorter because getHBitmapSegment clips it.
+                ' Inclusive end. The last slice is shorter because getBitmapSegment clips it.
                 .sliceEndsAtSrc = .sliceStartsAtSrc + CInt(IIf(tooWide, .sliceOwnRect.Width, .sliceOwnRect.Height)) - 1
             End With
         Next
@@ -326,7 +326,7 @@ terr:
         ' they run along Y.
         If imgSlices Is Nothing Then
             source = New _source(widerSlice)
-            imgSlices = sliceImageInto_HBitmaps(thisBitmap, widerSlice)
+            imgSlices = sliceImageInto_Bitmaps(thisBitmap, widerSlice)
             sliceArrLength = imgSlices.Length
         End If
         ' Must precede the loops below, because every slice property reads source.
@@ -375,7 +375,7 @@ terr:
             With imgSlices(ix)
                 If .dataWithinSlice Then
                     g.InterpolationMode = Drawing2D.InterpolationMode.NearestNeighbor
-                    g.DrawImage(.HBitmap, .destRect, .sliceRect, GraphicsUnit.Pixel)
+                    g.DrawImage(.sliceBitmap, .destRect, .sliceRect, GraphicsUnit.Pixel)
                 End If
             End With
         Next
