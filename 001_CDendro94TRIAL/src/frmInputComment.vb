@@ -41,19 +41,19 @@ Friend Class frmInputComment
     End Sub
 
     ''' <summary>
-    ''' The answers go to dendroCollection.takeComment: retainOldComments as inFront (the comment
-    ''' goes before the old one) and retainComment as onNewLine. False means Cancel.
+    ''' The answers go to dendroCollection.takeComment: inFront (the comment goes before the old
+    ''' one) and onNewLine. False means Cancel.
     ''' </summary>
-    Public Function getComment(ByRef comment As String, ByRef retainOldComments As Boolean, ByRef retainComment As Boolean) As Boolean
+    Public Function getComment(ByRef comment As String, ByRef inFront As Boolean, ByRef onNewLine As Boolean) As Boolean
         txtComment.Text = comment
-        chkInFront.Checked = retainOldComments
-        chkNewLine.Checked = retainComment
+        chkInFront.Checked = inFront
+        chkNewLine.Checked = onNewLine
         pressedOK = False
         Me.ShowDialog()
         If pressedOK Then
             comment = txtComment.Text
-            retainOldComments = chkInFront.Checked
-            retainComment = chkNewLine.Checked
+            inFront = chkInFront.Checked
+            onNewLine = chkNewLine.Checked
         End If
         Return pressedOK
     End Function
