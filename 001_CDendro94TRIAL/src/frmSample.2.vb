@@ -23,18 +23,18 @@ Partial Friend Class frmSample
         Call Form_Initialize_Renamed()
     End Sub
 
-    Private cm As Boolean 'set once Form_Terminate_Renamed has run
+    Private terminated As Boolean 'set once Form_Terminate_Renamed has run
     'Form overrides dispose to clean up the component list.
     <System.Diagnostics.DebuggerNonUserCode()>
     Protected Overloads Overrides Sub Dispose(ByVal Disposing As Boolean)
         ' On the finalizer path (Disposing False), managed cleanup is skipped and only the base
         ' class is called.
         If Disposing Then
-            ' The cm flag makes Form_Terminate_Renamed run at most once, even if Dispose(True) is
+            ' The terminated flag makes Form_Terminate_Renamed run at most once, even if Dispose(True) is
             ' called repeatedly.
-            If Not cm Then
+            If Not terminated Then
                 Call Form_Terminate_Renamed()
-                cm = True
+                terminated = True
             End If
 
             ' components stays Nothing when the designer created no components, so it is checked
