@@ -317,8 +317,8 @@ Friend Class clsBNDStat
             szMinOverlapLine = "  Shortest block used: " & shortestBlock.ToString
         End If
 
-        ' Both tables are built before the sort test. The
-        ' averaging in each therefore runs on every call, whether the table is printed or not.
+        ' Both tables are built before the sort test. The averaging in each therefore runs on
+        ' every call, whether the table is printed or not.
         Dim BNDiffInfo As String = Me.BNDiffInfo
         Dim CorrInfo As String = Me.CorrInfo
         corrStatInfo = hd & System.Environment.NewLine _
