@@ -441,12 +441,12 @@ err_Renamed:
         Dim nextT, meanT, candNextT, candMeanT As Double
         Dim i, cand, blockStart, candBlock, matchLng, matchLag As Integer
         Dim why As String = "", rejects As String, txt As String = ""
-        Dim lowCorr As Single, bl, bd As Integer, extendedMsg, doCancel As Boolean
+        Dim lowCorr As Single, blockLength, blockDist As Integer, extendedMsg, doCancel As Boolean
         Dim rc As ringChain
 
         f = Nothing : succesTtest = 0 : succesOffset = 0 : blockName = ""
         If target Is Nothing OrElse target Is Me Then Exit Sub
-        frmAddSpec.extMsgAndBlockChecking(lowCorr, bl, bd, extendedMsg)
+        frmAddSpec.extMsgAndBlockChecking(lowCorr, blockLength, blockDist, extendedMsg)
         frmAddSpec.withBlockMatching(matchLng, matchLag)
         savedTargetChain = target.myRingchain
         On Error GoTo finish
