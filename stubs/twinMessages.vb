@@ -107,7 +107,7 @@ Public Module twinMessages
         Try
             Using client As New Net.Sockets.TcpClient()
                 client.Connect(Net.IPAddress.Loopback, hwnd)
-                Dim listener As Integer = New IO.BinaryReader(client.GetStream()).ReadInt32()
+                Call New IO.BinaryReader(client.GetStream()).ReadInt32() ' the listener's process id, not needed here
                 Dim writer As New IO.BinaryWriter(client.GetStream())
                 writer.Write(wMsg) : writer.Write(wParam) : writer.Write(lParam)
                 writer.Flush()
