@@ -44,7 +44,7 @@ Friend Class corridor
 
         ' The curves are stored as trend, floor and roof in slots 0, 1 and 2, only when
         ' forDetrender is set; a failed build returns the default False.
-        Dim corrDeTrender As deTrendDef.deTrender = _myRingChain.deTrenders(tsirkelIx.corridor)
+        Dim corrDeTrender As deTrendDef.deTrender = _myRingChain.deTrenders(eDETRENDED.eCORRIDORDETREND)
 
         If createCorridorData(corrDeTrender, dWArray, useOldMethod) Then
             If forDetrender Then
@@ -166,7 +166,7 @@ L0:
         End With
 
         If tooNarrow Then
-            MsgBox("Normalization problem for " & selectorsGlobal(tsirkelIx.Detrend).nameLong & ": Too narrow corridor for " + myRingchain.niceShortName + vbCrLf + "Change polynomial order! Or if the sample is a collection member: uncheck it!")
+            MsgBox("Normalization problem for " & selectorsGlobal(sortByT.eSORTBYCORRIDOR).nameLong & ": Too narrow corridor for " + myRingchain.niceShortName + vbCrLf + "Change polynomial order! Or if the sample is a collection member: uncheck it!")
         End If
 
         Return True
@@ -424,7 +424,7 @@ L0:
 
 
         If tooNarrow Then
-            MsgBox("Normalization problem for " & selectorsGlobal(tsirkelIx.Detrend).nameLong & ": Too narrow corridor for " + myRingchain.niceShortName + vbCrLf + "Change polynomial order! Or if the sample is a collection member: uncheck it!")
+            MsgBox("Normalization problem for " & selectorsGlobal(sortByT.eSORTBYCORRIDOR).nameLong & ": Too narrow corridor for " + myRingchain.niceShortName + vbCrLf + "Change polynomial order! Or if the sample is a collection member: uncheck it!")
         End If
 
         Return True

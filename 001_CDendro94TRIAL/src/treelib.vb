@@ -436,11 +436,6 @@ FalseAtError:
         eSORTBYPROP2YRSLIMITED
         eMAXSORTBY = 12
     End Enum
-    'The corridor method: its detrender in ringChain.deTrenders and its selector in selectorsGlobal
-    Public Enum tsirkelIx As Integer
-        corridor = eDETRENDED.eCORRIDORDETREND
-        Detrend = sortByT.eSORTBYCORRIDOR
-    End Enum
     Private _allowTabWarnings As Boolean = True
 
     Private disable_close_UnUsed_decadalfiles As Boolean = False
