@@ -104,7 +104,7 @@ Public Class CollectionJobsTests
     End Function
 
     <Fact>
-    Public Sub Job19_MembersAreCheckedDeletedOpenedAndCopiedToTheTarget()
+    Public Sub MembersAreCheckedDeletedOpenedAndCopiedToTheTarget()
         Dim d As String = Dir("COLL.rwl")
         Dim f As frmCollection = OpenCollection(IO.Path.Combine(d, "COLL.rwl"))
         Dim m As mdiDendro = MainForm
@@ -146,7 +146,7 @@ Public Class CollectionJobsTests
     End Sub
 
     <Fact>
-    Public Sub Job19_UncheckTooLowOverlapAsksTheLimitAndTestsAgainstTheReference()
+    Public Sub UncheckTooLowOverlapAsksTheLimitAndTestsAgainstTheReference()
         Dim d As String = Dir("COLL.rwl", "REF01.wid")
         SetReference(IO.Path.Combine(d, "REF01.wid"))
         Dim f As frmCollection = OpenCollection(IO.Path.Combine(d, "COLL.rwl"))
@@ -164,7 +164,7 @@ Public Class CollectionJobsTests
     End Sub
 
     <Fact>
-    Public Sub Job20_MeanValueSampleBecomesTheReferenceAndAllMembersArePlotted()
+    Public Sub MeanValueSampleBecomesTheReferenceAndAllMembersArePlotted()
         Dim d As String = Dir("COLL.rwl")
         Dim f As frmCollection = OpenCollection(IO.Path.Combine(d, "COLL.rwl"))
         Dim m As mdiDendro = MainForm
@@ -196,7 +196,7 @@ Public Class CollectionJobsTests
     End Sub
 
     <Fact>
-    Public Sub Job20_ReferenceCurveFromABigDecadalFile()
+    Public Sub ReferenceCurveFromABigDecadalFile()
         ' a .rwc (rwl with latewood) file: the menu gives no format, the extension names it
         Dim d As String = Dir("COLL.rwc")
         Dim m As mdiDendro = MainForm
@@ -214,7 +214,7 @@ Public Class CollectionJobsTests
     End Sub
 
     <Fact>
-    Public Sub Job21_EveryMemberIsTestedTowardsTheReference()
+    Public Sub EveryMemberIsTestedTowardsTheReference()
         Dim d As String = Dir("COLL.rwl", "REF01.wid")
         Dim ref As ringChain = SetReference(IO.Path.Combine(d, "REF01.wid"))
         Dim f As frmCollection = OpenCollection(IO.Path.Combine(d, "COLL.rwl"))
@@ -243,7 +243,7 @@ Public Class CollectionJobsTests
     End Sub
 
     <Fact>
-    Public Sub Job22_BadMatchingMembersAreUncheckedAndCancelRestoresThem()
+    Public Sub BadMatchingMembersAreUncheckedAndCancelRestoresThem()
         Dim d As String = Dir("COLL.rwl", "REF01.wid")
         SetReference(IO.Path.Combine(d, "REF01.wid"))
         Dim f As frmCollection = OpenCollection(IO.Path.Combine(d, "COLL.rwl"))
@@ -271,7 +271,7 @@ Public Class CollectionJobsTests
     End Sub
 
     <Fact>
-    Public Sub Job23_EachMemberIsTestedTowardsTheRest()
+    Public Sub EachMemberIsTestedTowardsTheRest()
         Dim f As frmCollection = OpenCollection(IO.Path.Combine(Dir("COLL.rwl"), "COLL.rwl"))
         Try
             ProgramHarness.OnUI(Sub()
@@ -286,7 +286,7 @@ Public Class CollectionJobsTests
     End Sub
 
     <Fact>
-    Public Sub Job24_CrossCorrelationMatricesOfMembersAndToTargetMembers()
+    Public Sub CrossCorrelationMatricesOfMembersAndToTargetMembers()
         Dim d As String = Dir("COLL.rwl", "REF01.wid", "MYCOLL.fil")
         Dim t As frmCollection = OpenCollection(IO.Path.Combine(d, "MYCOLL.fil"))
         ProgramHarness.OnUI(Sub() t.cmdSetTarget_Click())
@@ -322,7 +322,7 @@ Public Class CollectionJobsTests
     End Function
 
     <Fact>
-    Public Sub Job25_BestMembersAreAddedToTheTargetAtTheirMatch()
+    Public Sub BestMembersAreAddedToTheTargetAtTheirMatch()
         Dim d As String = Dir("COLL.rwl", "REF01.wid")
         Dim t As frmCollection = SeedTarget(d)
         Dim f As frmCollection = OpenCollection(IO.Path.Combine(d, "COLL.rwl"))
@@ -346,7 +346,7 @@ Public Class CollectionJobsTests
     End Sub
 
     <Fact>
-    Public Sub Job25_AnEmptyBlockwiseLengthLeftUntickedDoesNotStopTheRun()
+    Public Sub AnEmptyBlockwiseLengthLeftUntickedDoesNotStopTheRun()
         Dim d As String = Dir("COLL.rwl", "REF01.wid")
         Dim t As frmCollection = SeedTarget(d)
         Dim f As frmCollection = OpenCollection(IO.Path.Combine(d, "COLL.rwl"))
@@ -369,7 +369,7 @@ Public Class CollectionJobsTests
     End Sub
 
     <Fact>
-    Public Sub Job25_IncrementalModeOpensEachCandidateAndContinuesAfterAdding()
+    Public Sub IncrementalModeOpensEachCandidateAndContinuesAfterAdding()
         Dim d As String = Dir("COLL.rwl", "REF01.wid")
         Dim t As frmCollection = SeedTarget(d)
         Dim f As frmCollection = OpenCollection(IO.Path.Combine(d, "COLL.rwl"))

@@ -17,7 +17,7 @@ Public Class CollectionReportsTests
     End Function
 
     <Fact>
-    Public Sub Job26_NoteIsAddedSavedAsTextClearedAndTheReportClosedAndOpened()
+    Public Sub NoteIsAddedSavedAsTextClearedAndTheReportClosedAndOpened()
         Dim d As String = Dir("COLL.rwl")
         Dim f As frmCollection = OpenCollection(IO.Path.Combine(d, "COLL.rwl"))
         Dim m As mdiDendro = MainForm
@@ -48,7 +48,7 @@ Public Class CollectionReportsTests
     End Sub
 
     <Fact>
-    Public Sub Job27_TimeLinesDiagramOnScreenToFileAndClipboardWithTheTrialText()
+    Public Sub TimeLinesDiagramOnScreenToFileAndClipboardWithTheTrialText()
         Dim d As String = Dir("COLL.rwl", "REF01.wid", "MYCOLL.fil")
         Dim other As frmCollection = OpenCollection(IO.Path.Combine(d, "MYCOLL.fil"))
         Dim f As frmCollection = OpenCollection(IO.Path.Combine(d, "COLL.rwl"))
@@ -83,7 +83,7 @@ Public Class CollectionReportsTests
     End Sub
 
     <Fact>
-    Public Sub Job27_UndatedCollectionHasNoTimeLinesDiagram()
+    Public Sub UndatedCollectionHasNoTimeLinesDiagram()
         Dim m As mdiDendro = MainForm
         Try
             Dim msgs = ProgramHarness.MessagesDuring(Sub() m.mnuNewCollection_Click("Empty").frm.timeLinesDiagram())
@@ -95,7 +95,7 @@ Public Class CollectionReportsTests
     End Sub
 
     <Fact>
-    Public Sub Job28_ListOfMembersOfAllOpenCollectionsWithDiagrams()
+    Public Sub ListOfMembersOfAllOpenCollectionsWithDiagrams()
         Dim d As String = Dir("COLL.rwl", "REF01.wid", "MYCOLL.fil")
         OpenCollection(IO.Path.Combine(d, "MYCOLL.fil"))
         OpenCollection(IO.Path.Combine(d, "COLL.rwl"))
@@ -122,7 +122,7 @@ Public Class CollectionReportsTests
     End Sub
 
     <Fact>
-    Public Sub Job28_UnsavedCollectionsAreRefused()
+    Public Sub UnsavedCollectionsAreRefused()
         Dim m As mdiDendro = MainForm
         Try
             Dim msgs = ProgramHarness.MessagesDuring(Sub()
@@ -136,7 +136,7 @@ Public Class CollectionReportsTests
     End Sub
 
     <Fact>
-    Public Sub Job29_AlignByRingAgeObeysYearsToPith()
+    Public Sub AlignByRingAgeObeysYearsToPith()
         Dim d As String = Dir("COLL.rwl")
         IO.File.WriteAllText(IO.Path.Combine(d, "PITH.fil"), "#DENDRO" & vbCrLf & "#C DATED 2010" & vbCrLf & "COLL.rwl:TST001  5 - 109  #C#" & vbCrLf &
                              "COLL.rwl:TST003  10 - 69  #C#" & vbCrLf & "## YearsToPith=30" & vbCrLf)

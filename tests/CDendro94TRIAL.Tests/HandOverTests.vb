@@ -2,10 +2,10 @@ Imports CDendro94TRIAL
 
 Public Class HandOverTests
 
-    ' Job 30: CooRecorder posts a .pos name (its own BuildPostString.PostString, WM_USER 1024) to this program's window;
+    ' CooRecorder posts a .pos name (its own BuildPostString.PostString, WM_USER 1024) to this program's window;
     ' WndProc builds it byte pair by byte pair and SB_StringOK opens the file as a sample window when the zero pair comes.
     <Fact>
-    Public Sub Job30_PosNamePostedByCooRecorderOpensASampleWindow()
+    Public Sub PosNamePostedByCooRecorderOpensASampleWindow()
         Dim main As mdiDendro = Program.Main()
         Dim path As String = ProgramHarness.SampleCopy("coorecorder", "S1.pos", "sample.png")
         Dim h As IntPtr = twinMessages.MainWindowHandle(Process.GetCurrentProcess())

@@ -2,8 +2,8 @@ Imports CDendro94TRIAL
 Imports System.Reflection
 
 ''' <summary>
-''' What a user does in the program's own dialogs, for the tests of jobs 1-8 and 31-33: types a file name into the
-''' next file dialog and presses Open/Save, or works in the next shown dialog of a given type.
+''' What a user does in the program's own dialogs, for the tests: types a file name into the next file dialog and presses
+''' Open/Save, or works in the next shown dialog of a given type.
 ''' </summary>
 Friend Module UserAtDialogs
 
@@ -93,7 +93,7 @@ Public Class OpenJobsTests
     <InlineData("CHR01.crn", 120, True, 2010, 0.29)>
     <InlineData("ONE.rwl", 105, True, 2005, 0.79)>
     <InlineData("ONE.fh", 105, True, 2005, 0.79)>
-    Public Sub Job01_SamplesOpenEachSingleSampleFormatInASampleWindow(file As String, rings As Integer, dated As Boolean, year As Integer, youngest As Single)
+    Public Sub SamplesOpenEachSingleSampleFormatInASampleWindow(file As String, rings As Integer, dated As Boolean, year As Integer, youngest As Single)
         Dim dir As String = IO.Path.GetDirectoryName(ProgramHarness.SampleCopy("cdendro", "COLL.rwl", "COLL.fh", "CHR01.crn", "S01.pos", "S02.wid", "S03.d12", "S04.datw", "S05.d", "S06.cat"))
         ' single-sample .rwl and .fh: the first sample of the collection files
         IO.File.WriteAllLines(IO.Path.Combine(dir, "ONE.rwl"), IO.File.ReadAllLines(IO.Path.Combine(dir, "COLL.rwl")).Where(Function(l) l.StartsWith("TST001")))
@@ -108,7 +108,7 @@ Public Class OpenJobsTests
     End Sub
 
     <Fact>
-    Public Sub Job01_AMultiSampleRwlOpenedAsASampleIsReopenedAsACollection()
+    Public Sub AMultiSampleRwlOpenedAsASampleIsReopenedAsACollection()
         Dim path As String = ProgramHarness.SampleCopy("cdendro", "COLL.rwl")
 
         Dim msgs = OpenThroughMenu(main.mnuOpenSingleRwlFile, path)
@@ -124,7 +124,7 @@ Public Class OpenJobsTests
     <InlineData("COLL.fh", 0, 1)>
     <InlineData("MYCOLL.fil", 0, 1)>
     <InlineData("S04.datw", 0, 0)>
-    Public Sub Job01_OpenAnyOpensCommonFilesAsSampleOrCollectionByExtension(file As String, sampleWindows As Integer, collectionWindows As Integer)
+    Public Sub OpenAnyOpensCommonFilesAsSampleOrCollectionByExtension(file As String, sampleWindows As Integer, collectionWindows As Integer)
         Dim dir As String = IO.Path.GetDirectoryName(ProgramHarness.SampleCopy("cdendro", "S01.pos", "CHR01.crn", "COLL.fh", "MYCOLL.fil", "REF01.wid", "COLL.rwl", "S04.datw"))
 
         Dim msgs = OpenThroughMenu(main.mnuOpenANYCDendroFile, IO.Path.Combine(dir, file))
@@ -134,7 +134,7 @@ Public Class OpenJobsTests
     End Sub
 
     <Fact>
-    Public Sub Job01_OpenYoungestOpensTheNewestPosFileOfTheLastPosFolder()
+    Public Sub OpenYoungestOpensTheNewestPosFileOfTheLastPosFolder()
         Dim path As String = ProgramHarness.SampleCopy("cdendro", "S01.pos")
         OpenThroughMenu(main.mnuOpenPosFile, path)
         Dim newer As String = IO.Path.Combine(IO.Path.GetDirectoryName(path), "S09.pos")
@@ -152,7 +152,7 @@ Public Class OpenJobsTests
     <InlineData("COLL.rwc")>
     <InlineData("COLL.datc")>
     <InlineData("COLL_besancon.txt")>
-    Public Sub Job02_CollectionsOpenEachMultiSampleFormatInACollectionWindow(file As String)
+    Public Sub CollectionsOpenEachMultiSampleFormatInACollectionWindow(file As String)
         Dim path As String = ProgramHarness.SampleCopy("cdendro", file)
 
         Dim msgs = OpenThroughMenu(main.mnuNewCollectionFromDecadal, path)
@@ -165,7 +165,7 @@ Public Class OpenJobsTests
     End Sub
 
     <Fact>
-    Public Sub Job02_AFilCollectionTakesItsMembersFromTheFilesBesideIt()
+    Public Sub AFilCollectionTakesItsMembersFromTheFilesBesideIt()
         Dim path As String = ProgramHarness.SampleCopy("cdendro", "MYCOLL.fil", "REF01.wid", "COLL.rwl")
 
         Dim msgs = OpenThroughMenu(main.mnuNewCollectionFromDecadal, path)
@@ -178,7 +178,7 @@ Public Class OpenJobsTests
     End Sub
 
     <Fact>
-    Public Sub Job02_AFilMemberWhoseFileIsMissingIsToldAndLeftOut()
+    Public Sub AFilMemberWhoseFileIsMissingIsToldAndLeftOut()
         Dim path As String = ProgramHarness.SampleCopy("cdendro", "MYCOLL.fil", "COLL.rwl")
 
         Dim msgs = OpenThroughMenu(main.mnuNewCollectionFromDecadal, path)
@@ -189,7 +189,7 @@ Public Class OpenJobsTests
     End Sub
 
     <Fact>
-    Public Sub Job02_DendroDBIsReadWithThePrefixAndItsFhWriteIsTrialBlocked()
+    Public Sub DendroDBIsReadWithThePrefixAndItsFhWriteIsTrialBlocked()
         ' Below the dialogs of the DendroDB open (format, member prefix, .fh name), as openCollectionFiles joins it.
         Dim path As String = ProgramHarness.SampleCopy("cdendro", "COLL_dendrodb.dat")
         Dim c As dendroCollection = Nothing
@@ -208,7 +208,7 @@ Public Class OpenJobsTests
     End Sub
 
     <Fact>
-    Public Sub Job03_AGroupOpensItsCollectionsTellsTheMissingAndIsSavedAgain()
+    Public Sub AGroupOpensItsCollectionsTellsTheMissingAndIsSavedAgain()
         Dim dir As String = IO.Path.GetDirectoryName(ProgramHarness.SampleCopy("cdendro", "COLL.rwl", "COLL.fh"))
         Dim listed = {IO.Path.Combine(dir, "COLL.rwl"), IO.Path.Combine(dir, "COLL.fh")}
         IO.File.WriteAllLines(IO.Path.Combine(dir, "G.cdendrogrp"), {"# my group", listed(0), IO.Path.Combine(dir, "MISSING.rwl"), listed(1)})
@@ -223,7 +223,7 @@ Public Class OpenJobsTests
     End Sub
 
     <Fact>
-    Public Sub Job03_AGroupIsNotSavedWhileACollectionIsNotInItsOwnFile()
+    Public Sub AGroupIsNotSavedWhileACollectionIsNotInItsOwnFile()
         Dim path As String = ProgramHarness.SampleCopy("cdendro", "COLL.rwl")
         OpenThroughMenu(main.mnuNewCollectionFromDecadal, path)
         ProgramHarness.OnUI(Function() main.mnuNewCollection_Click("NEWONE"))
@@ -234,7 +234,7 @@ Public Class OpenJobsTests
     End Sub
 
     <Fact>
-    Public Sub Job04_ANewCollectionIsAnEmptyTarget()
+    Public Sub ANewCollectionIsAnEmptyTarget()
         Dim c As dendroCollection = ProgramHarness.OnUI(Function() main.mnuNewCollection_Click("MYTARGET"))
 
         Assert.Same(c, ProgramHarness.OnUI(Function() treelib.getTargetCollection()))
@@ -243,7 +243,7 @@ Public Class OpenJobsTests
     End Sub
 
     <Fact>
-    Public Sub Job05_AMultiColumnTableBecomesAHeidelbergFile()
+    Public Sub AMultiColumnTableBecomesAHeidelbergFile()
         Dim table As String = ProgramHarness.SampleCopy("cdendro", "TABLE_multicolumn.txt")
         Dim fh As String = IO.Path.Combine(IO.Path.GetDirectoryName(table), "Imported.fh")
         WhenShown(Of frmTabReader)(
@@ -268,7 +268,7 @@ Public Class OpenJobsTests
     End Sub
 
     <Fact>
-    Public Sub Job06_AColumnOfATableBecomesAWidSampleThatIsOpened()
+    Public Sub AColumnOfATableBecomesAWidSampleThatIsOpened()
         Dim csv As String = ProgramHarness.SampleCopy("cdendro", "COLUMN_single.csv")
         Dim wid As String = IO.Path.Combine(IO.Path.GetDirectoryName(csv), "COL2.wid")
         WhenShown(Of frmColumnExtractor)(
@@ -297,7 +297,7 @@ Public Class OpenJobsTests
     End Sub
 
     <Fact>
-    Public Sub Job06_AnEmptyScaleFactorKeepsTheColumnValues()
+    Public Sub AnEmptyScaleFactorKeepsTheColumnValues()
         Dim csv As String = ProgramHarness.SampleCopy("cdendro", "COLUMN_single.csv")
         Dim wid As String = IO.Path.Combine(IO.Path.GetDirectoryName(csv), "COL2.wid")
         WhenShown(Of frmColumnExtractor)(
@@ -322,7 +322,7 @@ Public Class OpenJobsTests
     End Sub
 
     <Fact>
-    Public Sub Job07_SampleAndDecadalFilesAreAddedToTheTarget()
+    Public Sub SampleAndDecadalFilesAreAddedToTheTarget()
         Dim dir As String = IO.Path.GetDirectoryName(ProgramHarness.SampleCopy("cdendro", "REF01.wid", "COLL.rwl"))
         Dim c As dendroCollection = ProgramHarness.OnUI(Function() main.mnuNewCollection_Click("ADDTO"))
 
@@ -341,7 +341,7 @@ Public Class OpenJobsTests
     End Sub
 
     <Fact>
-    Public Sub Job07_AddingNeedsATargetCollectionOnTop()
+    Public Sub AddingNeedsATargetCollectionOnTop()
         Dim path As String = ProgramHarness.SampleCopy("cdendro", "REF01.wid")
         OpenThroughMenu(main.mnuOpenWidFile, path)
 
@@ -351,7 +351,7 @@ Public Class OpenJobsTests
     End Sub
 
     <Fact>
-    Public Sub Job08_ReferenceAndSecondaryReferenceAreChosenAndCleared()
+    Public Sub ReferenceAndSecondaryReferenceAreChosenAndCleared()
         Dim dir As String = IO.Path.GetDirectoryName(ProgramHarness.SampleCopy("cdendro", "REF01.wid", "S02.wid"))
         OpenThroughMenu(main.mnuOpenWidFile, IO.Path.Combine(dir, "REF01.wid"))
         OpenThroughMenu(main.mnuOpenWidFile, IO.Path.Combine(dir, "S02.wid"))

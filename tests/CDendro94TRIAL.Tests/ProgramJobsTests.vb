@@ -14,7 +14,7 @@ Public Class ProgramJobsTests
     End Function
 
     <Fact>
-    Public Sub Job31_NewsOfTheConfiguredNewsFileAreShownOnceAndRemembered()
+    Public Sub NewsOfTheConfiguredNewsFileAreShownOnceAndRemembered()
         Dim dir As String = IO.Path.GetDirectoryName(ProgramHarness.SampleCopy("cdendro", "REF01.wid"))
         IO.File.WriteAllLines(IO.Path.Combine(dir, "news.txt"), {"#DATE 20240101", "#LINK /forfun/dendro/", "<html><body><p>Test news item</p>", "</body></html>"})
         ' Settings > Technical settings: the web server and news file a user points at this machine
@@ -47,7 +47,7 @@ Public Class ProgramJobsTests
     End Sub
 
     <Fact>
-    Public Sub Job31_AboutShowsTheTrialAndLicenceAndRegistrationIsNotNeeded()
+    Public Sub AboutShowsTheTrialAndLicenceAndRegistrationIsNotNeeded()
         Dim shown As String() = Nothing
         WhenShown(Of frmAbout)(
             Sub(f)
@@ -64,7 +64,7 @@ Public Class ProgramJobsTests
     End Sub
 
     <Fact>
-    Public Sub Job31_WebHelpWithoutABrowserIsReportedAndTheProgramGoesOn()
+    Public Sub WebHelpWithoutABrowserIsReportedAndTheProgramGoesOn()
         ' Help > Open SyreniaWebHelp: this machine has nothing that opens a web address
         Dim msgs = ProgramHarness.MessagesDuring(Sub() main.mnuSyreniaWebHelp.PerformClick())
 
@@ -73,7 +73,7 @@ Public Class ProgramJobsTests
     End Sub
 
     <Fact>
-    Public Sub Job32_AnOptionIsWrittenToTheParameterFileAndAnOldParameterFileIsReadBack()
+    Public Sub AnOptionIsWrittenToTheParameterFileAndAnOldParameterFileIsReadBack()
         ' Settings > Options for matching and normalization: least overlap 30, OK
         WhenShown(Of frmAlgoritm)(
             Sub(f)
@@ -106,7 +106,7 @@ Public Class ProgramJobsTests
     End Sub
 
     <Fact>
-    Public Sub Job33_TheWindowsListShowsOpenWindowsAndTheCloseCommandsCloseThem()
+    Public Sub TheWindowsListShowsOpenWindowsAndTheCloseCommandsCloseThem()
         Dim dir As String = IO.Path.GetDirectoryName(ProgramHarness.SampleCopy("cdendro", "REF01.wid", "S02.wid", "COLL.rwl"))
         OpenSample(IO.Path.Combine(dir, "REF01.wid"))
         OpenSample(IO.Path.Combine(dir, "S02.wid"))
@@ -131,7 +131,7 @@ Public Class ProgramJobsTests
     End Sub
 
     <Fact>
-    Public Sub Job33_TheWindowMenuListsTheOpenWindowsByTheirCaptions()
+    Public Sub TheWindowMenuListsTheOpenWindowsByTheirCaptions()
         Dim a As frmSample = OpenSample(ProgramHarness.SampleCopy("cdendro", "S01.pos"))
         Dim b As frmSample = OpenSample(ProgramHarness.SampleCopy("cdendro", "S02.wid"))
 

@@ -2,7 +2,7 @@ Imports CDendro94TRIAL
 Imports CDendro94TRIAL.treelib
 Imports H = CDendro94TRIAL.Tests.SampleJobsTests
 
-''' <summary>Jobs 16-18 of part 001: properties, headers and comments; saving a sample; saving or exporting a collection.</summary>
+''' <summary>Part 001: properties, headers and comments; saving a sample; saving or exporting a collection.</summary>
 Public Class PropertiesAndSaveTests
 
     Private Const noDecadalWriteMsg As String = "This TRIAL version of CDendro cannot write .rwl or .fh files (decadal files)!"
@@ -25,7 +25,7 @@ Public Class PropertiesAndSaveTests
                                                              End Sub)
     End Function
 
-    ' ---- Job 16: properties ----
+    ' ---- Properties ----
 
     <Fact>
     Public Sub PropertiesCopiedFromOneSamplePasteIntoAnother()
@@ -139,7 +139,7 @@ Public Class PropertiesAndSaveTests
         End Try
     End Sub
 
-    ' ---- Job 17: saving a sample ----
+    ' ---- Saving a sample ----
 
     <Fact>
     Public Sub SavingAPosSampleWritesItsInsertedZeroRingBack()
@@ -233,7 +233,7 @@ Public Class PropertiesAndSaveTests
         End Try
     End Sub
 
-    ' ---- Job 18: saving or exporting a collection ----
+    ' ---- Saving or exporting a collection ----
 
     <Fact>
     Public Sub SavingACollectionAsFilListsItsMembersWithTheirOffsets()

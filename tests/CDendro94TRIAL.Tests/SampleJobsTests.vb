@@ -2,7 +2,7 @@ Imports System.Reflection
 Imports CDendro94TRIAL
 Imports CDendro94TRIAL.treelib
 
-''' <summary>Jobs 9-15 of part 001 in a sample window: cross-dating, curves, quality functions, skeleton,
+''' <summary>Part 001 in a sample window: cross-dating, curves, quality functions, skeleton,
 ''' detrending, dating and ring edits. S01.pos holds the years 1941-2000 of the signal REF01.wid (dated 2010) holds.</summary>
 Public Class SampleJobsTests
 
@@ -141,7 +141,7 @@ Public Class SampleJobsTests
                                    End Function)
     End Function
 
-    ' ---- Job 9: cross-dating against the reference ----
+    ' ---- Cross-dating against the reference ----
 
     <Fact>
     Public Sub CrossDatingPlacesTheYoungestRingOfS01At2000()
@@ -208,7 +208,7 @@ Public Class SampleJobsTests
         End Try
     End Sub
 
-    ' ---- Job 10: curve display ----
+    ' ---- Curve display ----
 
     <Fact>
     Public Sub CurveDisplayAlignsToATypedYearAndPlotsTheCurves()
@@ -267,7 +267,7 @@ Public Class SampleJobsTests
         End Try
     End Sub
 
-    ' ---- Job 11: crossdating quality functions ----
+    ' ---- Crossdating quality functions ----
 
     <Fact>
     Public Sub QualityFunctionsShowCalculateAndSaveTheCorrelationOverAllOffsets()
@@ -324,7 +324,7 @@ Public Class SampleJobsTests
         End Try
     End Sub
 
-    ' ---- Job 12: skeleton plot and its settings ----
+    ' ---- Skeleton plot and its settings ----
 
     <Fact>
     Public Sub SkeletonPlotTakesItsParametersFromTheSampleFrameAndTheSettings()
@@ -369,7 +369,7 @@ Public Class SampleJobsTests
         End Try
     End Sub
 
-    ' ---- Job 13: detrending ----
+    ' ---- Detrending ----
 
     <Fact>
     Public Sub DetrendApplyChangesTheCurveAndTheNormalizationBasis()
@@ -479,7 +479,7 @@ Public Class SampleJobsTests
         End Try
     End Sub
 
-    ' ---- Job 14: dating ----
+    ' ---- Dating ----
 
     <Fact>
     Public Sub DatingASampleSetsTheYearOfItsYoungestRing()
@@ -557,7 +557,7 @@ Public Class SampleJobsTests
                          End Sub)
     End Sub
 
-    ' ---- Job 15: ring edits ----
+    ' ---- Ring edits ----
 
     <Fact>
     Public Sub RightClickOnTheCurveInsertsAZeroRingThatCanBeRemovedAgain()

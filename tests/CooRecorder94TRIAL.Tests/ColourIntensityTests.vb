@@ -30,7 +30,7 @@ Public Class ColourIntensityTests
                                       End Sub)
     End Sub
 
-    ' Job 22: CI measurements are enabled in the settings, old collectors loaded from a file, their number changed and
+    ' CI measurements are enabled in the settings, old collectors loaded from a file, their number changed and
     ' the collectors saved in a file again.
     <Fact>
     Public Sub CICollectorsAreLoadedChangedInNumberAndSaved()
@@ -66,7 +66,7 @@ Public Class ColourIntensityTests
         Assert.Contains(IO.File.ReadAllLines(ci).First(Function(l) l.StartsWith("CICOLLECTOR2 ")), lines)
     End Sub
 
-    ' Jobs 23 and 24: "Run ALL enabled CI collectors" measures every ring, and the offered .wid files are written.
+    ' "Run ALL enabled CI collectors" measures every ring, and the offered .wid files are written.
     <Fact>
     Public Sub CIOfTheMeasuredRingsAndItsWidFiles()
         Dim main As frmMain = Program.Main()
@@ -88,7 +88,7 @@ Public Class ColourIntensityTests
                         IO.File.ReadAllLines(IO.Path.Combine(dir, "S1.CItxt")))
     End Sub
 
-    ' Job 25: the densitometer gives the shade inside the rectangle of its two clicks.
+    ' The densitometer gives the shade inside the rectangle of its two clicks.
     <Fact>
     Public Sub DensitometerMeasuresTheRectangleOfTwoClicks()
         Dim main As frmMain = Program.Main()
@@ -115,7 +115,7 @@ Public Class ColourIntensityTests
         Assert.Equal("Densitometer  B=134.0 (100% of the whole frame)", second)
     End Sub
 
-    ' Job 26: the whole IT8 target read from a scan with its four corner points gives a calibration points file.
+    ' The whole IT8 target read from a scan with its four corner points gives a calibration points file.
     <Fact>
     Public Sub IT8TargetGivesCalibrationPoints()
         Dim main As frmMain = Program.Main()
@@ -141,7 +141,7 @@ Public Class ColourIntensityTests
         emptyCalibration()
     End Sub
 
-    ' Job 26: a SMALL part of the target (two corner points, top row A, 2 rows, columns 1 to 3) gives the points of
+    ' A SMALL part of the target (two corner points, top row A, 2 rows, columns 1 to 3) gives the points of
     ' just those patches; the image's bands run across the rows, so row B reads as row A.
     <Fact>
     Public Sub IT8PartOfTheTargetGivesThePointsOfThatArea()
@@ -170,7 +170,7 @@ Public Class ColourIntensityTests
         emptyCalibration()
     End Sub
 
-    ' Job 27: calibration points make curves that are saved; a saved curve file is loaded, switched on and off.
+    ' Calibration points make curves that are saved; a saved curve file is loaded, switched on and off.
     <Fact>
     Public Sub CalibrationCurvesFromPointsSavedLoadedAndSwitched()
         Dim main As frmMain = Program.Main()
@@ -202,7 +202,7 @@ Public Class ColourIntensityTests
         emptyCalibration()
     End Sub
 
-    ' Job 27: the X-ray ladder .pos (double points around gray areas, labelled with their density) gives the curve.
+    ' The X-ray ladder .pos (double points around gray areas, labelled with their density) gives the curve.
     <Fact>
     Public Sub XRayLadderGivesTheDensityCurve()
         Dim main As frmMain = Program.Main()
@@ -231,7 +231,7 @@ Public Class ColourIntensityTests
         emptyCalibration()
     End Sub
 
-    ' Job 28: the image transformed by a colour calibration curve is saved, and the original image comes back.
+    ' The image transformed by a colour calibration curve is saved, and the original image comes back.
     <Fact>
     Public Sub ImageTransformedByColourCalibrationIsSaved()
         Dim main As frmMain = Program.Main()

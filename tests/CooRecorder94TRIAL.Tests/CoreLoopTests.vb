@@ -1,7 +1,7 @@
 Imports System.Reflection
 Imports CooRecorder94TRIAL
 
-''' <summary>Jobs 1-10 and 13-16 of part 002: open an image, set and calibrate DPI, view, record and edit points,
+''' <summary>Part 002: open an image, set and calibrate DPI, view, record and edit points,
 ''' auto-place, erase, date, save and reopen .pos files, close.</summary>
 Public Class CoreLoopTests
 

@@ -122,7 +122,7 @@ Public Class FilesAndSettingsTests
         UserActions.CloseData()
     End Sub
 
-    ' Job 17: an XML coordinate file opens as raw grouped data on its image; writing XML keeps the TRIAL message.
+    ' An XML coordinate file opens as raw grouped data on its image; writing XML keeps the TRIAL message.
     <Fact>
     Public Sub XmlCoordinatesOpenAsGroupsAndXmlWritingShowsTheTrialMessage()
         Dim main As frmMain = Program.Main()
@@ -147,7 +147,7 @@ Public Class FilesAndSettingsTests
         ProgramHarness.OnUI(Sub() main.mnuCloseCoord.PerformClick())
     End Sub
 
-    ' Job 17: Save of data read from an XML file asks for a .pos name and writes there.
+    ' Save of data read from an XML file asks for a .pos name and writes there.
     <Fact>
     Public Sub SaveAfterOpeningXmlAsksForANameAndWritesThere()
         Dim main As frmMain = Program.Main()
@@ -199,7 +199,7 @@ Public Class FilesAndSettingsTests
         main.selectWidOrPosFileAsReference(refFile)
     End Sub
 
-    ' Job 18: with a .wid reference the best correlation places and dates the measured sample.
+    ' With a .wid reference the best correlation places and dates the measured sample.
     <Fact>
     Public Sub WidReferenceCrossDatesTheMeasuredSample()
         Dim main As frmMain = Program.Main()
@@ -224,7 +224,7 @@ Public Class FilesAndSettingsTests
                             End Sub)
     End Sub
 
-    ' Job 18: a dendro .pos as reference is read into ring widths (the sample against itself matches at offset 0).
+    ' A dendro .pos as reference is read into ring widths (the sample against itself matches at offset 0).
     <Fact>
     Public Sub PosFileAsReferenceGivesItsRingWidths()
         Dim main As frmMain = Program.Main()
@@ -245,7 +245,7 @@ Public Class FilesAndSettingsTests
                             End Sub)
     End Sub
 
-    ' Job 20: the project search lists the images with their .pos files and the unmeasured ones; a listed .pos opens.
+    ' The project search lists the images with their .pos files and the unmeasured ones; a listed .pos opens.
     <Fact>
     Public Sub ProjectSearchFindsPosFilesAndUnmeasuredImages()
         Dim main As frmMain = Program.Main()
@@ -282,7 +282,7 @@ Public Class FilesAndSettingsTests
                                       End Sub)
     End Sub
 
-    ' Job 20: the project paths saved as a project file come back when it is opened.
+    ' The project paths saved as a project file come back when it is opened.
     <Fact>
     Public Sub ProjectFileSavesAndRestoresTheProjectPaths()
         Dim main As frmMain = Program.Main()
@@ -317,7 +317,7 @@ Public Class FilesAndSettingsTests
                                       End Sub)
     End Sub
 
-    ' Job 20: a cancelled image folder choice keeps the image tree empty, and OK keeps the new project name.
+    ' A cancelled image folder choice keeps the image tree empty, and OK keeps the new project name.
     <Fact>
     Public Sub CancelledImageFolderKeepsTheImageTreeEmptyAndOkTheNewName()
         Dim main As frmMain = Program.Main()
@@ -347,7 +347,7 @@ Public Class FilesAndSettingsTests
                                       End Sub)
     End Sub
 
-    ' Job 21: settings of an old parameter file are taken in; Other settings > Standard settings + OK write crecord5.par.
+    ' Settings of an old parameter file are taken in; Other settings > Standard settings + OK write crecord5.par.
     <Fact>
     Public Sub OldParameterFileSettingsAreRetrievedAndOtherSettingsSaved()
         Dim main As frmMain = Program.Main()
@@ -377,7 +377,7 @@ Public Class FilesAndSettingsTests
         Assert.Contains("LATEWOODSHRINK 100", par)
     End Sub
 
-    ' Job 29: in curve data the DPI-Calibrate points give the pixels per year, the vertical lines centre on a click,
+    ' In curve data the DPI-Calibrate points give the pixels per year, the vertical lines centre on a click,
     ' and the digitised curve is saved left to right as curve data in pixels.
     <Fact>
     Public Sub CurveDataYearLinesAndSavedCurve()

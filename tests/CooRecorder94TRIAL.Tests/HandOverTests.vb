@@ -2,10 +2,10 @@ Imports CooRecorder94TRIAL
 
 Public Class HandOverTests
 
-    ' Job 19: CDendro posts a .pos name (BuildPostString.PostString, WM_USER 1024) to this program's window; WndProc
+    ' CDendro posts a .pos name (BuildPostString.PostString, WM_USER 1024) to this program's window; WndProc
     ' builds it byte pair by byte pair and SB_StringOK opens the coordinate file when the zero pair comes.
     <Fact>
-    Public Sub Job19_PosNamePostedByCDendroIsOpened()
+    Public Sub PosNamePostedByCDendroIsOpened()
         Dim main As frmMain = Program.Main()
         Dim path As String = ProgramHarness.SampleCopy("coorecorder", "S1.pos", "sample.png")
         Dim h As IntPtr = twinMessages.MainWindowHandle(Process.GetCurrentProcess())

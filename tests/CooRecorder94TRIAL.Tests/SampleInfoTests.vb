@@ -1,6 +1,6 @@
 Imports CooRecorder94TRIAL
 
-''' <summary>Jobs 11, 12 and 30 of part 002: distance and years to pith, sample properties and comment, help, About
+''' <summary>Part 002: distance and years to pith, sample properties and comment, help, About
 ''' and registration info.</summary>
 Public Class SampleInfoTests
 
