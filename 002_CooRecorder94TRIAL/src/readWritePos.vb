@@ -227,6 +227,7 @@ badValue:
                 Dim s2 As String = getword(s, n) ' read twice
 
                 ' A leading D marks the point to be disabled once it is saved.
+                blue = False
                 If Mid(words, 1, 1) = "D" Then
                     blue = True
                     words = Mid(words, 2)
