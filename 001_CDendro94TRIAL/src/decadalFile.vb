@@ -819,7 +819,17 @@ nyrTilraun:
                     decHdrForSamples.decodeKeyedInfoAndComments(Replace(Mid(s, 14), Chr(9).ToString, " "))
                 End If
             End While
-
+            ' A last sample without an end marker (counted in the first pass) keeps all its values,
+            ' read as thousandths as with -9999.
+            If Not coreIdentityFound Then
+                With sample(fytmp)
+                    .rings = totTreeSampleRings
+                    For II = .firstIxOfSample To .firstIxOfSample + .rings - 1
+                        widthInFile(II) = widthInFile(II) / 1000
+                        If widthInFile(II) = 0 Then .zeroValues = .zeroValues + 1 : densityInFile(II) = 0
+                    Next
+                End With
+            End If
 
             sample(fytmp).Comment = decHdrForSamples.encodeAsKeyedInfo(True)
             FFanno13 = Nothing
