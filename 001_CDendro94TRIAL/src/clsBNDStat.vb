@@ -40,10 +40,9 @@ Friend Class clsBNDStat
     Private BNDiffIntvCount(2, BNDLng) As Integer
     Private highestCorrValue(2, BNDLng) As Single
     ''' <summary>
-    ''' This array has a single row, so best and next-best updates both lower it. 1.0 marks "never
-    ''' set".
+    ''' Rows as in BNDiffIntvCount. 1.0 marks "never set".
     ''' </summary>
-    Private lowestCorrValue(BNDLng) As Single
+    Private lowestCorrValue(2, BNDLng) As Single
     ''' <summary>
     ''' Interval 1 holds scores &gt;= corrTH(1), interval ix holds scores in (corrTH(ix),
     ''' corrTH(ix-1)]. This is the reverse boundary convention to BNDiffTH.
@@ -78,13 +77,15 @@ Friend Class clsBNDStat
         ' Runs once from New. The corrTH set below follows p_sortBy and doSortByTTest as they
         ' stand at construction; later changes to them leave these thresholds unchanged.
         BNDiffTH(1) = 0.6
-        lowestCorrValue(1) = 1.0
+        lowestCorrValue(1, 1) = 1.0
+        lowestCorrValue(2, 1) = 1.0
         Dim x As Short
         For x = 2 To BNDLng
             ' Repeated Single subtraction, so the lower thresholds carry rounding drift and
             ' BNDiffTH(13) need not be exactly 0.
             BNDiffTH(x) = BNDiffTH(x - 1) - 0.05
-            lowestCorrValue(x) = 1.0
+            lowestCorrValue(1, x) = 1.0
+            lowestCorrValue(2, x) = 1.0
         Next x
         'Set lower threshold values for CorrelationValue  arrays
         'Definated as GLK OR <> GLK
@@ -211,7 +212,7 @@ Friend Class clsBNDStat
                     BNDiffIntvCount(1, 1) += 1
                     meanCorrValue(1, 1) += BestCorVal
                     highestCorrValue(1, 1) = Math.Max(highestCorrValue(1, 1), BestCorVal)
-                    lowestCorrValue(1) = Math.Min(lowestCorrValue(1), BestCorVal)
+                    lowestCorrValue(1, 1) = Math.Min(lowestCorrValue(1, 1), BestCorVal)
                     Exit For
                 End If
             Else
@@ -220,7 +221,7 @@ Friend Class clsBNDStat
                     BNDiffIntvCount(1, ix) += 1
                     meanCorrValue(1, ix) += BestCorVal
                     highestCorrValue(1, ix) = Math.Max(highestCorrValue(1, ix), BestCorVal)
-                    lowestCorrValue(ix) = Math.Min(lowestCorrValue(ix), BestCorVal)
+                    lowestCorrValue(1, ix) = Math.Min(lowestCorrValue(1, ix), BestCorVal)
                     Exit For
                 End If
             End If
@@ -233,7 +234,7 @@ Friend Class clsBNDStat
                     BNDiffIntvCount(2, 1) += 1
                     meanCorrValue(2, 1) += nextBestCorVal
                     highestCorrValue(2, 1) = Math.Max(highestCorrValue(2, 1), nextBestCorVal)
-                    lowestCorrValue(1) = Math.Min(lowestCorrValue(1), nextBestCorVal)
+                    lowestCorrValue(2, 1) = Math.Min(lowestCorrValue(2, 1), nextBestCorVal)
                     Exit For
                 End If
             Else
@@ -242,7 +243,7 @@ Friend Class clsBNDStat
                     BNDiffIntvCount(2, ix) += 1
                     meanCorrValue(2, ix) += nextBestCorVal
                     highestCorrValue(2, ix) = Math.Max(highestCorrValue(2, ix), nextBestCorVal)
-                    lowestCorrValue(ix) = Math.Min(lowestCorrValue(ix), nextBestCorVal)
+                    lowestCorrValue(2, ix) = Math.Min(lowestCorrValue(2, ix), nextBestCorVal)
 
                     Exit For
                 End If
@@ -413,8 +414,8 @@ Friend Class clsBNDStat
             If isTrue(1, ixCol) Then
                 ' 1.0 is the never-lowered marker, so a real lowest score of exactly 1.0 also
                 ' prints as "-".
-                cmt = cmt & IIf(Me.lowestCorrValue(ixCol) <> 1.0, _
-                                Mathlib.frontFill(Mathlib.CRound(Me.lowestCorrValue(ixCol), 2), 7, " "c), noValue)
+                cmt = cmt & IIf(Me.lowestCorrValue(1, ixCol) <> 1.0, _
+                                Mathlib.frontFill(Mathlib.CRound(Me.lowestCorrValue(1, ixCol), 2), 7, " "c), noValue)
             Else
                 cmt = cmt & noValue
             End If
