@@ -347,6 +347,8 @@ err_Renamed:
         Dim actDateIndex As Integer
         Dim dWActualSelector As Integer
         Dim newFiguresInBlock As Integer
+        ' Kept before the ReDim below, which empties it when the block is the original chain.
+        Dim originalDW() As Single = originalRingChain.selectors(treelib.p_sortBy).dW
         If blockOfRingChain Is Nothing Then
             blockOfRingChain = originalRingChain
         End If
@@ -363,7 +365,7 @@ err_Renamed:
 
             For dWActualSelector = 1 To newFiguresInBlock
                 actDateIndex = BlockStart + dWActualSelector - 1
-                .selectors(treelib.p_sortBy).dW(dWActualSelector) = originalRingChain.selectors(treelib.p_sortBy).dW(actDateIndex)
+                .selectors(treelib.p_sortBy).dW(dWActualSelector) = originalDW(actDateIndex)
             Next
             ' The block's last year moves back by its start. For example, original 1700 with start
             ' 10 gives 1691.
