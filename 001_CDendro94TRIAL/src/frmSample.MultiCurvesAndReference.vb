@@ -713,7 +713,7 @@ Err_Handler:
             If Not myRingchain.decHeader Is Nothing Then
                 headerText = myRingchain.decHeader.niceHeaderInfo
             Else
-                myRingchain.decHeader.makeEmpty()
+                myRingchain.decHeader = New clsTextBlock(myRingchain.myKeyHolder)
             End If
         End If
 		report = headerText
