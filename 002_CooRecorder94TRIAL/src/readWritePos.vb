@@ -146,8 +146,9 @@ Module readWritePos
                         setCurveDataMode(True)
                     ElseIf Mid(key, 1, 1) <> "#" Then
                         ' Non-# lines are skipped until the first line whose first word is a
-                        ' digit; from then on every non-# line is parsed as data.
-                        If isDigit(key) And checkNextForDendroCompatible Then
+                        ' digit, or a D (disabled point) and a digit; from then on every non-#
+                        ' line is parsed as data.
+                        If isDigit(If(key.StartsWith("D"), Mid(key, 2), key)) And checkNextForDendroCompatible Then
                             checkNextForDendroCompatible = False
                         End If
                         If Not checkNextForDendroCompatible Then

@@ -471,15 +471,16 @@ Public Class CoreLoopTests
         Assert.Equal("520,100 480,100 W450,100 415,100 W380,100 D345,100 D320,100 270,100 205,100 D180,100 135,100 65,100", Chain())
     End Sub
 
-    ' A D before the first point of a data line (not the file's first) disables that point only, not the rest of its line.
+    ' A D before the first point of the file's first data line disables that point only, not the rest of its line,
+    ' and the line is read as data.
     <Fact>
     Public Sub ADataLineDisablesOnlyThePointMarkedD()
         Dim main As frmMain = Program.Main()
         Reset(main)
         Dim pos As String = ProgramHarness.SampleCopy("coorecorder", "W1_raw.pos", "sample.png")
-        IO.File.WriteAllLines(pos, IO.File.ReadAllLines(pos).Take(5).Concat({"D300 60  340 70  380 65"}))
+        IO.File.WriteAllLines(pos, IO.File.ReadAllLines(pos).Take(4).Concat({"D300 60  340 70  380 65"}))
         ProgramHarness.OnUI(Sub() Assert.True(main.openPosFile(pos, False)))
-        Assert.Equal("100,50 140,60 180,55 D300,60 340,70 380,65", Chain())
+        Assert.Equal("D300,60 340,70 380,65", Chain())
     End Sub
 
     <Fact>
