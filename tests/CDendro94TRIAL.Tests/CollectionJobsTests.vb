@@ -243,6 +243,34 @@ Public Class CollectionJobsTests
     End Sub
 
     <Fact>
+    Public Sub BlockCheckingReportsTheLowestScoreOfTheBestMatchesOnly()
+        Dim d As String = Dir("COLL.rwl", "REF01.wid")
+        SetReference(IO.Path.Combine(d, "REF01.wid"))
+        Dim f As frmCollection = OpenCollection(IO.Path.Combine(d, "COLL.rwl"))
+        Dim byTTest As Boolean = selectorsGlobal(p_sortBy).doSortByTTest, blockLng As Integer = parameters.p_collec_BlockLng
+        Try
+            ProgramHarness.OnUI(
+                Sub()
+                    ' sorted by correlation (not T-test), blocks of 20 rings
+                    selectorsGlobal(p_sortBy).doSortByTTest = False
+                    parameters.p_collec_BlockLng = 20
+                    f.chkBlockCheck.Checked = True
+                    Run(f, "cmdTowRef_MouseDown", f.cmdTowRef, New MouseEventArgs(MouseButtons.Left, 1, 5, 5, 0))
+                    Dim rows() As String = Report(f).Substring(Report(f).IndexOf("Number of matches grouped")).Split(CChar(vbLf))
+                    Dim cells = Function(ix As Integer) rows(ix).Substring(18).Split({" "c, ChrW(13)}, StringSplitOptions.RemoveEmptyEntries)
+                    ' a gap column with a single best match has its score as both highest and lowest
+                    Dim ones = Enumerable.Range(0, 13).Where(Function(c) cells(2)(c) = "1").ToList()
+                    Assert.NotEmpty(ones)
+                    Assert.Equal(ones.Select(Function(c) cells(5)(c)), ones.Select(Function(c) cells(7)(c)))
+                End Sub)
+        Finally
+            selectorsGlobal(p_sortBy).doSortByTTest = byTTest
+            parameters.p_collec_BlockLng = blockLng
+            CloseAllWindows(MainForm)
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub BadMatchingMembersAreUncheckedAndCancelRestoresThem()
         Dim d As String = Dir("COLL.rwl", "REF01.wid")
         SetReference(IO.Path.Combine(d, "REF01.wid"))
