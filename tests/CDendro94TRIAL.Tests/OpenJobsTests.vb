@@ -118,6 +118,26 @@ Public Class OpenJobsTests
         Assert.Equal(3, ProgramHarness.OnUI(Function() Assert.Single(Collections()).myCollection.actualMembers))
     End Sub
 
+    <Fact>
+    Public Sub ALastRwlSampleWithoutAnEndMarkerKeepsItsRingsInThousandths()
+        Dim path As String = IO.Path.Combine(IO.Directory.CreateDirectory(IO.Path.Combine(IO.Path.GetTempPath(), IO.Path.GetRandomFileName())).FullName, "NOEND.rwl")
+        IO.File.WriteAllLines(path, {"AAA001  1999   100", "AAA001  2000   110 -9999", "BBB001  1997   150   130   140", "BBB001  2000   123"})
+
+        Dim msgs = OpenThroughMenu(main.mnuNewCollectionFromDecadal, path)
+
+        Assert.Empty(msgs)
+        Dim f As frmCollection = Assert.Single(Collections())
+        Dim c As dendroCollection = f.myCollection
+        Assert.Equal("AAA001:2 BBB001:4", ProgramHarness.OnUI(Function() String.Join(" ", Enumerable.Range(1, c.actualMembers).Select(Function(i) c.members(i).memberIdent & ":" & c.members(i).years))))
+        Dim youngest = ProgramHarness.OnUI(Function()
+                                               f.LstVSamples.Items(1).Selected = True
+                                               f.LstVSamples.Items(1).Focused = True
+                                               f.openSelectedMembers()
+                                               Return CType(main.ActiveMdiChild, frmSample).myRingchain.Rwidth(1)
+                                           End Function)
+        Assert.Equal(0.123F, youngest)
+    End Sub
+
     <Theory>
     <InlineData("S01.pos", 1, 0)>
     <InlineData("CHR01.crn", 1, 0)>
