@@ -396,6 +396,41 @@ Public Class CollectionJobsTests
         End Try
     End Sub
 
+    ''' <summary>Answers the program's file format question once per button in btns, in order.</summary>
+    Private Shared Sub AnswerFormats(ParamArray btns() As String)
+        If btns.Length > 0 Then AnswerDialog("frmOpenAsFileType", btns(0), Sub(a) AnswerFormats(btns.Skip(1).ToArray()))
+    End Sub
+
+    <Fact>
+    Public Sub ABlockIsMatchedWhenTheFormatQuestionOfItsReloadIsCancelled()
+        Dim d As String = Dir("COLL.rwl", "REF01.wid")
+        Dim t As frmCollection = SeedTarget(d)
+        ' TST001 (1901-2005) with its 25 oldest rings reversed, in a file whose format the program asks at each load:
+        ' opening, matching, reloading for the block (cancelled) and adding
+        Dim w = IO.File.ReadAllLines(IO.Path.Combine(d, "COLL.rwl")).Where(Function(l) l.StartsWith("TST001")).SelectMany(Function(l) l.Split(" "c).Where(Function(x) x <> "").Skip(2)).Where(Function(x) x <> "999")
+        IO.File.WriteAllLines(IO.Path.Combine(d, "S07.raw"), {"SITE A", "TREE 07", "105"}.Concat(w.Take(25).Reverse()).Concat(w.Skip(25)))
+        IO.File.WriteAllText(IO.Path.Combine(d, "CAND.fil"), "#DENDRO" & vbCrLf & "S07.raw  0 - 104  #C#" & vbCrLf)
+        ProgramHarness.OnUI(Sub() AnswerFormats("cmdOK", "cmdOK", "cmdCancel", "cmdOK"))
+        Dim f As frmCollection = OpenCollection(IO.Path.Combine(d, "CAND.fil"))
+        Try
+            ProgramHarness.OnUI(
+                Sub()
+                    AnswerDialog("frmAddSpec", "cmdOK", Sub(a)
+                                                            CType(a.Controls.Find("chkStop", True)(0), CheckBox).Checked = False
+                                                            CType(a.Controls.Find("chkBlockwiseMatching", True)(0), CheckBox).Checked = True
+                                                            a.Controls.Find("txtBlockwiseLength", True)(0).Text = "80"
+                                                            a.Controls.Find("txtBestCorr", True)(0).Text = "0.9"
+                                                        End Sub)
+                    f.cmdTryAddMembers.PerformClick()
+                    ' the whole sample misses CC 0.9; its youngest 80 rings, tested as the block, match at offset 5
+                    Assert.Equal("REF01:0 -  119,S07:5 -  109", Offsets(t))
+                    Assert.Contains("added at   5  dated  1901 to  2005  with CC=0.95 T=26.8", Report(f))
+                End Sub)
+        Finally
+            CloseAllWindows(MainForm)
+        End Try
+    End Sub
+
     <Fact>
     Public Sub IncrementalModeOpensEachCandidateAndContinuesAfterAdding()
         Dim d As String = Dir("COLL.rwl", "REF01.wid")
